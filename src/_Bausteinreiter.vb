@@ -1,0 +1,3 @@
+Partial Class _Bausteinreiter
+    Inherits Basiselement
+End Class
