@@ -127,8 +127,10 @@ Namespace combit.Reporting
             Dim zeilen = Textzeilen(projectFile)
             If mode = LlPrintMode.Preview Then
                 Using f As New Form With {.Text = zeilen(0), .Width = 1000, .Height = 700, .StartPosition = FormStartPosition.CenterScreen}
-                    f.Controls.Add(New TextBox With {.Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Both, .WordWrap = False,
-                                   .Dock = DockStyle.Fill, .Font = New Font(FontFamily.GenericMonospace, 9), .Lines = zeilen.ToArray()})
+                    Dim tb As New TextBox With {.Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Both, .WordWrap = False,
+                                   .Dock = DockStyle.Fill, .Font = New Font(FontFamily.GenericMonospace, 9), .Lines = zeilen.ToArray()}
+                    f.Controls.Add(tb)
+                    AddHandler f.Shown, Sub() tb.Select(0, 0)
                     f.ShowDialog()
                 End Using
                 Return
