@@ -12,7 +12,7 @@ End Namespace
 Namespace Ical.Net.CalendarComponents
     Public Class CalendarEvent
         Public Property Uid As String = Guid.NewGuid().ToString()
-        Public Property DtStamp As New DataTypes.CalDateTime(DateTime.UtcNow)
+        Friend ReadOnly DtStamp As DateTime = DateTime.UtcNow
         Public Property Start As DataTypes.CalDateTime
         Public Property [End] As DataTypes.CalDateTime
         Public Property Summary As String
@@ -46,7 +46,7 @@ Namespace Ical.Net.Serialization
             For Each ev In calendar.Events
                 Zeile(sb, "BEGIN:VEVENT")
                 Zeile(sb, "UID:" & Text(ev.Uid))
-                If ev.DtStamp IsNot Nothing Then Zeile(sb, "DTSTAMP:" & New DataTypes.CalDateTime(ev.DtStamp.Value.ToUniversalTime()).ToString())
+                Zeile(sb, "DTSTAMP:" & New DataTypes.CalDateTime(ev.DtStamp).ToString())
                 If ev.Start IsNot Nothing Then Zeile(sb, "DTSTART:" & ev.Start.ToString())
                 If ev.End IsNot Nothing Then Zeile(sb, "DTEND:" & ev.End.ToString())
                 If ev.Summary IsNot Nothing Then Zeile(sb, "SUMMARY:" & Text(ev.Summary))

@@ -148,15 +148,9 @@ Namespace Microsoft.Web.WebView2.Core
     End Class
 
     Public Class CoreWebView2Environment
-        Public ReadOnly Property UserDataFolder As String
-
-        Private Sub New(userDataFolder As String)
-            Me.UserDataFolder = userDataFolder
-        End Sub
-
         Public Shared Function CreateAsync(Optional browserExecutableFolder As String = Nothing, Optional userDataFolder As String = Nothing,
                                            Optional options As CoreWebView2EnvironmentOptions = Nothing) As Task(Of CoreWebView2Environment)
-            Return Task.FromResult(New CoreWebView2Environment(userDataFolder))
+            Return Task.FromResult(New CoreWebView2Environment())
         End Function
     End Class
 

@@ -7,9 +7,6 @@ Namespace Win32Mapi
     Public Class SimpleMapi
         Private ReadOnly _anhaenge As New List(Of String)
 
-        ''' <summary>Full path of the last .eml file written by Send.</summary>
-        Public ReadOnly Property LetzteDatei As String
-
         Public Sub Attach(path As String)
             _anhaenge.Add(path)
         End Sub
@@ -41,7 +38,6 @@ Namespace Win32Mapi
 
             Dim datei = Path.Combine(Path.GetTempPath(), "Mail_" & DateTime.Now.ToString("yyyyMMdd_HHmmss_fff") & ".eml")
             File.WriteAllText(datei, sb.ToString(), New UTF8Encoding(False))
-            _LetzteDatei = datei
             Trace.WriteLine("SimpleMapi: E-Mail geschrieben nach " & datei)
 
             If showDialog AndAlso Not Oeffnen(datei) Then

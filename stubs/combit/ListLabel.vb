@@ -99,8 +99,6 @@ Namespace combit.Reporting
     End Class
 
     Public Class ListLabel
-        Implements IDisposable
-
         Public ReadOnly Property Core As New ListLabelCore
         Public ReadOnly Property Variables As New VariableCollection
         Public ReadOnly Property ExportOptions As New Dictionary(Of LlExportOption, String)
@@ -243,9 +241,6 @@ Namespace combit.Reporting
             If TypeOf wert Is Byte() Then Return "[" & DirectCast(wert, Byte()).Length & " Bytes]"
             Return String.Join(" ", wert.ToString().Split({vbCrLf, vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
 End Namespace
