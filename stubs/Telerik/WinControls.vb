@@ -1,0 +1,125 @@
+' Stand-in for Telerik UI for WinForms (not the real library): base elements, items and the theme service.
+Imports System.ComponentModel
+Imports System.IO
+Imports System.Reflection
+
+Namespace Telerik.WinControls
+
+    ''' <summary>A light-weight visual part of a control (not a Control itself).</summary>
+    Public Class RadElement
+        Public Property Name As String = ""
+        Public Property Padding As Padding
+    End Class
+
+    ''' <summary>The root element of a control; MinSize is kept as the control's minimum size.</summary>
+    Public Class RootRadElement
+        Inherits RadElement
+        Public Property MinSize As Size
+    End Class
+
+    ''' <summary>An item shown by a menu; raises Click when chosen.</summary>
+    Public Class RadItem
+        Inherits RadElement
+        Public Property Text As String = ""
+        Public Property Font As Font
+        Public Event Click As EventHandler
+
+        Public Sub PerformClick()
+            RaiseEvent Click(Me, EventArgs.Empty)
+        End Sub
+    End Class
+
+    Public Enum GradientStyles
+        Solid
+        Linear
+    End Enum
+
+    ''' <summary>
+    ''' Finds theme packages and keeps the application theme name. The stand-in controls draw
+    ''' themselves plainly, so a theme changes nothing on screen and a missing package is no error.
+    ''' </summary>
+    Public NotInheritable Class ThemeResolutionService
+        Private Sub New()
+        End Sub
+
+        Public Shared Property ApplicationThemeName As String
+
+        ''' <summary>Looks for a package embedded in the assembly; False when there is none by that name.</summary>
+        Public Shared Function LoadPackageResource(assembly As Assembly, resourcePath As String) As Boolean
+            If assembly Is Nothing OrElse String.IsNullOrEmpty(resourcePath) Then Return False
+            ' Resource names carry the root namespace in front, so a name ending in ".<path>" counts too.
+            Dim name = assembly.GetManifestResourceNames().FirstOrDefault(
+                Function(n) n = resourcePath OrElse n.EndsWith("." & resourcePath, StringComparison.OrdinalIgnoreCase))
+            If name Is Nothing Then Return False
+            Using s = assembly.GetManifestResourceStream(name)
+                If s Is Nothing OrElse s.Length = 0 Then Return False
+            End Using
+            Return True
+        End Function
+
+        ''' <summary>Looks at a package file; False when the file does not exist or is empty.</summary>
+        Public Shared Function LoadPackageFile(filePath As String) As Boolean
+            If String.IsNullOrEmpty(filePath) OrElse Not File.Exists(filePath) Then Return False
+            Return New FileInfo(filePath).Length > 0
+        End Function
+    End Class
+
+    ''' <summary>Designer component that owns themes; holds nothing in the stand-in.</summary>
+    Public Class RadThemeManager
+        Inherits Component
+    End Class
+
+    ''' <summary>Base of a theme component: names its theme and loads its package.</summary>
+    Public MustInherit Class RadThemeComponentBase
+        Inherits Component
+
+        Public MustOverride ReadOnly Property ThemeName As String
+
+        Public MustOverride Sub Load()
+    End Class
+
+End Namespace
+
+Namespace Telerik.WinControls.Enumerations
+    Public Enum WaitingBarStyles
+        Indeterminate = 0
+        Throbber = 1
+        Dash = 2
+        LineRing = 3
+        DotsSpinner = 4
+    End Enum
+End Namespace
+
+' Namespaces the program imports without using a type from them.
+Namespace Telerik.WinControls.Primitives
+    Public NotInheritable Class NamespaceMarker
+    End Class
+End Namespace
+Namespace Telerik.WinControls.Data
+    Public NotInheritable Class NamespaceMarker
+    End Class
+End Namespace
+Namespace Telerik.WinControls.UI.Data
+    Public NotInheritable Class NamespaceMarker
+    End Class
+End Namespace
+Namespace Telerik.WinControls.Styles
+    Public NotInheritable Class NamespaceMarker
+    End Class
+End Namespace
+Namespace Telerik.WinControls.Styles.Fluent
+    Public NotInheritable Class NamespaceMarker
+    End Class
+End Namespace
+Namespace Telerik.WinControls.Themes
+    Public NotInheritable Class NamespaceMarker
+    End Class
+End Namespace
+Namespace Telerik.WinControls.KeyboardNavigation
+    Public NotInheritable Class NamespaceMarker
+    End Class
+End Namespace
+Namespace Telerik.WinForms.Components.Tree
+    Public NotInheritable Class NamespaceMarker
+    End Class
+End Namespace
