@@ -289,12 +289,21 @@ Namespace Telerik.WinControls.UI.Docking
             MyBase.OnControlAdded(e)
             Dim w = TryCast(e.Control, DockWindow)
             If w IsNot Nothing AndAlso w.IsShown Then w.SetState(ShownState)
-            Invalidate()
+            NeuAnordnen()
         End Sub
 
         Protected Overrides Sub OnControlRemoved(e As ControlEventArgs)
             MyBase.OnControlRemoved(e)
-            Invalidate()
+            NeuAnordnen()
+        End Sub
+
+        ''' <summary>A strip that gains or loses a window may appear or vanish, so the whole dock is laid out again.</summary>
+        Private Sub NeuAnordnen()
+            Dim c As Control = Parent
+            While c IsNot Nothing AndAlso TypeOf c IsNot RadDock
+                c = c.Parent
+            End While
+            If c IsNot Nothing Then CType(c, RadDock).LayoutAll() Else Invalidate()
         End Sub
 
         Protected Overrides Sub OnLayout(levent As LayoutEventArgs)

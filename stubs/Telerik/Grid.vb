@@ -308,6 +308,8 @@ Namespace Telerik.WinControls.UI
         Private ReadOnly _view As New DataGridView()
         Private ReadOnly _template As MasterGridViewTemplate
         Private ReadOnly _rows As GridViewRowCollection
+        Private _autoSizeRows As Boolean
+        Private Shared ReadOnly LeeresBild As New Bitmap(1, 1)
 
         Public Event CellFormatting As EventHandler(Of CellFormattingEventArgs)
         Public Event ContextMenuOpening As EventHandler(Of ContextMenuOpeningEventArgs)
@@ -330,6 +332,7 @@ Namespace Telerik.WinControls.UI
             AddHandler _view.CellFormatting, AddressOf ViewCellFormatting
             AddHandler _view.CellPainting, AddressOf ViewCellPainting
             AddHandler _view.MouseDown, AddressOf ViewMouseDown
+            AddHandler _view.ColumnWidthChanged, Sub() AlleZeilenhoehen()
         End Sub
 
         Public ReadOnly Property MasterTemplate As MasterGridViewTemplate
@@ -352,12 +355,14 @@ Namespace Telerik.WinControls.UI
             End Get
         End Property
 
+        ''' <summary>Rows grow to the height of their wrapped text (at least MinHeight).</summary>
         Public Property AutoSizeRows As Boolean
             Get
-                Return _view.AutoSizeRowsMode <> DataGridViewAutoSizeRowsMode.None
+                Return _autoSizeRows
             End Get
             Set(value As Boolean)
-                _view.AutoSizeRowsMode = If(value, DataGridViewAutoSizeRowsMode.AllCells, DataGridViewAutoSizeRowsMode.None)
+                _autoSizeRows = value
+                AlleZeilenhoehen()
             End Set
         End Property
 
@@ -419,24 +424,54 @@ Namespace Telerik.WinControls.UI
 
         Friend Sub ShowRow(row As GridViewRowInfo)
             Dim index = _rows.IndexOf(row)
-            If index >= 0 Then _view.Rows(index).MinimumHeight = Math.Max(2, row.MinHeight)
+            If index < 0 Then Return
+            Dim hoehe = Math.Max(2, row.MinHeight)
+            _view.Rows(index).MinimumHeight = hoehe
+            If Not _autoSizeRows Then Return
+            ' Height of the wrapped text of each cell (markup shown without tags), plus padding.
+            For spalte = 0 To Math.Min(_view.Columns.Count, row.Cells.Count) - 1
+                Dim text = AnzeigeText(_template.Columns(spalte), row.Cells(spalte).Value)
+                If text Is Nothing Then Continue For
+                Dim breite = Math.Max(10, _view.Columns(spalte).Width - 12)
+                Dim groesse = TextRenderer.MeasureText(text, _view.Font, New Size(breite, Integer.MaxValue), TextFormatFlags.WordBreak)
+                hoehe = Math.Max(hoehe, groesse.Height + 14)
+            Next
+            _view.Rows(index).Height = hoehe
         End Sub
+
+        Private Sub AlleZeilenhoehen()
+            For Each row In _rows
+                ShowRow(row)
+            Next
+        End Sub
+
+        ''' <summary>The text a cell shows, or Nothing for a non-text value.</summary>
+        Private Shared Function AnzeigeText(column As GridViewDataColumn, value As Object) As String
+            Dim text = TryCast(value, String)
+            If text IsNot Nothing AndAlso Not column.DisableHTMLRendering AndAlso HtmlText.IsHtml(text) Then Return HtmlText.ToPlainText(text)
+            Return text
+        End Function
 
         Friend Sub ShowCell(row As GridViewRowInfo, cell As GridViewCellInfo)
             Dim index = _rows.IndexOf(row)
             Dim spalte = _template.Columns.IndexOf(cell.ColumnInfo)
-            If index >= 0 AndAlso spalte >= 0 AndAlso spalte < _view.Columns.Count Then _view.Rows(index).Cells(spalte).Value = cell.Value
+            If index >= 0 AndAlso spalte >= 0 AndAlso spalte < _view.Columns.Count Then
+                _view.Rows(index).Cells(spalte).Value = cell.Value
+                ShowRow(row)
+            End If
         End Sub
 
         Private Sub ViewCellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs)
             If e.RowIndex < 0 OrElse e.RowIndex >= _rows.Count OrElse e.ColumnIndex < 0 OrElse e.ColumnIndex >= _template.Columns.Count Then Return
             Dim column = _template.Columns(e.ColumnIndex)
-            Dim text = TryCast(e.Value, String)
-            If text IsNot Nothing AndAlso Not column.DisableHTMLRendering AndAlso HtmlText.IsHtml(text) Then
-                e.Value = HtmlText.ToPlainText(text)
+            Dim bild = TryCast(column, GridViewImageColumn)
+            If bild IsNot Nothing AndAlso e.Value Is Nothing Then
+                e.Value = LeeresBild
+                e.FormattingApplied = True
+            ElseIf TypeOf e.Value Is String Then
+                e.Value = AnzeigeText(column, e.Value)
                 e.FormattingApplied = True
             End If
-            Dim bild = TryCast(column, GridViewImageColumn)
             e.CellStyle.Alignment = CType(If(bild IsNot Nothing, bild.ImageAlignment, column.TextAlignment), DataGridViewContentAlignment)
 
             Dim element As New GridCellElement() With {.Name = column.Name, .BackColor = e.CellStyle.BackColor, .Padding = e.CellStyle.Padding}

@@ -182,8 +182,23 @@ Namespace Telerik.WinControls.UI
                                      CInt(Math.Round(lengths(i))) + Axis(panels(i).SizeInfo.SplitterCorrection))
                 result(i) = Math.Max(0, result(i))
             Next
-            Dim target = If(fills.Count > 0, fills(0), n - 1)
-            result(target) = Math.Max(0, result(target) + total - result.Sum())
+            Dim diff = total - result.Sum()
+            If diff >= 0 Then
+                result(If(fills.Count > 0, fills(0), n - 1)) += diff
+            Else
+                ' Too long: shorten the panels above their minimum, each by its share of the surplus.
+                Dim mins = panels.Select(Function(p) Axis(p.SizeInfo.MinimumSize)).ToArray()
+                Dim surplus = Enumerable.Range(0, n).Sum(Function(i) Math.Max(0, result(i) - mins(i)))
+                If surplus > 0 Then
+                    Dim offen = -diff
+                    For i = 0 To n - 1
+                        Dim cut = CInt(Math.Ceiling(Math.Max(0, result(i) - mins(i)) * Math.Min(1.0, -diff / surplus)))
+                        cut = Math.Min(cut, offen)
+                        result(i) -= cut
+                        offen -= cut
+                    Next
+                End If
+            End If
             Return result
         End Function
 
