@@ -138,7 +138,7 @@ Namespace Telerik.WinControls.UI.Docking
             End Get
         End Property
 
-        Public ReadOnly Property DockManager As RadDock
+        Friend ReadOnly Property DockManager As RadDock
             Get
                 Dim c As Control = DockTabStrip
                 While c IsNot Nothing AndAlso TypeOf c IsNot RadDock

@@ -287,14 +287,12 @@ Namespace Telerik.WinControls.UI
 
     Public Class CellFormattingEventArgs
         Inherits EventArgs
-        Public Sub New(cellElement As GridCellElement, column As GridViewDataColumn, row As GridViewRowInfo)
+        Public Sub New(cellElement As GridCellElement, column As GridViewDataColumn)
             Me.CellElement = cellElement
             Me.Column = column
-            Me.Row = row
         End Sub
         Public ReadOnly Property CellElement As GridCellElement
         Public ReadOnly Property Column As GridViewDataColumn
-        Public ReadOnly Property Row As GridViewRowInfo
     End Class
 
     ''' <summary>
@@ -475,7 +473,7 @@ Namespace Telerik.WinControls.UI
             e.CellStyle.Alignment = CType(If(bild IsNot Nothing, bild.ImageAlignment, column.TextAlignment), DataGridViewContentAlignment)
 
             Dim element As New GridCellElement() With {.Name = column.Name, .BackColor = e.CellStyle.BackColor, .Padding = e.CellStyle.Padding}
-            RaiseEvent CellFormatting(Me, New CellFormattingEventArgs(element, column, _rows(e.RowIndex)))
+            RaiseEvent CellFormatting(Me, New CellFormattingEventArgs(element, column))
             e.CellStyle.Padding = element.Padding
             If element.DrawFill Then e.CellStyle.BackColor = element.BackColor
         End Sub

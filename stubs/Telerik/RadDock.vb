@@ -134,7 +134,7 @@ Namespace Telerik.WinControls.UI.Docking
             window.Visible = True
             AddHandler form.FormClosing, Sub(sender, e)
                                              ' Closing the floating form docks the window again.
-                                             If e.CloseReason = CloseReason.UserClosing AndAlso form.Window.DockState = DockState.Floating Then
+                                             If e.CloseReason = CloseReason.UserClosing AndAlso form.Window.Parent Is form Then
                                                  e.Cancel = True
                                                  ChangeState(form.Window, window.PreviousDockState)
                                              End If
