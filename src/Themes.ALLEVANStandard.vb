@@ -1,8 +1,9 @@
 Namespace Themes
 
     ''' <summary>
-    ''' Theme-Komponente für das Thema "ALLEVANStandard". Das Themenpaket wird als eingebettete
-    ''' Ressource "Themes.ALLEVANStandard.tssp" im Programm gesucht; fehlt es, bleibt das Standardaussehen.
+    ''' Theme-Komponente für das Thema "ALLEVANStandard". Beim Programmstart wird das Themenpaket
+    ''' "Themes.ALLEVANStandard.tssp" in der Assembly dieser Klasse gesucht; fehlt es, bleibt das
+    ''' Standardaussehen (LoadPackageResource liefert dann nur False).
     ''' </summary>
     Public Class ALLEVANStandard
         Inherits Telerik.WinControls.RadThemeComponentBase
@@ -12,11 +13,6 @@ Namespace Themes
                 Return "ALLEVANStandard"
             End Get
         End Property
-
-        Public Overrides Sub Load()
-            ' Ein fehlendes Paket ist kein Fehler: LoadPackageResource liefert dann nur False.
-            Telerik.WinControls.ThemeResolutionService.LoadPackageResource(GetType(ALLEVANStandard).Assembly, "Themes.ALLEVANStandard.tssp")
-        End Sub
     End Class
 
 End Namespace

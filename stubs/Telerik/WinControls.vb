@@ -69,13 +69,11 @@ Namespace Telerik.WinControls
         Inherits Component
     End Class
 
-    ''' <summary>Base of a theme component: names its theme and loads its package.</summary>
+    ''' <summary>Base of a theme component, which names its theme.</summary>
     Public MustInherit Class RadThemeComponentBase
         Inherits Component
 
         Public MustOverride ReadOnly Property ThemeName As String
-
-        Public MustOverride Sub Load()
     End Class
 
 End Namespace
