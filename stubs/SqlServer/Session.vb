@@ -144,7 +144,7 @@ Friend Class Session
                 End Select
                 SendResponse()
             Loop
-        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is SocketException OrElse TypeOf ex Is AuthenticationException
+        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is SocketException OrElse TypeOf ex Is AuthenticationException OrElse TypeOf ex Is AggregateException
             Console.WriteLine($"[{Spid}] connection ended: {ex.Message}")
         Catch ex As Exception
             Console.WriteLine($"[{Spid}] {ex}")
@@ -412,6 +412,12 @@ Friend Class Session
         RunBatch(CStr(list(0).Value), values, If(list.Count > 1, CStr(list(1).Value), Nothing), True)
     End Sub
 
+    Private Shared Function Slice(b As Byte(), at As Integer, n As Integer) As Byte()
+        Dim r(n - 1) As Byte
+        Array.Copy(b, at, r, 0, n)
+        Return r
+    End Function
+
     ''' <summary>Reads one TYPE_INFO and value of an RPC parameter.</summary>
     Private Function ReadValue(b As Byte(), ByRef p As Integer, ByRef isString As Boolean) As Object
         Dim type = b(p) : p += 1
@@ -440,7 +446,7 @@ Friend Class Session
                     Case &H6F
                         If n = 4 Then Return New DateTime(1900, 1, 1).AddDays(BitConverter.ToUInt16(b, at)).AddMinutes(BitConverter.ToUInt16(b, at + 2))
                         Return New DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(b, at)).AddMilliseconds(Math.Round(BitConverter.ToUInt32(b, at + 4) / 0.3))
-                    Case &H24 : Return New Guid(b.Skip(at).Take(16).ToArray())
+                    Case &H24 : Return New Guid(Slice(b, at, 16))
                     Case &H6A, &H6C
                         Dim bits(3) As Integer
                         For k = 0 To Math.Min(3, (n - 1) \ 4 - 1) : bits(k) = BitConverter.ToInt32(b, at + 1 + k * 4) : Next
@@ -472,10 +478,17 @@ Friend Class Session
                 Else
                     Dim n = BitConverter.ToUInt16(b, p) : p += 2
                     If n = &HFFFF Then Return Nothing
-                    data = b.Skip(p).Take(n).ToArray() : p += n
+                    data = Slice(b, p, n) : p += n
                 End If
                 If Not isText Then Return data
                 Return If(type = &HE7 OrElse type = &HEF, Encoding.Unicode.GetString(data), Encoding.GetEncoding(1252).GetString(data))
+            Case &H63, &H23, &H22 ' ntext, text, image: 4-byte lengths
+                p += 4
+                If type <> &H22 Then p += 5 : isString = True
+                Dim n = BitConverter.ToInt32(b, p) : p += 4
+                If n < 0 Then Return Nothing
+                Dim data = Slice(b, p, n) : p += n
+                Return If(type = &H63, Encoding.Unicode.GetString(data), If(type = &H23, CObj(Encoding.GetEncoding(1252).GetString(data)), data))
             Case &H30 : p += 1 : Return CLng(b(p - 1))
             Case &H32 : p += 1 : Return b(p - 1) <> 0
             Case &H34 : p += 2 : Return CLng(BitConverter.ToInt16(b, p - 2))

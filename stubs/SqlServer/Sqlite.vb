@@ -101,14 +101,20 @@ Friend Class SqliteDb
         Dim rc = sqlite3_open_v2(Utf8Z(path), Handle, &H6 Or &H10000, IntPtr.Zero) ' READWRITE|CREATE|FULLMUTEX
         If rc <> 0 Then Throw New SqlError(4060, $"Cannot open database ""{name}"" requested by the login. The login failed.", 11)
         sqlite3_busy_timeout(Handle, 15000)
-        sqlite3_create_collation_v2(Handle, Utf8Z("NOCASE"), 2, IntPtr.Zero, CiCompare, IntPtr.Zero)
+        sqlite3_create_collation_v2(Handle, Utf8Z("NOCASE"), 1, IntPtr.Zero, CiCompare, IntPtr.Zero)
         Exec("PRAGMA journal_mode=WAL")
         Exec("PRAGMA foreign_keys=ON")
     End Sub
 
     Private Shared Function CompareCi(arg As IntPtr, len1 As Integer, p1 As IntPtr, len2 As Integer, p2 As IntPtr) As Integer
-        Dim a = Marshal.PtrToStringUni(p1, len1 \ 2), b = Marshal.PtrToStringUni(p2, len2 \ 2)
+        Dim a = Utf8(p1, len1), b = Utf8(p2, len2)
         Return String.Compare(a, b, CultureInfo.InvariantCulture, CompareOptions.IgnoreCase Or CompareOptions.IgnoreKanaType Or CompareOptions.IgnoreWidth)
+    End Function
+
+    Private Shared Function Utf8(p As IntPtr, n As Integer) As String
+        Dim b(n - 1) As Byte
+        If n > 0 Then Marshal.Copy(p, b, 0, n)
+        Return Encoding.UTF8.GetString(b)
     End Function
 
     Public ReadOnly Property InTransaction As Boolean
