@@ -677,7 +677,8 @@ Friend Class Session
             For i = 0 To ncol - 1
                 w.Write(0) : w.Write(CUShort(1)) ' UserType, Flags = nullable
                 TdsType.WriteTypeInfo(w, types(i))
-                WriteBVarchar(w, Left(names(i), 128))
+                ' an expression without alias has no name in SQL Server
+                WriteBVarchar(w, If(names(i).IndexOfAny({"("c, " "c, "'"c}) >= 0, "", Left(names(i), 128)))
             Next
             For Each r In rows
                 w.Write(CByte(&HD1))

@@ -206,7 +206,7 @@ Friend Module TSql
                                    "'BASE TABLE' AS TABLE_TYPE FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite%')")
                 Else
                     t(i) = New Tok(TK.Raw, "(SELECT 'master' COLLATE NOCASE AS TABLE_CATALOG, 'dbo' COLLATE NOCASE AS TABLE_SCHEMA, m.name COLLATE NOCASE AS TABLE_NAME, " &
-                                   "p.name COLLATE NOCASE AS COLUMN_NAME, p.cid + 1 AS ORDINAL_POSITION, lower(p.type) AS DATA_TYPE, " &
+                                   "p.name COLLATE NOCASE AS COLUMN_NAME, p.cid + 1 AS ORDINAL_POSITION, replace(lower(trim(substr(p.type, 1, instr(p.type || '(', '(') - 1))), 'integer', 'int') AS DATA_TYPE, " &
                                    "CASE WHEN p.""notnull"" THEN 'NO' ELSE 'YES' END AS IS_NULLABLE FROM sqlite_master m, pragma_table_info(m.name) p WHERE m.type = 'table')")
                 End If
             ElseIf k.IsWord("GETDATE", "SYSDATETIME", "GETUTCDATE", "CURRENT_TIMESTAMP", "NEWID", "SCOPE_IDENTITY") AndAlso (isCall OrElse k.IsWord("CURRENT_TIMESTAMP")) Then
