@@ -379,6 +379,11 @@ Friend Module TSql
             r.AddRange(seg.Skip(2)) : r.Add(New Tok(TK.Op, ")"))
             Return r
         End If
+        Dim df = seg.FindIndex(Function(x) x.IsWord("DEFAULT")) ' SQLite wants a call in a DEFAULT in parentheses
+        If df > 0 AndAlso df + 1 < seg.Count AndAlso (seg(df + 1).Kind = TK.Raw OrElse (seg(df + 1).Kind = TK.Word AndAlso df + 2 < seg.Count AndAlso seg(df + 2).IsOp("("))) Then
+            Dim e = If(seg(df + 1).Kind = TK.Raw, df + 1, MatchParen(seg, df + 2))
+            seg.Insert(e + 1, New Tok(TK.Op, ")")) : seg.Insert(df + 1, New Tok(TK.Op, "("))
+        End If
         Dim idn = seg.FindIndex(Function(x) x.IsWord("IDENTITY"))
         If idn > 0 AndAlso Not forAdd Then
             If idn + 1 < seg.Count AndAlso seg(idn + 1).IsOp("(") Then seg.RemoveRange(idn, MatchParen(seg, idn + 1) - idn + 1) Else seg.RemoveAt(idn)

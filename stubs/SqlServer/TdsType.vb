@@ -121,7 +121,7 @@ Friend Module TdsType
         If TypeOf v Is Boolean Then Return If(CBool(v), 1L, 0L)
         If TypeOf v Is Long OrElse TypeOf v Is Integer OrElse TypeOf v Is Short OrElse TypeOf v Is Byte Then Return CLng(v)
         If TypeOf v Is Double OrElse TypeOf v Is Single OrElse TypeOf v Is Decimal Then Return CDbl(v)
-        If TypeOf v Is DateTime Then Return CDate(v).ToString("yyyy-MM-dd HH:mm:ss.fff", Inv)
+        If TypeOf v Is DateTime Then Return CDate(v).ToString(If(CDate(v).Ticks Mod 10000 = 0, "yyyy-MM-dd HH:mm:ss.fff", "yyyy-MM-dd HH:mm:ss.fffffff"), Inv)
         If TypeOf v Is Guid Then Return CType(v, Guid).ToString("D").ToUpperInvariant()
         If TypeOf v Is TimeSpan Then Return CType(v, TimeSpan).ToString("c", Inv)
         Return v
