@@ -43,9 +43,10 @@ certificates() {
   if [ "$(id -u)" = 0 ]; then
     if ! cmp -s "$DIR/ca.crt" /usr/local/share/ca-certificates/gefbu-sqlserver-ca.crt; then
       cp "$DIR/ca.crt" /usr/local/share/ca-certificates/gefbu-sqlserver-ca.crt
-      update-ca-certificates >/dev/null
-      [ -x /etc/ca-certificates/update.d/mono-keystore ] || cert-sync --quiet /etc/ssl/certs/ca-certificates.crt
+      update-ca-certificates >/dev/null 2>&1
     fi
+    [ -f "/usr/share/.mono/new-certs/Trust/$(openssl x509 -noout -subject_hash -in "$DIR/ca.crt").0" ] ||
+      cert-sync --quiet /etc/ssl/certs/ca-certificates.crt
   else
     cert-sync --quiet --user "$DIR/ca.crt"
   fi
