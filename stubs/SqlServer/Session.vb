@@ -392,9 +392,11 @@ Friend Class Session
         Try
             While p < b.Length AndAlso b(p) <> &HFF AndAlso b(p) <> &H80 AndAlso b(p) <> &HFE
                 Dim n = b(p), rp As New RpcParam With {.Name = Encoding.Unicode.GetString(b, p + 1, n * 2)}
-                p += 1 + n * 2 + 1
+                p += 1 + n * 2
+                Dim status = b(p) : p += 1
                 rp.Value = ReadValue(b, p, rp.IsString)
-                list.Add(rp)
+                If (status And 2) = 0 OrElse list.Count < 2 Then list.Add(rp) ' a value Nothing comes as "default": not supplied
+
             End While
             If Not proc.EndsWith("sp_executesql", StringComparison.OrdinalIgnoreCase) Then
                 Throw New SqlError(2812, $"Could not find stored procedure '{proc}'.")
