@@ -593,7 +593,7 @@ Friend Class Session
                 Done(doneTok, DONE_MORE, 0, 0) : Return ' other SET options change nothing here
             Case "PRINT", "GO"
                 Done(doneTok, DONE_MORE, 0, 0) : Return
-            Case "DECLARE", "EXEC", "EXECUTE", "IF", "WHILE", "MERGE", "WITH"
+            Case "DECLARE", "EXEC", "EXECUTE", "IF", "WHILE", "MERGE"
                 Throw New SqlError(50000, $"{stmt(0).Text.ToUpperInvariant()} is not supported by the SQL Server stand-in.")
         End Select
         ctx.TextColumns = db.TextColumns()
@@ -662,7 +662,7 @@ Friend Class Session
             sqlite3_finalize(st)
         End Try
         Dim isDml = tr.Kind = "INSERT" OrElse tr.Kind = "UPDATE" OrElse tr.Kind = "DELETE"
-        Dim curCmd As UShort = CUShort(If(tr.Kind = "SELECT", &HC1, If(tr.Kind = "INSERT", &HC3, If(tr.Kind = "DELETE", &HC4, If(tr.Kind = "UPDATE", &HC5, 0)))))
+        Dim curCmd As UShort = CUShort(If(Not isDml AndAlso ncol > 0, &HC1, If(tr.Kind = "INSERT", &HC3, If(tr.Kind = "DELETE", &HC4, If(tr.Kind = "UPDATE", &HC5, 0)))))
         Dim count As Long = If(isDml, sqlite3_changes(db.Handle), rows.Count)
         Dim countFlag As UShort = If(noCount OrElse Not (isDml OrElse ncol > 0), 0US, DONE_COUNT)
         If ncol > 0 Then
@@ -679,8 +679,7 @@ Friend Class Session
             For i = 0 To ncol - 1
                 w.Write(0) : w.Write(CUShort(1)) ' UserType, Flags = nullable
                 TdsType.WriteTypeInfo(w, types(i))
-                ' an expression without alias has no name in SQL Server
-                WriteBVarchar(w, If(names(i).IndexOfAny({"("c, " "c, "'"c}) >= 0, "", Left(names(i), 128)))
+                WriteBVarchar(w, ResultName(names(i)))
             Next
             For Each r In rows
                 w.Write(CByte(&HD1))
@@ -689,6 +688,12 @@ Friend Class Session
         End If
         Done(doneTok, DONE_MORE Or countFlag, curCmd, count)
     End Sub
+
+    ''' <summary>An expression without alias has no name in SQL Server; SQLite names it after its text.</summary>
+    Private Shared Function ResultName(n As String) As String
+        If n = "" OrElse n.IndexOfAny({"("c, " "c, "'"c}) >= 0 OrElse Not (Char.IsLetter(n, 0) OrElse "_@#".Contains(n(0))) Then Return ""
+        Return Left(n, 128)
+    End Function
 
     ''' <summary>SET SINGLE_USER WITH ROLLBACK IMMEDIATE: other sessions on that database are cut off.</summary>
     Private Sub KillOthers(name As String)

@@ -245,7 +245,7 @@ Friend Module TSql
         Select Case res.Kind
             Case "CREATE" : CreateStatement(t)
             Case "ALTER" : AlterTable(t, res)
-            Case "TRUNCATE" : t.RemoveRange(0, 2) : t.InsertRange(0, {New Tok(TK.Word, "DELETE"), New Tok(TK.Word, "FROM")}) : res.Kind = "DELETE"
+            Case "TRUNCATE" : t.RemoveRange(0, 2) : t.InsertRange(0, {New Tok(TK.Word, "DELETE"), New Tok(TK.Word, "FROM")})
             Case "DROP"
                 Dim onAt = t.FindIndex(Function(x) x.IsWord("ON"))
                 If t.Count > 2 AndAlso t(1).IsWord("INDEX") AndAlso onAt > 2 Then
