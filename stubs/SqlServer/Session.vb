@@ -597,7 +597,7 @@ Friend Class Session
                 Throw New SqlError(50000, $"{stmt(0).Text.ToUpperInvariant()} is not supported by the SQL Server stand-in.")
         End Select
         ctx.TextColumns = db.TextColumns()
-        ctx.TranCount = tranCount
+        ctx.TranCount = tranCount : ctx.Database = CurrentDb
         Dim tr = TSql.Translate(stmt, ctx)
         If tr.Toks.Count = 0 Then Done(doneTok, DONE_MORE, 0, 0) : Return
         For Each sqlText In {tr.Sql}.Concat(tr.Extra)

@@ -47,7 +47,7 @@ End Class
 Friend Class TranslateContext
     Public TextColumns As HashSet(Of String)
     Public StringParams As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
-    Public TranCount As Integer, Spid As Integer
+    Public TranCount As Integer, Spid As Integer, Database As String
 End Class
 
 Friend Module TSql
@@ -213,6 +213,8 @@ Friend Module TSql
                 If isCall Then t.RemoveRange(i + 1, 2)
                 t(i) = New Tok(TK.Raw, If(k.IsWord("NEWID"), "upper(substr(hex(randomblob(16)),1,8)||'-'||substr(hex(randomblob(16)),1,4)||'-4'||substr(hex(randomblob(16)),1,3)||'-A'||substr(hex(randomblob(16)),1,3)||'-'||substr(hex(randomblob(16)),1,12))",
                                        If(k.IsWord("SCOPE_IDENTITY"), "last_insert_rowid()", If(k.IsWord("GETUTCDATE"), NowSql.Replace(",'localtime'", ""), NowSql))))
+            ElseIf k.IsWord("DB_NAME") AndAlso isCall Then
+                t.RemoveRange(i + 1, 2) : t(i) = New Tok(TK.Str, ctx.Database)
             ElseIf k.IsWord("ISNULL") AndAlso nx IsNot Nothing AndAlso nx.IsOp("(") Then
                 t(i) = New Tok(TK.Word, "IFNULL")
             ElseIf k.IsWord("LEN") AndAlso nx IsNot Nothing AndAlso nx.IsOp("(") Then
