@@ -107,7 +107,7 @@ Friend Class SqliteDb
     End Sub
 
     Private Shared Function CompareCi(arg As IntPtr, len1 As Integer, p1 As IntPtr, len2 As Integer, p2 As IntPtr) As Integer
-        Dim a = Utf8(p1, len1), b = Utf8(p2, len2)
+        Dim a = Utf8(p1, len1).TrimEnd(" "c), b = Utf8(p2, len2).TrimEnd(" "c) ' trailing blanks do not count, as in SQL Server
         Return String.Compare(a, b, CultureInfo.InvariantCulture, CompareOptions.IgnoreCase Or CompareOptions.IgnoreKanaType Or CompareOptions.IgnoreWidth)
     End Function
 
