@@ -17,7 +17,7 @@ Friend Module Katalog
 
     Private ReadOnly Fuellwoerter As New HashSet(Of String)(("und oder der die das den dem des ein eine einer eines einem einen mit bei von fuer auf aus " &
         "ist sind im in zu zum zur an am als auch nicht wie was welche welcher welches gibt es sich kann koennen muss muessen " &
-        "werden wird durch ueber unter nach vor ich wir sie man mir mich habe haben soll sollte beim dass wenn bitte").Split(" "c))
+        "werden wird durch ueber unter nach vor ich wir sie man mir mich habe haben soll sollte beim dass wenn bitte gegen").Split(" "c))
 
     ''' <summary>Rows whose hazard and measure texts best match the words of the text, best first.</summary>
     Public Function Suchen(text As String, gewichtGefahr As Double, gewichtSchutz As Double, anzahl As Integer) As List(Of KeyValuePair(Of KatalogEintrag, Double))
@@ -139,8 +139,9 @@ Friend Module Katalog
     End Function
 
     Private Function Stamm(w As String) As String
-        For Each endung In {"ungen", "ung", "en", "er", "es", "e", "n", "s"}
-            If w.Length - endung.Length >= 4 AndAlso w.EndsWith(endung) Then Return w.Substring(0, w.Length - endung.Length)
+        For runde = 1 To 2 ' "Leitern" -> "Leiter" -> "Leit", as "Leiter" -> "Leit"
+            Dim endung = {"ungen", "ung", "en", "er", "es", "e", "n", "s"}.FirstOrDefault(Function(x) w.Length - x.Length >= 4 AndAlso w.EndsWith(x))
+            If endung IsNot Nothing Then w = w.Substring(0, w.Length - endung.Length)
         Next
         Return w
     End Function

@@ -51,7 +51,11 @@ Friend Module Program
                 ctx.Response.AddHeader("WWW-Authenticate", "Bearer")
                 Antworten(ctx, 401, New With {.detail = "Not authenticated"})
             Else
-                Dim anfrage = TryCast(Js.DeserializeObject(New StreamReader(ctx.Request.InputStream, Encoding.UTF8).ReadToEnd()), Dictionary(Of String, Object))
+                Dim anfrage As Dictionary(Of String, Object) = Nothing
+                Try
+                    anfrage = TryCast(Js.DeserializeObject(New StreamReader(ctx.Request.InputStream, Encoding.UTF8).ReadToEnd()), Dictionary(Of String, Object))
+                Catch ex As Exception
+                End Try
                 If anfrage Is Nothing Then Throw New ArgumentException("body: JSON object expected")
                 If pfad = "/search" Then Suchen(ctx, anfrage) Else Chatten(ctx, anfrage, pfad = "/chat/stream")
             End If
