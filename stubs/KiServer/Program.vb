@@ -29,6 +29,7 @@ Friend Module Program
         ChatSeite.Starten(Integer.Parse(opt("web-port")), New X509Certificate2(opt("cert"), opt("cert-password")))
         Dim listener As New HttpListener()
         listener.Prefixes.Add($"http://localhost:{opt("port")}/")
+        listener.Prefixes.Add($"http://127.0.0.1:{opt("port")}/")
         listener.Start()
         Console.WriteLine($"AI service stand-in on http://localhost:{opt("port")}/, chat website on https://localhost:{opt("web-port")}/, catalogue {Katalog.Datei}")
         Do
