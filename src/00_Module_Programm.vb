@@ -61,9 +61,9 @@ Public Class Programm
                 ConfigurationManager.UpdateUserSettings()
             End If
 
-            ' Autom leaves the log level as configured. Any other value is applied before the
+            ' WieKonfigurtiert leaves the log level as configured. Any other value is applied before the
             ' first Info entry is written.
-            If ConfigurationManager.LogLevel <> LogLevelEnum.Autom Then NLogger.SwitchLoglevel(ConfigurationManager.LogLevel, True)
+            If ConfigurationManager.LogLevel <> NLogger.Loglevel.WieKonfigurtiert Then NLogger.SwitchLoglevel(ConfigurationManager.LogLevel, True)
             NLogger.Log.Info(System.Reflection.Assembly.GetExecutingAssembly().FullName)
 
             'Versuchen das Farbschema zu verwenden
@@ -254,7 +254,7 @@ Public Class Programm
                 Dim versionsDialog As AuswahlDialog
                 ' Einzelplatz always offers "Update". In other editions only a SuperUser gets
                 ' "Update", and everyone gets "Datenbankverbindung".
-                If ProgrammVerwaltung.ProduktFassung = ProduktFassungen.Einzelplatz Then
+                If ProgrammVerwaltung.ProduktFassung = Globales.ProduktFassung.Einzelplatz Then
                     versionsDialog = New AuswahlDialog($"{msg1}{vbNewLine}{msg3}{vbNewLine}{msg5}",
                                                     New List(Of String) From {"Update", "Ignorieren", "Abbrechen"},
                                                     "Update", "Abbrechen", "Alte Programmversion")
@@ -316,7 +316,7 @@ Public Class Programm
 
                     ' In editions other than Einzelplatz, only a SuperUser is asked. Other users
                     ' see a notice and startup continues.
-                    If ProgrammVerwaltung.ProduktFassung = ProduktFassungen.Einzelplatz OrElse AktuellerBenutzer.Berechtigung = BenutzerBerechtigung.SuperUser Then
+                    If ProgrammVerwaltung.ProduktFassung = Globales.ProduktFassung.Einzelplatz OrElse AktuellerBenutzer.Berechtigung = BenutzerBerechtigung.SuperUser Then
                         ' Einzelplatz / Redaktionsfassung: Update über die Programmierungs-Funktion starten
 
                         Dim updateDialog As New AuswahlDialog($"{updateErgebnis.Message}" & vbNewLine & "Möchten Sie den Update-Vorgang starten? GEDOKU wird dazu automatisch beendet.",

@@ -202,9 +202,9 @@ Public Class BereichAktualisierungen
 
         BtnUpdateDownload.Visible = False
         If updateSuchErgebnis.Success Then
-            ' Download is offered only after a successful check, and then only in the licence
+            ' Download is offered only after a successful check, and then only in the Einzelplatz
             ' edition or to a SuperUser. Keep this rule the same as in UpdatesStarten.
-            If ProgrammVerwaltung.ProduktFassung = Globales.ProduktFassung.Lizenz OrElse
+            If ProgrammVerwaltung.ProduktFassung = Globales.ProduktFassung.Einzelplatz OrElse
                Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.SuperUser Then
                 BtnUpdateDownload.Visible = True
             End If
@@ -222,7 +222,7 @@ Public Class BereichAktualisierungen
     Public Sub UpdatesStarten()
         NLogger.Log.Trace("")
 
-        If ProgrammVerwaltung.ProduktFassung = Globales.ProduktFassung.Lizenz OrElse
+        If ProgrammVerwaltung.ProduktFassung = Globales.ProduktFassung.Einzelplatz OrElse
            Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.SuperUser Then
             Dim Dialog As New AuswahlDialog("Möchten Sie den Update-Vorgang wirklich starten? GEDOKU wird dazu automatisch beendet.",
                                             New List(Of String) From {"Ja", "Nein"}, "Ja", "Nein", "Update verfügbar") With {

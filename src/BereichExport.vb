@@ -722,10 +722,10 @@ Public Class BereichExport
     End Sub
 
     ''' <summary>
-    ''' SuperUser passes every check. Below Redaktion, the message depends on what was passed.
+    ''' SuperUser passes every check. Below Schreiben, the message depends on what was passed.
     ''' Outside Betriebsmodus.Redaktion only samples (Muster) are refused. In that mode the company
-    ''' must have AktivStatus.Neu and a SperrStatus of at least Bearbeiter, and the branch role must
-    ''' not be KeineBerechtigung or Kein. Success stays True unless a branch sets it.
+    ''' must have AktivStatus.Neu and a SperrStatus of at least FreiFuerAktuellenBenutzer, and the branch
+    ''' role must not be Keine. Success stays True unless a branch sets it.
     ''' </summary>
     Private Function BerechtigungPruefen(oe As Organisationseinheit, Optional oeNothingIsGefbu As Boolean = False) As ReturnValue
         NLogger.Log.Trace()
@@ -733,7 +733,7 @@ Public Class BereichExport
         Try
             If AktuellerBenutzer Is Nothing OrElse AktuellerBenutzer.Berechtigung <> BenutzerBerechtigung.SuperUser Then
                 'Allgemein: Berechtigungsstufe erforderich
-                If AktuellerBenutzer Is Nothing OrElse AktuellerBenutzer.Berechtigung < BenutzerBerechtigung.Redaktion Then
+                If AktuellerBenutzer Is Nothing OrElse AktuellerBenutzer.Berechtigung < BenutzerBerechtigung.Schreiben Then
                     If oe IsNot Nothing Then
                         If oe.IstUnternehmen Then
                             'Wenn eine OE übergeben wurde
@@ -765,7 +765,7 @@ Public Class BereichExport
                     If AktuellesUnternehmen.AktivStatus <> AktivStatus.Neu Then
                         BerechtigungPruefen.SetValues(False, "Dieses Unternehmen ist """ & Globales.ToDescription(AktuellesUnternehmen.AktivStatus) & """, Sie können es deshalb nicht bearbeiten." & vbCrLf & "Nur Unternehmen im Aktiv Status """ & ToDescription(AktivStatus.Neu) & """ können bearbeitet werden.")
                     Else
-                        If AktuellesUnternehmen.SperrStatus < BenutzerBerechtigung.Bearbeiter Then
+                        If AktuellesUnternehmen.SperrStatus < GefbuSperrstatus.FreiFuerAktuellenBenutzer Then
                             BerechtigungPruefen.SetValues(False, "Sie sind nicht als Bearbeiter dieses Unternehmens festgelegt, Sie können es deshalb nicht bearbeiten.")
                         Else
                             'Normal: Benutzer und Branchen-Rolle überprüfen
@@ -774,13 +774,13 @@ Public Class BereichExport
                                 If AktuellerBenutzer IsNot Nothing And AktuellesUnternehmen IsNot Nothing Then
                                     Dim branchenRolle As BenutzerRolle = AktuellerBenutzer.BranchenRollen.RolleErmitteln(AktuellesUnternehmen.Branche)
                                     Select Case branchenRolle
-                                        Case BenutzerRolle.KeineBerechtigung, BenutzerRolle.Kein
+                                        Case BenutzerRolle.Keine
                                             BerechtigungPruefen.SetValues(False, "Ihre Benutzer-Rolle ermöglicht es nicht, Unternehmen dieser Branche zu bearbeiten.")
-                                        Case BenutzerRolle.Leser, BenutzerRolle.Redakteur
+                                        Case BenutzerRolle.Leser
                                             'Muss eigentlich mit der allgem. Berechtigung schon abgefangen sein, ist aber als Absicherung doppelt
-                                        Case BenutzerRolle.Bearbeiter
+                                        Case BenutzerRolle.Redakteur
                                             'OK
-                                        Case BenutzerRolle.Admin, BenutzerRolle.SuperUser
+                                        Case BenutzerRolle.Chefredakteur
                                             'OK
                                     End Select
                                 Else

@@ -1719,10 +1719,10 @@ Public Class BereichImport
 
 #End Region
     ''' <summary>
-    ''' Checks run in order: a SuperUser always passes. A missing user or a role below Bearbeiter
+    ''' Checks run in order: a SuperUser always passes. A missing user or a right below Schreiben
     ''' fails. With a company open, patterns are blocked outside Redaktion mode. In Redaktion mode
     ''' the company must be Neu and free for the current user, and the branch role must allow it.
-    ''' With no company open, a Bearbeiter or above passes.
+    ''' With no company open, Schreiben or above passes.
     ''' </summary>
     Private Function BerechtigungPruefen(oe As Organisationseinheit, Optional oeNothingIsGefbu As Boolean = False) As ReturnValue
         NLogger.Log.Trace("")
@@ -1733,7 +1733,7 @@ Public Class BereichImport
             If AktuellerBenutzer IsNot Nothing AndAlso AktuellerBenutzer.Berechtigung = BenutzerBerechtigung.SuperUser Then
                 ' SuperUser dürfen alles, egal, ob für ihn gesperrt...
                 Erfolgsinfo.SetValues(True, "Für SuperUser gibt es keine gesperrten Datensätze.")
-            ElseIf AktuellerBenutzer Is Nothing OrElse AktuellerBenutzer.Berechtigung < BenutzerBerechtigung.Bearbeiter Then
+            ElseIf AktuellerBenutzer Is Nothing OrElse AktuellerBenutzer.Berechtigung < BenutzerBerechtigung.Schreiben Then
                 If oe IsNot Nothing Then
                     If oe.IstUnternehmen Then
                         Erfolgsinfo.SetValues(False, "Sie haben nicht das Recht, ein Unternehmen zu bearbeiten.")
@@ -1765,11 +1765,10 @@ Public Class BereichImport
                     ElseIf Erfolgsinfo.Success = True Then
                         If Not AktuellerBenutzer Is Nothing And Not AktuellesUnternehmen Is Nothing Then
                             Select Case AktuellerBenutzer.BranchenRollen.RolleErmitteln(AktuellesUnternehmen.Branche)
-                                Case BenutzerRolle.Ausgesperrt, BenutzerRolle.Keine
+                                Case BenutzerRolle.Keine
                                     Erfolgsinfo.SetValues(False, "Ihre Benutzer-Rolle ermöglicht es nicht, Unternehmen dieser Branche zu bearbeiten.")
                                 ' These roles keep the success set above.
-                                Case BenutzerRolle.Leser, BenutzerRolle.Bearbeiter
-                                Case BenutzerRolle.GastTageslizenz, BenutzerRolle.GastTestzugriff
+                                Case BenutzerRolle.Leser, BenutzerRolle.Redakteur
                             End Select
                         Else
                             Erfolgsinfo.SetValues(False, "Ihre Benutzer-Rolle ermöglicht es nicht, etwas zu bearbeiten.")

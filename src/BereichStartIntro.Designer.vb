@@ -204,7 +204,7 @@ Partial Class BereichStartIntro
         'LblLinkSoGehts
         '
         Me.LblLinkSoGehts.AutoSize = True
-        Me.LblLinkSoGehts.LinkColor = Farbschema.TORRITORBlau
+        Me.LblLinkSoGehts.LinkColor = Farbschema.DGUVBlau
         Me.LblLinkSoGehts.Location = New System.Drawing.Point(101, 304)
         Me.LblLinkSoGehts.Name = "LblLinkSoGehts"
         Me.LblLinkSoGehts.Size = New System.Drawing.Size(198, 16)

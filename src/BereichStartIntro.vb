@@ -3,7 +3,7 @@ Public Class BereichStartIntro
     Public Sub Initialisieren()
         NLogger.Log.Trace("")
         Init()
-        LblLinkSoGehts.LinkColor = Farbschema.TORRITORBlau
+        LblLinkSoGehts.LinkColor = Farbschema.DGUVBlau
         AddHandlers()
     End Sub
 

@@ -81,7 +81,7 @@ Public Class BereichUnternehmenListe
             End If
             UnternehmensLinkListe.Elemente.Clear()
 
-            UnternehmensListe = Organisationseinheit.ListeLadenAusDB(0, Enums.OrgEinheitEbene1Enum.Unternehmen, False, False)
+            UnternehmensListe = Organisationseinheit.ListeLadenAusDB(0, Globales.Organisationstyp.Unternehmen, False, False)
 
             For Each unternehmen In UnternehmensListe
                 ' Companies with a blank display text get no link; if all are blank, the
@@ -120,7 +120,7 @@ Public Class BereichUnternehmenListe
         BtnNeuesUnternehmen.Enabled = False
         UnternehmensLinkListe.Enabled = False
         Select Case berechtigung
-            Case Globales.BenutzerBerechtigung.Admin, Globales.BenutzerBerechtigung.Users
+            Case Globales.BenutzerBerechtigung.SuperUser, Globales.BenutzerBerechtigung.Schreiben
                 BtnNeuesUnternehmen.Enabled = True
                 UnternehmensLinkListe.Enabled = True
             Case Globales.BenutzerBerechtigung.Keine

@@ -572,9 +572,9 @@ Public Class BereichUnternehmenMusterListe
                     ' Wenn unterschiedliche Rechte bestehen, je nach Branche entscheiden
                     If AktuellerBenutzer IsNot Nothing Then
                         Select Case AktuellerBenutzer.BranchenRollen.RolleErmitteln(CType(branchenCode, Branche))
-                            Case BenutzerRolle.Unbekannt, BenutzerRolle.Keine
+                            Case BenutzerRolle.Keine
                                 AnzeigeChefredakteur = False
-                            Case BenutzerRolle.Schreibrechte, BenutzerRolle.Administrator
+                            Case BenutzerRolle.Redakteur, BenutzerRolle.Chefredakteur
                                 AnzeigeChefredakteur = True
                         End Select
                     End If

@@ -553,7 +553,7 @@ Public Class BereichUnternehmenPersonal
     End Sub
 
     ''' <summary>
-    ''' Enables the grid and buttons only for Full or Schreiben rights. With no user the right is
+    ''' Enables the grid and buttons only for SuperUser or Schreiben rights. With no user the right is
     ''' Keine. A template company (IstMuster) is read-only unless the mode is Redaktion. With no
     ''' company loaded, everything stays disabled.
     ''' </summary>
@@ -577,7 +577,7 @@ Public Class BereichUnternehmenPersonal
         BtnCancel.Enabled = False
         DgvPersonalListe.Enabled = False
 
-        If ber = BenutzerBerechtigung.Full OrElse
+        If ber = BenutzerBerechtigung.SuperUser OrElse
            ber = BenutzerBerechtigung.Schreiben Then
             BtnOK.Enabled = True
             BtnCancel.Enabled = True

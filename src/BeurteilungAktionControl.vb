@@ -399,7 +399,7 @@ Public Class BeurteilungAktionControl
             Dim existierendeLesezeichen As GefaehrdungsZeileLesezeichen = New GefaehrdungsZeileLesezeichen
             With existierendeLesezeichen
                 If zeile.Id = ConfigurationManager.LetzteGefaehrdungsZeileId Then
-                    .Typ = New LesezeichenTyp With {.Bezeichnung = "LetzteZeile", .IstVorgabe = True, .Farbe = Farbschema.TORRITORBlau}
+                    .Typ = New LesezeichenTyp With {.Bezeichnung = "LetzteZeile", .IstVorgabe = True, .Farbe = Farbschema.DGUVBlau}
                 Else
                     .Typ = New LesezeichenTyp With {.Bezeichnung = "LetzteZeile", .IstVorgabe = False, .Farbe = AngewendetesFarbschema.TabellenKopf.Hintergrund}
                 End If
@@ -565,7 +565,7 @@ Public Class BeurteilungAktionControl
             ' never grant it.
             AnzeigeUmschalten()
 
-            If anzeigeModus = Bearbeitungsmodus.Anzeige Then
+            If anzeigeModus = Bearbeitungsmodus.Anzeigen Then
                 Beschreibbar = False
             End If
 

@@ -715,7 +715,7 @@ Public Class BeurteilungKopfzeile
                     End If
                     ' In Redaktion mode the lock information is the company's. Outside it, only a
                     ' SuperUser sees the assessment's own lock.
-                    If Not AktuellesUnternehmen.SperrStatus = GefbuSperrstatus.Zugaenglich Then
+                    If Not AktuellesUnternehmen.SperrStatus = GefbuSperrstatus.Frei Then
                         If AktuellesUnternehmen.GesperrtAm IsNot Nothing Then
                             LblGesperrtAmDurch.Text += AktuellesUnternehmen.GesperrtAm.Value.ToString("dd.MM.yyyy  HH:mm")
                         End If
@@ -737,7 +737,7 @@ Public Class BeurteilungKopfzeile
                     CboErstelltDurch.Select()
 
                     If AktuellerBenutzer.Berechtigung = BenutzerBerechtigung.SuperUser Then
-                        If Not AktuelleBeurteilung.SperrStatus = GefbuSperrstatus.Zugaenglich Then
+                        If Not AktuelleBeurteilung.SperrStatus = GefbuSperrstatus.Frei Then
                             If AktuelleBeurteilung.GesperrtAm IsNot Nothing Then
                                 LblGesperrtAmDurch.Text += AktuelleBeurteilung.GesperrtAm.Value.ToString("dd.MM.yyyy  HH:mm")
                             End If
@@ -839,12 +839,12 @@ Public Class BeurteilungKopfzeile
 
             ' Superuser darf immer
             If AktuellerBenutzer Is Nothing OrElse AktuellerBenutzer.Berechtigung <> BenutzerBerechtigung.SuperUser Then
-                ' Outside SuperUser, editing needs at least the Maximal permission.
-                If AktuellerBenutzer Is Nothing OrElse AktuellerBenutzer.Berechtigung < BenutzerBerechtigung.Maximal Then istBearbeitbarBasis = False
+                ' Outside SuperUser, editing needs at least the Schreiben permission.
+                If AktuellerBenutzer Is Nothing OrElse AktuellerBenutzer.Berechtigung < BenutzerBerechtigung.Schreiben Then istBearbeitbarBasis = False
 
                 ' Redaktion darf nur, wenn das Unternehmen nicht gesperrt ist
                 If AktuellerBetriebsmodus = Betriebsmodus.Redaktion Then
-                    ' In Redaktion mode, a locked company, or a branch role of Keine or Anwender,
+                    ' In Redaktion mode, a locked company, or a branch role of Keine or Leser,
                     ' blocks editing.
                     If AktuellesUnternehmen Is Nothing OrElse AktuellesUnternehmen.SperrStatus = GefbuSperrstatus.Gesperrt Then istBearbeitbarBasis = False
                     If istBearbeitbarBasis = True Then
@@ -854,7 +854,7 @@ Public Class BeurteilungKopfzeile
                             Select Case AktuellerBenutzer.BranchenRollen.RolleErmitteln(AktuellesUnternehmen.Branche)
                                 Case BenutzerRolle.Keine
                                     istBearbeitbarBasis = False
-                                Case BenutzerRolle.Anwender
+                                Case BenutzerRolle.Leser
                                     istBearbeitbarBasis = False
                             End Select
                         Else

@@ -67,7 +67,7 @@ Public Class BeurteilungszeileLesezeichenZuordnen
 
         ' The last-edit symbol always uses a fixed colour with a dot, independent of the user's
         ' bookmark types.
-        Me.AllevanLesezeichenSymbolLetzteBearbeitung.Farbe = Farbschema.TORRITORBlau
+        Me.AllevanLesezeichenSymbolLetzteBearbeitung.Farbe = Farbschema.DGUVBlau
         Me.AllevanLesezeichenSymbolLetzteBearbeitung.MitPunkt = True
 
         ' The types must load before the marks are shown, because matching compares against the

@@ -116,7 +116,7 @@ Public Class DatabaseUpdater
         Try
             Select Case ConfigurationManager.DBTyp
 
-                Case Globales.DatenbankTyp.SQLServer, Globales.DatenbankTyp.SQLServerExpress
+                Case Globales.DatenbankTyp.SqlServer
                     Dim dbup As UpgradeEngineBuilder = DeployChanges.To.SqlDatabase(DatabaseConnectionManager.GetCurrentConnection.ConnectionString)
                     aktualisiereDb = dbup _
                     .WithScriptsEmbeddedInAssembly(Reflection.Assembly.GetExecutingAssembly(), Function(s As String) s.Contains(".MSSQL_")) _

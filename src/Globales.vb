@@ -1,4 +1,4 @@
-Imports System.ComponentModel
+﻿Imports System.ComponentModel
 Imports System.Windows.Forms
 Imports GefBU_ALLEVAN.Dashboard
 Imports Telerik.WinControls.UI
@@ -49,6 +49,7 @@ Public Module Globales
         Neuanlage
         Bearbeiten
         Loeschen
+        Anzeigen
     End Enum
 
     Public Enum RisikoBewertungsmethode
@@ -318,6 +319,7 @@ Public Module Globales
     ''' Returns the Description attribute text, otherwise the member name. A value with no named
     ''' member, such as Branche 5, has no member info and comes back as the number "5".
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ToDescription(ByVal en As System.Enum) As String
 
         Dim memberInfo As System.Reflection.MemberInfo() =
@@ -519,6 +521,13 @@ Public Module Globales
         Else
             Return ZuPruefenderWert
         End If
+    End Function
+
+    ''' <summary>
+    ''' Ohne Rückgabewert: DBNull.Value als Ersatz, z. B. für SQL-Parameter.
+    ''' </summary>
+    Public Function IstDBNull(ZuPruefenderWert As Object) As Object
+        Return IstDBNull(ZuPruefenderWert, DBNull.Value)
     End Function
 
 

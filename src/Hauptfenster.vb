@@ -167,9 +167,9 @@ Public Class Hauptfenster
 
         'Initialisierungsaufruf für den Windows Form-Designer erforderlich.
         InitializeComponent()
-        ' Only network mode swaps the renderer. The previous one is kept in
-        ' MsHauptmenueRendererDefault; in other modes both properties stay Nothing.
-        If AktuellerBetriebsmodus = Betriebsmodus.Netzwerk Then
+        ' Only the Netzwerk edition swaps the renderer. The previous one is kept in
+        ' MsHauptmenueRendererDefault; in other editions both properties stay Nothing.
+        If ProgrammVerwaltung.ProduktFassung = Globales.ProduktFassung.Netzwerk Then
             Me.MsHauptmenueRendererDefault = Me.MsHauptmenue.Renderer
             Me.MsHauptmenueRendererAllevan = New AllevanHauptMenuRenderer
             Me.MsHauptmenue.Renderer = Me.MsHauptmenueRendererAllevan
@@ -902,8 +902,7 @@ Public Class Hauptfenster
             e.Cancel = True
         End If
 
-        If AktuellerBetriebsmodus = Betriebsmodus.Netzwerk AndAlso
-            ProgrammVerwaltung.ProduktFassung = Globales.ProduktFassung.Netzwerk AndAlso
+        If ProgrammVerwaltung.ProduktFassung = Globales.ProduktFassung.Netzwerk AndAlso
             Not AktuelleBeurteilung Is Nothing AndAlso
             AktuelleBeurteilung.GesperrtDurchBenutzerId.HasValue Then
 

@@ -302,7 +302,7 @@ Public Class KatalogAktionControl
             ' User rights set the base first. NurAnzeigen can only lower this to read-only and
             ' never grants writing.
             AnzeigeUmschalten()
-            If anzeigeModus = Bearbeitungsmodus.NurAnzeigen Then
+            If anzeigeModus = Bearbeitungsmodus.Anzeigen Then
                 IstBeschreibbar = False
             End If
             BtnAktionsMenu.Enabled = True

@@ -57,7 +57,7 @@ Public Class KiLogin
     End Sub
 
     Private Sub AddHandlers()
-        AddHandler BtnLogin.Click, AddressOf LoginAusführen
+        AddHandler BtnLogin.Click, Sub() LoginAusführen()
         AddHandler BtnLoginMitDefaultPW.Click, Sub()
                                                    TxtBenutzername.Text = "BENUTZER_PLATZHALTER"
                                                    TxtPasswort.Text = "PASSWORT_PLATZHALTER"

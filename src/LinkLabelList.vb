@@ -50,7 +50,7 @@ Public Class LinkLabelList
                     .Text = eintrag.Bezeichnung,
                     .Tag = eintrag.Ziel,
                     .Left = x,
-                    .LinkColor = Farbschema.TORRITORBlau,
+                    .LinkColor = Farbschema.DGUVBlau,
                     .Top = y + ElementAbstand,
                     .AutoSize = True,
                     .Font = Font

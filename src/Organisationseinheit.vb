@@ -1123,11 +1123,11 @@ Public Class Organisationseinheit
                     ' below apply.
                     IstMuster = True
                 End If
-                ' The tag value survives only in Einzelplatz mode for a Muster import.
-                ' Einzelplatz with any other type forces False, and every other mode forces
+                ' The tag value survives only in Anwender mode for a Muster import.
+                ' Anwender with any other type forces False, and every other mode forces
                 ' True.
                 Select Case AktuellerBetriebsmodus
-                    Case Betriebsmodus.Einzelplatz
+                    Case Betriebsmodus.Anwender
                         If Not typ = ImExportObjektTyp.Muster Then IstMuster = False
                     Case Else
                         IstMuster = True
