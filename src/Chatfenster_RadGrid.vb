@@ -160,7 +160,7 @@ Public Class Chatfenster_RadGrid
                     If Not API_CHAT_Request_UseStreamingResponse Then
                         For Each Reference In .References
                             Dim uuid As String = Reference
-                            Dim katalog = (From k As Katalog In Katalog.Kataloge Where k.Uuid.ToString("D") = uuid.ToUpper).FirstOrDefault
+                            Dim gefundenerKatalog = (From k As Katalog In Katalog.Kataloge Where k.Uuid.ToString("D") = uuid.ToUpper).FirstOrDefault
                         Next
                     Else
                         ' When streaming, only the first reference is shown, in italics.

@@ -101,9 +101,9 @@ Public Class OrganisationsDokument
         Dim hash1 As New StringBuilder()
 
         Try
-            Using md5 = MD5.Create()
+            Using md5Hash = MD5.Create()
                 Dim inputBytes As Byte() = Encoding.Unicode.GetBytes(Pfad)
-                Dim hashBytes As Byte() = md5.ComputeHash(inputBytes)
+                Dim hashBytes As Byte() = md5Hash.ComputeHash(inputBytes)
 
                 For Each x As Byte In hashBytes
                     hash1.Append(x.ToString("x2"))
