@@ -951,7 +951,7 @@ Public Class Organisationseinheit
                 da.Fill(dt)
                 ' MAX returns one row with NULL when the unit has no children, which gives 1.
                 ' For positions 1, 2 and 5 the result is 6. On an error the result stays 1.
-                result = IstDBNull(dt(0)(0), 0) + 1
+                result = IstDBNull(dt.Rows(0)(0), 0) + 1
             End Using
         Catch ex As Exception
             NLogger.Log.Error(ex)
