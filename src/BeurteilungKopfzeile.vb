@@ -1204,7 +1204,7 @@ Public Class BeurteilungKopfzeile
     ''' <summary>
     ''' Abbruch der Bearbeitung. Aktuell gewähltes Objekt wird erneut geladen.
     ''' </summary>
-    Public Sub BearbeitungAbbrechen(sender As Object, e As EventArgs)
+    Public Sub BearbeitungAbbrechen(Optional sender As Object = Nothing, Optional e As EventArgs = Nothing)
         Select Case BearbeitungsModus
             Case Globales.Bearbeitungsmodus.Neuanlage
                 ' The changed state is cleared before the close event, so the tree and menus are
