@@ -951,7 +951,7 @@ Public Class Organisationseinheit
                 da.Fill(dt)
                 ' MAX returns one row with NULL when the unit has no children, which gives 1.
                 ' For positions 1, 2 and 5 the result is 6. On an error the result stays 1.
-                result = IstDBNull(dt(0)(0), 0) + 1
+                result = IstDBNull(dt.Rows(0)(0), 0) + 1
             End Using
         Catch ex As Exception
             NLogger.Log.Error(ex)
@@ -1123,11 +1123,11 @@ Public Class Organisationseinheit
                     ' below apply.
                     IstMuster = True
                 End If
-                ' The tag value survives only in Einzelplatz mode for a Muster import.
-                ' Einzelplatz with any other type forces False, and every other mode forces
+                ' The tag value survives only in Anwender mode for a Muster import.
+                ' Anwender with any other type forces False, and every other mode forces
                 ' True.
                 Select Case AktuellerBetriebsmodus
-                    Case Betriebsmodus.Einzelplatz
+                    Case Betriebsmodus.Anwender
                         If Not typ = ImExportObjektTyp.Muster Then IstMuster = False
                     Case Else
                         IstMuster = True
