@@ -917,4 +917,89 @@ Partial Public Class BereichDashboardDashboard
 
 #End Region
 
+#Region "Ereignisbehandlung"
+
+    Private Sub BgwDatenLaden_DoWork(sender As Object, e As EventArgs)
+        BGW_DatenLaden()
+    End Sub
+
+    Private Sub BgwDatenLaden_RunWorkerDompleted(sender As Object, e As EventArgs)
+        BGW_DatenAnzeigen()
+    End Sub
+
+    Private Sub BtnAnordnungLaden_Click(sender As Object, e As EventArgs)
+        BenutzerdefinierteAnordnungLaden()
+        CheckboxenAnzeigeDocumentWindowsUmschalten()
+    End Sub
+
+    Private Sub BtnAnordnungSpeichern_Click(sender As Object, e As EventArgs)
+        BenutzerdefinierteAnordnungSpeichern()
+    End Sub
+
+    ''' <summary>
+    ''' Ohne gespeicherte Anordnung liefert ConfigurationManager.DashboardAnordnung die Standardanordnung.
+    ''' </summary>
+    Private Sub BtnAnordnungZurücksetzen_Click(sender As Object, e As EventArgs)
+        ConfigurationManager.DashboardAnordnung = ""
+        BtnAnordnungLaden_Click(sender, e)
+    End Sub
+
+    Private Sub chkAlleUnternehmen_Changed(sender As Object, e As EventArgs)
+        DashboardDatenLaden(True)
+    End Sub
+
+    Private Sub ChkAnzeigeUnternehmen_CheckChanged(sender As Object, e As EventArgs)
+        ConfigurationManager.DashboardAnzeigenUnternehmen = ChkAnzeigeUnternehmen.Checked
+        DocumentWindowAnzeigen(dwUnternehmen, ChkAnzeigeUnternehmen.Checked)
+    End Sub
+
+    Private Sub ChkAnzeigeTermine_CheckedChanged(sender As Object, e As EventArgs)
+        ConfigurationManager.DashboardAnzeigenTermine = ChkAnzeigeTermine.Checked
+        DocumentWindowAnzeigen(dwTermine, ChkAnzeigeTermine.Checked)
+    End Sub
+
+    Private Sub ChkAnzeigeMassnahmePlanung_CheckedChanged(sender As Object, e As EventArgs)
+        ConfigurationManager.DashboardAnzeigenMassnahmePlanung = ChkAnzeigeMassnahmePlanung.Checked
+        DocumentWindowAnzeigen(dwMassnahmePlanung, ChkAnzeigeMassnahmePlanung.Checked)
+    End Sub
+
+    Private Sub ChkAnzeigeMassnahmeDurchfuehrung_CheckedChanged(sender As Object, e As EventArgs)
+        ConfigurationManager.DashboardAnzeigenMassnahmeDurchfuehrung = ChkAnzeigeMassnahmeDurchfuehrung.Checked
+        DocumentWindowAnzeigen(dwMassnahmeDurchfuehrung, ChkAnzeigeMassnahmeDurchfuehrung.Checked)
+    End Sub
+
+    Private Sub ChkAnzeigeMassnahmeUeberprüfung_CheckedChanged(sender As Object, e As EventArgs)
+        ConfigurationManager.DashboardAnzeigenMassnahmeUeberpruefung = ChkAnzeigeMassnahmeUeberprüfung.Checked
+        DocumentWindowAnzeigen(dwMassnahmeUeberpruefung, ChkAnzeigeMassnahmeUeberprüfung.Checked)
+    End Sub
+
+    Private Sub ChkAnzeigeLesezeichen_CheckedChanged(sender As Object, e As EventArgs)
+        ConfigurationManager.DashboardAnzeigenLesezeichen = ChkAnzeigeLesezeichen.Checked
+        DocumentWindowAnzeigen(dwLesezeichen, ChkAnzeigeLesezeichen.Checked)
+    End Sub
+
+    ''' <summary>
+    ''' Zeigt das Fenster als Dokument an oder schließt (verbirgt) es; FensterSchließtWegenCheckbox
+    ''' lässt das Schließen in DockWindowClosing zu.
+    ''' </summary>
+    Private Sub DocumentWindowAnzeigen(fenster As DockWindow, anzeigen As Boolean)
+        If anzeigen Then
+            fenster.DockState = DockState.TabbedDocument
+        ElseIf fenster.DockState <> DockState.Hidden Then
+            FensterSchließtWegenCheckbox = True
+            fenster.Close()
+            FensterSchließtWegenCheckbox = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Springt wie die Links der Dashboard-Elemente zur zuletzt bearbeiteten Gefährdungszeile.
+    ''' </summary>
+    Private Sub LnkLetzteBearbeitung_LinkClicked(sender As Object, e As EventArgs)
+        Dim zeile As New GefaehrdungsZeile(ConfigurationManager.LetzteGefaehrdungsZeileId)
+        RaiseEvent GefaehrdungsZeileSollAngezeigtwerden(zeile, New Organisationseinheit(New GefaehrdungsBeurteilung(zeile.GefaehrdungsbeurteilungId).OrgId))
+    End Sub
+
+#End Region
+
 End Class
