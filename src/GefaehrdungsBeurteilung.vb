@@ -1675,4 +1675,33 @@ Public Class GefaehrdungsBeurteilung
     End Function
 #End Region
 
+#Region "Dashboard-Filter"
+    ' True: die Zeile wird in der jeweiligen Dashboard-Liste angezeigt. Ausgeblendete Zeilen nie.
+
+    ''' <summary>Termin: Maßnahme nicht durchgeführt, MassnahmeWann überschritten oder in den nächsten 30 Tagen.</summary>
+    Public Function FilterZeileTerminLoeschbestimmung(zeile As GefaehrdungsZeile) As Boolean
+        Return Not zeile.IstAusgeblendet AndAlso Not zeile.MassnahmeWie AndAlso zeile.MassnahmeWann.HasValue AndAlso zeile.MassnahmeWann.Value <= Date.Today.AddDays(30)
+    End Function
+
+    ''' <summary>Termin: Wirksamkeit nicht geprüft (geplant), WirksamkeitWann überschritten oder in den nächsten 30 Tagen.</summary>
+    Public Function FilterZeileWirksamkeitsterminLoeschbestimmung(zeile As GefaehrdungsZeile) As Boolean
+        Return Not zeile.IstAusgeblendet AndAlso zeile.WirksamkeitWie Is Nothing AndAlso zeile.WirksamkeitWann.HasValue AndAlso zeile.WirksamkeitWann.Value <= Date.Today.AddDays(30)
+    End Function
+
+    ''' <summary>Noch zu planen: Maßnahme nicht durchgeführt, weder Wer noch Wann festgelegt.</summary>
+    Public Function FilterZeileMassnahmePlanLoeschbestimmung(zeile As GefaehrdungsZeile) As Boolean
+        Return Not zeile.IstAusgeblendet AndAlso Not zeile.MassnahmeWie AndAlso Not zeile.MassnahmeWer.HasValue AndAlso Not zeile.MassnahmeWann.HasValue
+    End Function
+
+    ''' <summary>Noch durchzuführen: Maßnahme nicht durchgeführt, Wer oder Wann festgelegt.</summary>
+    Public Function FilterZeileMassnahmeDurchfuehrungLoeschbestimmung(zeile As GefaehrdungsZeile) As Boolean
+        Return Not zeile.IstAusgeblendet AndAlso Not zeile.MassnahmeWie AndAlso (zeile.MassnahmeWer.HasValue OrElse zeile.MassnahmeWann.HasValue)
+    End Function
+
+    ''' <summary>Noch zu überprüfen: Maßnahme durchgeführt, Wirksamkeit nicht geprüft (geplant).</summary>
+    Public Function FilterZeileMassnahmeUeberpruefungLoeschbestimmung(zeile As GefaehrdungsZeile) As Boolean
+        Return Not zeile.IstAusgeblendet AndAlso zeile.MassnahmeWie AndAlso zeile.WirksamkeitWie Is Nothing
+    End Function
+#End Region
+
 End Class
