@@ -119,7 +119,7 @@ Partial Public Class BereichDashboardDashboard
 
             If Not IstInitialisiert Then
                 dwTermine.Text = "Termine der nächsten " & TerminFilterAnzahlNaechsteTage.ToString & " Tage"
-                LnkLetzteBearbeitung.LinkColor = Farbschema.TORRITORBlau
+                LnkLetzteBearbeitung.LinkColor = Farbschema.DGUVBlau
 
                 For i As Integer = 0 To 9
 

@@ -1345,7 +1345,7 @@ Handles Me.SizeChanged
                 End If
 
                 ' Buttonbar anpassen
-                BtnLeerInfo.Enabled = If(BearbeitungsModus <> Globales.Bearbeitungsmodus.nur_Lesen, True, False)
+                BtnLeerInfo.Enabled = If(BearbeitungsModus <> Globales.Bearbeitungsmodus.Anzeigen, True, False)
 
                 ' Bildlauf anpassen
                 If Sbar.Maximum <> Zeilenhoehe * AnzuzeigendeZeilen.Count Then Sbar.Maximum = Zeilenhoehe * AnzuzeigendeZeilen.Count
