@@ -32,7 +32,7 @@ Namespace C1.Win.C1SuperTooltip
             Public Stil As FontStyle
             Public Groesse As Single = 1
             Public Link As String
-            Public Umbruch As Integer      ' 1 = new line before the word, 2 = paragraph before it
+            Public Umbruch As Integer      ' line feeds before the word
             Public Einzug As Integer
             Public Leerzeichen As Boolean  ' white space before the word
         End Class
@@ -80,8 +80,8 @@ Namespace C1.Win.C1SuperTooltip
                                 Dim h As Match = Regex.Match(m.Groups(3).Value, "href\s*=\s*[""']*([^""'\s>]*)", RegexOptions.IgnoreCase)
                                 link = If(h.Success, h.Groups(1).Value, "")
                             End If
-                        Case "br" : umbruch = Math.Max(umbruch, 1)
-                        Case "p", "div", "table" : umbruch = 2
+                        Case "br" : umbruch += 1
+                        Case "p", "div", "table" : umbruch = Math.Max(umbruch, 2)
                         Case "tr" : umbruch = Math.Max(umbruch, 1)
                         Case "td", "th" : leer = True
                         Case "ul", "ol"
@@ -95,7 +95,7 @@ Namespace C1.Win.C1SuperTooltip
                                 leer = True
                             End If
                         Case "h1", "h2", "h3", "h4", "h5", "h6"
-                            umbruch = 2
+                            umbruch = Math.Max(umbruch, 2)
                             fett = Math.Max(0, fett + d)
                             groesse = If(zu, 1, 1.6F - 0.1F * (AscW(tag(1)) - AscW("1"c)))
                     End Select
@@ -119,10 +119,10 @@ Namespace C1.Win.C1SuperTooltip
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
             _kaesten.Clear()
+            Dim g As Graphics = e.Graphics
             Dim raum As Rectangle = Rectangle.FromLTRB(Padding.Left, Padding.Top, Width - Padding.Right, Height - Padding.Bottom)
-            Dim flags As TextFormatFlags = TextFormatFlags.NoPadding Or TextFormatFlags.NoPrefix Or TextFormatFlags.SingleLine
+            Dim format As StringFormat = StringFormat.GenericTypographic
             Dim x As Integer = raum.Left, y As Integer = raum.Top, zeilenHoehe As Integer = Font.Height
-            Dim ersteZeile As Boolean = True
             Dim schriften As New Dictionary(Of String, Font)
             Try
                 For Each w As Wort In _woerter
@@ -132,28 +132,29 @@ Namespace C1.Win.C1SuperTooltip
                         f = New Font(Font.FontFamily, Font.Size * w.Groesse, Font.Style Or w.Stil)
                         schriften(schluessel) = f
                     End If
-                    Dim groesse As Size = TextRenderer.MeasureText(e.Graphics, w.Text, f, New Size(Integer.MaxValue, Integer.MaxValue), flags)
-                    Dim abstand As Integer = If(w.Leerzeichen, TextRenderer.MeasureText(e.Graphics, " ", f, New Size(Integer.MaxValue, Integer.MaxValue), flags).Width, 0)
+                    Dim breite As Integer = CInt(Math.Ceiling(g.MeasureString(w.Text, f, PointF.Empty, format).Width))
+                    Dim abstand As Integer = If(w.Leerzeichen, CInt(Math.Ceiling(f.Size * 0.3)), 0)
                     Dim links As Integer = raum.Left + w.Einzug * 20
-                    If w.Umbruch > 0 AndAlso Not (ersteZeile AndAlso x = raum.Left) Then
-                        y += zeilenHoehe + If(w.Umbruch = 2, Font.Height \ 2, 0)
+                    If w.Umbruch > 0 AndAlso Not (x = raum.Left AndAlso y = raum.Top) Then
+                        y += zeilenHoehe + (w.Umbruch - 1) * Font.Height
                         x = links
                         zeilenHoehe = Font.Height
                         abstand = 0
-                    ElseIf x + abstand + groesse.Width > raum.Right AndAlso x > links Then
+                    ElseIf x + abstand + breite > raum.Right AndAlso x > links Then
                         y += zeilenHoehe
                         x = links
                         zeilenHoehe = Font.Height
                         abstand = 0
                     End If
                     If x < links Then x = links
-                    ersteZeile = False
                     x += abstand
-                    zeilenHoehe = Math.Max(zeilenHoehe, groesse.Height)
-                    Dim r As New Rectangle(x, y, groesse.Width, groesse.Height)
-                    TextRenderer.DrawText(e.Graphics, w.Text, f, r, If(w.Link IsNot Nothing, Color.Blue, ForeColor), flags)
+                    zeilenHoehe = Math.Max(zeilenHoehe, f.Height)
+                    Dim r As New Rectangle(x, y, breite, f.Height)
+                    Using pinsel As New SolidBrush(If(w.Link IsNot Nothing, Color.Blue, ForeColor))
+                        g.DrawString(w.Text, f, pinsel, x, y, format)
+                    End Using
                     If w.Link IsNot Nothing Then _kaesten.Add(New Kasten With {.Rechteck = r, .Link = w.Link})
-                    x += groesse.Width
+                    x += breite
                 Next
             Finally
                 For Each f As Font In schriften.Values
