@@ -16,8 +16,6 @@ Namespace C1.Win.C1SuperTooltip
         Public ReadOnly Property HRef As String
     End Class
 
-    Public Delegate Sub C1SuperLabelLinkClickedEventHandler(sender As Object, e As C1SuperLabelLinkClickedEventArgs)
-
     ''' <summary>
     ''' Understands b/strong, i/em, u, a href, br, p, div, h1-h6, ul/ol/li, tr/td and entities;
     ''' other tags are left out, white space is collapsed as in HTML.
@@ -25,7 +23,7 @@ Namespace C1.Win.C1SuperTooltip
     Public Class C1SuperLabel
         Inherits Control
 
-        Public Event LinkClicked As C1SuperLabelLinkClickedEventHandler
+        Public Event LinkClicked(sender As Object, e As C1SuperLabelLinkClickedEventArgs)
 
         Private Class Wort
             Public Text As String

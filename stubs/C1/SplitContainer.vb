@@ -261,23 +261,9 @@ Namespace C1.Win.C1SplitContainer
         End Sub
 
         ''' <summary>Arrow pointing the way the panel moves: out of view when collapsing, into view when expanding.</summary>
-        Private Function Pfeil(p As C1SplitterPanel, aufklappen As Boolean) As String
-            Dim zeichen As String
-            Select Case p.Dock
-                Case PanelDockStyle.Left : zeichen = "«"
-                Case PanelDockStyle.Right : zeichen = "»"
-                Case PanelDockStyle.Bottom : zeichen = "▼"
-                Case Else : zeichen = "▲"
-            End Select
-            If aufklappen Then
-                Select Case zeichen
-                    Case "«" : zeichen = "»"
-                    Case "»" : zeichen = "«"
-                    Case "▼" : zeichen = "▲"
-                    Case Else : zeichen = "▼"
-                End Select
-            End If
-            Return zeichen
+        Private Shared Function Pfeil(p As C1SplitterPanel, aufklappen As Boolean) As String
+            Dim i As Integer = Math.Max(0, Array.IndexOf({PanelDockStyle.Left, PanelDockStyle.Right, PanelDockStyle.Top, PanelDockStyle.Bottom}, p.Dock))
+            Return If(aufklappen, "»«▼▲", "«»▲▼")(i).ToString()
         End Function
 
         Private Function SplitterBei(pt As Point) As Bereich
