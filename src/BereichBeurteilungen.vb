@@ -342,7 +342,7 @@ Partial Public Class BereichBeurteilungen
                 TvBaum.ContextMenuStrip.Enabled = False
                 MsMenueBeurteilungen.Enabled = False
 
-                Dim __unternehmen As Unternehmen = AktuellesUnternehmen
+                Dim __unternehmen As Organisationseinheit = AktuellesUnternehmen
 
             Else
                 ScBeurteilungenUndInfoUndFilter.BringToFront()
@@ -354,7 +354,7 @@ Partial Public Class BereichBeurteilungen
     End Property
 
     ''' <summary>
-    ''' LeerZustand.Keine hides the hint button. Any other value shows it, with the text from
+    ''' LeerZustand.AllesOK hides the hint button. Any other value shows it, with the text from
     ''' ToDescription.
     ''' </summary>
     Private Property BeurteilungenLeerInfo As LeerZustand
@@ -367,7 +367,7 @@ Partial Public Class BereichBeurteilungen
 
             BtnBeurteilungenLeerInfo.Text = ToDescription(value)
 
-            If value = LeerZustand.Keine Then
+            If value = LeerZustand.AllesOK Then
                 BtnBeurteilungenLeerInfo.Visible = False
             Else
                 BtnBeurteilungenLeerInfo.Visible = True
@@ -388,7 +388,7 @@ Partial Public Class BereichBeurteilungen
         Set(value As LeerZustand)
             _DokumenteLeerInfo = value
 
-            If value = LeerZustand.Keine Then
+            If value = LeerZustand.AllesOK Then
                 BtnDokumenteLeerInfo.Visible = False
             Else
                 BtnDokumenteLeerInfo.Visible = True
@@ -761,6 +761,188 @@ Partial Public Class BereichBeurteilungen
 
     End Sub
 
+    ' Die Ziele der AddHandler-Aufrufe oben; jedes ruft die Methode auf, die die Aktion ausführt.
+    Private Sub bft(sender As Object, e As EventArgs)
+        Filter_Click(sender, e)
+    End Sub
+    Private Sub bfv(sender As Object, e As EventArgs)
+        UnterbereichWechsel_Liste()
+    End Sub
+    Private Sub bfy(sender As Object, e As EventArgs)
+        UnterbereichWechsel_Kopfdaten()
+    End Sub
+    Private Sub bgb(sender As Object, e As EventArgs)
+        UnterbereichWechsel_Zeilen()
+    End Sub
+    Private Sub bge(sender As Object, e As EventArgs)
+        UnterbereichWechsel_Dokumente()
+    End Sub
+    Private Sub bgh(sender As Object, e As EventArgs)
+        ZoomMenu_Click(sender, e)
+    End Sub
+    Private Sub bgk(sender As Object, e As EventArgs)
+        InhalteAnsicht_Click(sender, e)
+    End Sub
+    Private Sub bgn(sender As Object, e As EventArgs)
+        If Visible Then AnzeigeUmschalten()
+    End Sub
+    Private Sub bgp(sender As Object, e As EventArgs)
+        ToggleBaum()
+    End Sub
+    Private Sub bgr(sender As Object, e As EventArgs)
+        ToggleInfoBereich()
+    End Sub
+    Private Sub bgt(sender As Object, e As EventArgs)
+        ToggleFilterBereich()
+    End Sub
+    Private Sub bgv(sender As Object, e As EventArgs)
+        Drucken_Click(sender, e)
+    End Sub
+    Private Sub bgx(sender As Object, e As EventArgs)
+        FarbschemaAnwenden_Reaktion(sender, e)
+    End Sub
+    Private Sub bgz(sender As Object, e As EventArgs)
+        FarbschemaAnwenden_Reaktion(sender, e)
+    End Sub
+    Private Sub bhb(sender As Object, e As EventArgs)
+        FarbschemaAnwenden_Reaktion(sender, e)
+    End Sub
+    Private Sub bhd(sender As Object, e As EventArgs)
+        FarbschemaAnwenden_Reaktion(sender, e)
+    End Sub
+    Private Sub bhf(sender As Object, e As EventArgs)
+        FarbschemaAnwenden_Reaktion(sender, e)
+    End Sub
+    Private Sub bhh(sender As Object, e As EventArgs)
+        FarbschemaAnwenden_Reaktion(sender, e)
+    End Sub
+    Private Sub bhj(sender As Object, e As EventArgs)
+        MenuAktualisieren_Beurteilungsliste(sender, e)
+    End Sub
+    Private Sub bhl(sender As Object, e As EventArgs)
+        MenuAktualisieren_Beurteilung(sender, e)
+    End Sub
+    Private Sub bhn(sender As Object, e As EventArgs)
+        MenuAktualisieren_Beurteilung(sender, e)
+    End Sub
+    Private Sub bhp(sender As Object, e As EventArgs)
+        BtnBeurteilungen_Clear_Click(sender, e)
+    End Sub
+    Private Sub bhs(sender As Object, e As EventArgs)
+        BtnDokumente_Clear_Click(sender, e)
+    End Sub
+    Private Sub bhu(sender As Object, e As CancelEventArgs)
+        Cms_Baum_Opening(sender, e)
+    End Sub
+    Private Sub bhw(sender As Object, e As EventArgs)
+        MenuAktualisieren_BeurteilungenDirektAktiv(sender, e)
+    End Sub
+    Private Sub bhy(sender As Object, e As EventArgs)
+        MenuAktualisieren_DokumenteDirektAktiv(sender, e)
+    End Sub
+    Private Sub bia(sender As Object, e As EventArgs)
+        CmsDgvDokumente_Opening(sender, e)
+    End Sub
+    Private Sub bic(sender As Object, e As EventArgs)
+        MenuAktualisieren_OeEinfuegenZiel(sender, e)
+    End Sub
+    Private Sub bij(sender As Object, e As EventArgs)
+        OeKopieren(sender, e)
+    End Sub
+    Private Sub bil(sender As Object, e As EventArgs)
+        OeKopieren(sender, e)
+    End Sub
+    Private Sub bin(sender As Object, e As EventArgs)
+        OeVerschieben(sender, e)
+    End Sub
+    Private Sub bip(sender As Object, e As EventArgs)
+        OeVerschieben(sender, e)
+    End Sub
+    Private Sub bir(sender As Object, e As EventArgs)
+        BaumKnotenSortierungNachOben(sender, e)
+    End Sub
+    Private Sub bit(sender As Object, e As EventArgs)
+        BaumKnotenSortierungNachOben(sender, e)
+    End Sub
+    Private Sub biv(sender As Object, e As EventArgs)
+        BaumKnotenSortierungNachUnten(sender, e)
+    End Sub
+    Private Sub bix(sender As Object, e As EventArgs)
+        BaumKnotenSortierungNachUnten(sender, e)
+    End Sub
+    Private Sub biz(sender As Object, e As EventArgs)
+        BeurteilungBearbeitenMenu_CLick(sender, e)
+    End Sub
+    Private Sub bjb(sender As Object, e As EventArgs)
+        BeurteilungBearbeitenContextMenu_CLick(sender, e)
+    End Sub
+    Private Sub bjd(sender As Object, e As EventArgs)
+        BeurteilungBearbeitenContextMenu_CLick(sender, e)
+    End Sub
+    Private Sub bjf(sender As Object, e As EventArgs)
+        BeurteilungenKopieren(sender, e)
+    End Sub
+    Private Sub bjh(sender As Object, e As EventArgs)
+        BeurteilungenKopieren(sender, e)
+    End Sub
+    Private Sub bjj(sender As Object, e As EventArgs)
+        BeurteilungenKopieren(sender, e)
+    End Sub
+    Private Sub bjl(sender As Object, e As EventArgs)
+        BeurteilungKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
+    End Sub
+    Private Sub bjn(sender As Object, e As EventArgs)
+        BeurteilungKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
+    End Sub
+    Private Sub bjp(sender As Object, e As EventArgs)
+        BeurteilungKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
+    End Sub
+    Private Sub bjr(sender As Object, e As EventArgs)
+        BeurteilungSchliessen()
+    End Sub
+    Private Sub bju(sender As Object, e As BeurteilungBearbeitetEventArgs)
+        BeurteilungenLadenUndAnzeigen(True)
+    End Sub
+    Private Sub bjw(sender As Object, e As BeurteilungBearbeitetEventArgs)
+        BeurteilungSchliessen()
+    End Sub
+    Private Sub bjy(sender As Object, e As EventArgs)
+        DokumentOeffnen()
+    End Sub
+    Private Sub bka(sender As Object, e As EventArgs)
+        DokumentOeffnen()
+    End Sub
+    Private Sub bkc(sender As Object, e As EventArgs)
+        DokumentOeffnen()
+    End Sub
+    Private Sub bke(sender As Object, e As EventArgs)
+        DokumentBearbeiten()
+    End Sub
+    Private Sub bkg(sender As Object, e As EventArgs)
+        DokumentBearbeiten()
+    End Sub
+    Private Sub bki(sender As Object, e As EventArgs)
+        DokumentBearbeiten()
+    End Sub
+    Private Sub bkk(sender As Object, e As EventArgs)
+        DokumentKopieraktionInitialisieren(Globales.KopierAktionsTyp.Kopieren)
+    End Sub
+    Private Sub bkm(sender As Object, e As EventArgs)
+        DokumentKopieraktionInitialisieren(Globales.KopierAktionsTyp.Kopieren)
+    End Sub
+    Private Sub bko(sender As Object, e As EventArgs)
+        DokumentKopieraktionInitialisieren(Globales.KopierAktionsTyp.Kopieren)
+    End Sub
+    Private Sub bkq(sender As Object, e As EventArgs)
+        DokumentKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
+    End Sub
+    Private Sub bks(sender As Object, e As EventArgs)
+        DokumentKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
+    End Sub
+    Private Sub bku(sender As Object, e As EventArgs)
+        DokumentKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
+    End Sub
+
 #End Region
 
 #Region "Methoden"
@@ -773,7 +955,7 @@ Partial Public Class BereichBeurteilungen
             ' Only pending header edits are discarded here. The result is success unless
             ' discarding throws.
             If BeurteilungKopfzeile1.DatenGeaendert Then
-                BeurteilungKopfzeile1.BearbeitungAbbrechen()
+                BeurteilungKopfzeile1.BearbeitungAbbrechen(Me, EventArgs.Empty)
             End If
 
         Catch ex As Exception
@@ -886,7 +1068,7 @@ Partial Public Class BereichBeurteilungen
                             RV = BeurteilungKopfzeile1.Speichern
                             If RV = True Then BeurteilungSchliessen() Else Exit Sub
                         Case "Nein", "Verwerfen"
-                            BeurteilungKopfzeile1.BearbeitungAbbrechen()
+                            BeurteilungKopfzeile1.BearbeitungAbbrechen(Me, EventArgs.Empty)
                             BeurteilungSchliessen()
                         Case "Abbrechen"
                             'Funktion beenden
@@ -946,7 +1128,7 @@ Partial Public Class BereichBeurteilungen
                             RV = BeurteilungKopfzeile1.Speichern
                             If RV = True Then AktiverUnterbereich = BeurteilungInhalteZeilen1.Name Else Exit Sub
                         Case "Nein", "Verwerfen"
-                            BeurteilungKopfzeile1.BearbeitungAbbrechen()
+                            BeurteilungKopfzeile1.BearbeitungAbbrechen(Me, EventArgs.Empty)
                         Case "Abbrechen"
                             Exit Sub
                     End Select
@@ -982,7 +1164,7 @@ Partial Public Class BereichBeurteilungen
                             RV = BeurteilungKopfzeile1.Speichern
                             If RV = True Then AktiverUnterbereich = DokumenteListe.Name Else Exit Sub
                         Case "Nein", "Verwerfen"
-                            BeurteilungKopfzeile1.BearbeitungAbbrechen()
+                            BeurteilungKopfzeile1.BearbeitungAbbrechen(Me, EventArgs.Empty)
                         Case "Abbrechen"
                             Exit Sub
                     End Select
@@ -1803,7 +1985,7 @@ Partial Public Class BereichBeurteilungen
         Return anz
     End Function
 
-    Private Sub BuNeuAnlegen(sender As Object, e As EventArgs)
+    Private Sub BuNeuAnlegen(Optional sender As Object = Nothing, Optional e As EventArgs = Nothing)
         NLogger.Log.Trace("")
 
         Try
@@ -3190,7 +3372,7 @@ Partial Public Class BereichBeurteilungen
             NLogger.Log.Error(ex)
         End Try
     End Sub
-    Public Sub DokumentNeuAnlegen(sender As Object, e As EventArgs)
+    Public Sub DokumentNeuAnlegen(Optional sender As Object = Nothing, Optional e As EventArgs = Nothing)
         NLogger.Log.Trace()
         Try
             ' The permission check runs before the selected node is read.
@@ -4123,7 +4305,7 @@ Partial Public Class BereichBeurteilungen
     ''' Checks run in order and the first failure wins; Exit Try leaves ret as it is.
     ''' oeNothingIsGefbu only picks the message used when oe is Nothing.
     ''' </summary>
-    Private Function BerechtigungPruefen(oe As Organisationseinheit, Optional oeNothingIsGefbu As Boolean = False) As ReturnValue
+    Private Function BerechtigungPruefen(Optional oe As Organisationseinheit = Nothing, Optional oeNothingIsGefbu As Boolean = False) As ReturnValue
         NLogger.Log.Trace("")
         Dim ret As New ReturnValue(True)
         Try
@@ -4133,8 +4315,8 @@ Partial Public Class BereichBeurteilungen
                 Exit Try
             End If
 
-            ' This relies on the enum order: any level below ReadWrite is refused.
-            If AktuellerBenutzer Is Nothing OrElse AktuellerBenutzer.Berechtigung < BenutzerBerechtigung.ReadWrite Then
+            ' This relies on the enum order: any level below Schreiben is refused.
+            If AktuellerBenutzer Is Nothing OrElse AktuellerBenutzer.Berechtigung < BenutzerBerechtigung.Schreiben Then
                 If Not oe Is Nothing Then
                     If oe.IstUnternehmen Then
                         ret.SetValues(False, "Sie haben nicht das Recht, ein Unternehmen zu bearbeiten.")
@@ -4174,7 +4356,7 @@ Partial Public Class BereichBeurteilungen
             End If
 
             ' This relies on SperrStatus order: only values above Gesperrt allow editing.
-            If Not AktuellesUnternehmen.SperrStatus > SperrStatus.Gesperrt Then
+            If Not AktuellesUnternehmen.SperrStatus > GefbuSperrstatus.Gesperrt Then
                 ret.SetValues(False, "Sie sind nicht als Bearbeiter dieses Unternehmens festgelegt, Sie können es deshalb nicht bearbeiten.")
                 Exit Try
             End If
@@ -4182,12 +4364,12 @@ Partial Public Class BereichBeurteilungen
             If ret.Success Then
                 If AktuellerBenutzer IsNot Nothing And AktuellesUnternehmen IsNot Nothing Then
                     Dim Benutzerrolle = AktuellerBenutzer.BranchenRollen.RolleErmitteln(AktuellesUnternehmen.Branche)
-                    ' Only Unbekannt and Beobachter are refused; any role not listed keeps
+                    ' Only Keine and Leser are refused; any role not listed keeps
                     ' success.
                     Select Case Benutzerrolle
-                        Case BenutzerRolle.Unbekannt, BenutzerRolle.Beobachter
+                        Case BenutzerRolle.Keine, BenutzerRolle.Leser
                             ret.SetValues(False, "Ihre Benutzer-Rolle ermöglicht es nicht, Unternehmen dieser Branche zu bearbeiten.")
-                        Case BenutzerRolle.Bearbeiter, BenutzerRolle.Admin
+                        Case BenutzerRolle.Redakteur, BenutzerRolle.Chefredakteur
                     End Select
                 Else
                     ret.SetValues(False, "Ihre Benutzer-Rolle ermöglicht es nicht, etwas zu bearbeiten.")
@@ -5160,7 +5342,7 @@ fertig:
                     ' Each assessment takes the index of its unit in the list. A unit missing from
                     ' the list gives -1, so its assessments sort first. Example: units A, B, C and
                     ' assessments in C, A, B give keys 2, 0, 1.
-                    beurteilung.Sortierreihenfolge = Organisationseinheiten.IndexOf(Organisationseinheiten.Find(Function(x) x.Id = beurteilung.OrganisationseinheitId))
+                    beurteilung.Sortierreihenfolge = Organisationseinheiten.IndexOf(Organisationseinheiten.Find(Function(x) x.Id = beurteilung.OrgId))
                 Next
                 'Beurteilungen nach Strukturbaum sortieren und beurteilungsinterne Sortierung festlegen.
                 Datensätze = Datensätze.OrderBy(Function(x) x.Sortierreihenfolge).ThenBy(Function(y) y.Bezeichnung).ToList
@@ -5215,7 +5397,7 @@ fertig:
 
 #Region "Steuerungsmenu"
 
-    Private Sub Filter_Click(sender As Object, e As EventArgs) Handles Steuerungsmenu.Click_Filter
+    Private Sub Filter_Click(sender As Object, e As EventArgs)
         'Zeige den Filterdialog an.
         With FilterDialog
             .StartPosition = FormStartPosition.Manual
@@ -5244,23 +5426,23 @@ fertig:
         End With
     End Sub
 
-    Private Sub UnterbereichWechsel_Liste() Handles Steuerungsmenu.Click_Steuerung_Liste
+    Private Sub UnterbereichWechsel_Liste()
         UnterbereichWechseln_Liste()
     End Sub
 
-    Private Sub UnterbereichWechsel_Kopfdaten() Handles Steuerungsmenu.Click_Steuerung_Kopf
+    Private Sub UnterbereichWechsel_Kopfdaten()
         UnterbereichWechseln_Kopfzeile()
     End Sub
 
-    Private Sub UnterbereichWechsel_Zeilen() Handles Steuerungsmenu.Click_Steuerung_Inhalte
+    Private Sub UnterbereichWechsel_Zeilen()
         UnterbereichWechseln_Inhalte()
     End Sub
 
-    Private Sub UnterbereichWechsel_Dokumente() Handles Steuerungsmenu.Click_Steuerung_Dokumente
+    Private Sub UnterbereichWechsel_Dokumente()
         UnterbereichWechseln_Dokumente()
     End Sub
 
-    Private Sub ZoomMenu_Click(sender As Object, e As EventArgs) Handles Steuerungsmenu.Click_Zoom
+    Private Sub ZoomMenu_Click(sender As Object, e As EventArgs)
         'Zeige das Zoom-Formular an.
         With ZoomDialog
             .StartPosition = FormStartPosition.Manual
@@ -5281,7 +5463,7 @@ fertig:
         End With
     End Sub
 
-    Private Sub InhalteAnsicht_Click(sender As Object, e As EventArgs) Handles Steuerungsmenu.Click_Ansicht
+    Private Sub InhalteAnsicht_Click(sender As Object, e As EventArgs)
         'Zeige das Ansicht-Formular an.
         With AnsichtDialog
             .StartPosition = FormStartPosition.Manual
@@ -5302,7 +5484,7 @@ fertig:
         End With
     End Sub
 
-    Private Sub ToggleBeurteilung() Handles Steuerungsmenu.Toggle_Beurteilung
+    Private Sub ToggleBeurteilung()
         ' Runs only while this area is visible. The last assessment is opened before the view is
         ' switched.
         If Me.Visible Then
@@ -5312,35 +5494,35 @@ fertig:
     End Sub
 
 
-    Private Sub ToggleBaum() Handles Steuerungsmenu.Toggle_Baum
+    Private Sub ToggleBaum()
         PnlBaum.Collapsed = Not PnlBaum.Collapsed
     End Sub
 
-    Private Sub ToggleInfoBereich() Handles Steuerungsmenu.Toggle_Info
+    Private Sub ToggleInfoBereich()
         PnlInfoBeurteilungen.Collapsed = Not PnlInfoBeurteilungen.Collapsed
     End Sub
 
-    Private Sub ToggleFilterBereich() Handles Steuerungsmenu.Toggle_Filter
+    Private Sub ToggleFilterBereich()
         PnlFilter.Collapsed = Not PnlFilter.Collapsed
     End Sub
 
-    Private Sub Drucken_Click(sender As Object, e As EventArgs) Handles Steuerungsmenu.Click_Drucken
+    Private Sub Drucken_Click(sender As Object, e As EventArgs)
         Drucken()
     End Sub
 
-    Private Sub FarbschemaAnwenden_Reaktion(sender As Object, e As EventArgs) Handles Steuerungsmenu.Changed_Farbschema
+    Private Sub FarbschemaAnwenden_Reaktion(sender As Object, e As EventArgs)
         FarbschemaAnwenden()
     End Sub
 
-    Private Sub FarbschemaAnwenden_Reaktion_Scrollbar(sender As Object, e As EventArgs) Handles Steuerungsmenu.Changed_Farbschema_Scrollbarfarbe
+    Private Sub FarbschemaAnwenden_Reaktion_Scrollbar(sender As Object, e As EventArgs)
         FarbschemaAnwenden()
     End Sub
 
-    Private Sub FarbschemaAnwenden_Reaktion_NeueFarbschemen(sender As Object, e As EventArgs) Handles Steuerungsmenu.Changed_Farbschema_AnwenderSchemen
+    Private Sub FarbschemaAnwenden_Reaktion_NeueFarbschemen(sender As Object, e As EventArgs)
         FarbschemaAnwenden()
     End Sub
 
-    Private Sub FarbschemaAnwenden_Reaktion_NeueFarbschemenZuweisen(sender As Object, e As EventArgs) Handles Steuerungsmenu.Event_Farbschema_ZuweisungGeaendert
+    Private Sub FarbschemaAnwenden_Reaktion_NeueFarbschemenZuweisen(sender As Object, e As EventArgs)
         FarbschemaAnwenden()
     End Sub
 
@@ -5351,7 +5533,7 @@ fertig:
     ''' <summary>
     ''' Menübalken einstellen 
     ''' </summary>
-    Private Sub MenuAktualisieren_Beurteilungsliste(sender As Object, e As EventArgs) Handles BeurteilungListe.SelectionMarkChanged
+    Private Sub MenuAktualisieren_Beurteilungsliste(sender As Object, e As EventArgs)
         MiBeurteilung_Inhalt.Enabled = BeurteilungInhalteZeilen1.Visible
 
 
@@ -5373,21 +5555,21 @@ fertig:
         MiBeurteilung_Schliessen.Enabled = Not BeurteilungListe.Visible
     End Sub
 
-    Private Sub MenuAktualisieren_Beurteilung(sender As Object, e As EventArgs) Handles TvBaum.AfterSelect, BeurteilungListe.SelectedIndexChanged, BeurteilungKopfzeile1.VisibleChanged, BeurteilungInhalteZeilen1.VisibleChanged
-        ' Hooked to tree selection, list selection and the visibility of both views, so the menu
+    Private Sub MenuAktualisieren_Beurteilung(sender As Object, e As EventArgs) Handles TvBaum.AfterSelect
+        ' Hooked to tree selection and (in AddHandlers) the visibility of both views, so the menu
         ' follows every view switch.
         MiBeurteilung.Enabled = BeurteilungListe.Visible Or BeurteilungKopfzeile1.Visible Or BeurteilungInhalteZeilen1.Visible
     End Sub
 
-    Private Sub BtnBeurteilungen_Clear_Click(BtnBeurteilungen_WidgetAdded As Object, e As EventArgs) Handles MiBeurteilung_Clear.Click
+    Private Sub BtnBeurteilungen_Clear_Click(BtnBeurteilungen_WidgetAdded As Object, e As EventArgs)
         BeurteilungenLeerAktion()
     End Sub
 
-    Private Sub BtnDokumente_Clear_Click(BtnBeurteilungen_WidgetAdded As Object, e As EventArgs) Handles MiDokument_Clear.Click
+    Private Sub BtnDokumente_Clear_Click(BtnBeurteilungen_WidgetAdded As Object, e As EventArgs)
         DokumenteLeerAktion()
     End Sub
 
-    Private Sub Cms_Baum_Opening(sender As Object, e As CancelEventArgs) Handles CmsBaum.Opening
+    Private Sub Cms_Baum_Opening(sender As Object, e As CancelEventArgs)
         'CMS Baum Einfügen einstellen
         If ZuKopierendeElemente IsNot Nothing Then
             CmsBaum_Einfuegen.Enabled = True
@@ -5451,7 +5633,7 @@ fertig:
 
 #Region "Dokumentklick_ContextMenu"
 
-    Private Sub CmsDgvDokumente_Opening(sender As Object, e As EventArgs) Handles MsMenueBeurteilungen_Dokumente.DropDownOpening
+    Private Sub CmsDgvDokumente_Opening(sender As Object, e As EventArgs)
 
         MiDokumente_Ausschneiden.Enabled = DokumenteListe.Visible
         MiDokumente_Bearbeiten.Enabled = DokumenteListe.Visible
@@ -5471,7 +5653,7 @@ fertig:
 
 #Region "Organisationsstruktur"
 
-    Private Sub MenuAktualisieren_OeEinfuegenZiel(sender As Object, e As EventArgs) Handles MsMenueBeurteilungen_Struktur.DropDownOpening
+    Private Sub MenuAktualisieren_OeEinfuegenZiel(sender As Object, e As EventArgs)
         If ZuKopierendeElemente IsNot Nothing Then
             ' Paste is enabled only when the copied elements are organisational units; every other
             ' case falls through to disabled.
@@ -5483,19 +5665,19 @@ fertig:
         MiOrganisationsstruktur_OeEinfuegen.Enabled = False
     End Sub
 
-    Private Sub OeKopieren(sender As Object, e As EventArgs) Handles MiOrganisationsstruktur_OeKopieren.Click, MiOrganisationsstruktur_OeKopierenKontextmenue.Click
+    Private Sub OeKopieren(sender As Object, e As EventArgs)
         OeKopieraktionInitialisieren(Globales.KopierAktionsTyp.Kopieren)
     End Sub
 
-    Private Sub OeVerschieben(sender As Object, e As EventArgs) Handles MiOrganisationsstruktur_OeAusschneiden.Click, MiOrganisationsstruktur_OeAuschneidenKontextmenue.Click
+    Private Sub OeVerschieben(sender As Object, e As EventArgs)
         OeKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
     End Sub
 
-    Private Sub BaumKnotenSortierungNachOben(sender As Object, e As EventArgs) Handles MiOrganisationsstruktur_OeNachObenKontextmenue.Click, MiOrganisationsstruktur_OeNachOben.Click
+    Private Sub BaumKnotenSortierungNachOben(sender As Object, e As EventArgs)
         BaumKnotenNachObenVerschieben()
     End Sub
 
-    Private Sub BaumKnotenSortierungNachUnten(sender As Object, e As EventArgs) Handles MiOrganisationsstruktur_OeNachUnten.Click, MiOrganisationsstruktur_OeNachUntenKontextmenue.Click
+    Private Sub BaumKnotenSortierungNachUnten(sender As Object, e As EventArgs)
         BaumKnotenNachUntenVerschieben()
     End Sub
 
@@ -5503,15 +5685,15 @@ fertig:
 
 #Region "Beurteilungen"
 
-    Private Sub BeurteilungBearbeitenContextMenu_CLick(sender As Object, e As EventArgs) Handles CmsBeurteilung_OeffnenundBearbeiten.Click, CmsDgvBeurteilungenDirekt_Oeffnen.Click, CmsDgvBeurteilungenUntergeordnet_Oeffnen.Click
+    Private Sub BeurteilungBearbeitenContextMenu_CLick(sender As Object, e As EventArgs)
         BeurteilungOeffnenUndBearbeiten(True)
     End Sub
 
-    Private Sub BeurteilungBearbeitenMenu_CLick(sender As Object, e As EventArgs) Handles MiBeurteilungen_BeurteilungOeffnen.Click
+    Private Sub BeurteilungBearbeitenMenu_CLick(sender As Object, e As EventArgs)
         BeurteilungOeffnenUndBearbeiten(True)
     End Sub
 
-    Private Sub BeurteilungenKopieren(sender As Object, e As EventArgs) Handles MiBeurteilungen_BeurteilungKopieren.Click, CmsBeurteilung_Kopieren.Click, CmsDgvBeurteilungenDirekt_Kopieren.Click
+    Private Sub BeurteilungenKopieren(sender As Object, e As EventArgs)
         BeurteilungKopieraktionInitialisieren(Globales.KopierAktionsTyp.Kopieren)
     End Sub
 
