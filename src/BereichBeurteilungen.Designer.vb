@@ -1570,7 +1570,6 @@ Partial Class BereichBeurteilungen
 
     End Sub
 
-
     Friend WithEvents ScBasis As AllevanC1SplitContainer
     Friend WithEvents PnlBaum As AllevanC1SplitterPanel
     Friend WithEvents PnlBeurteilungenUndFilterUndInfo As AllevanC1SplitterPanel
