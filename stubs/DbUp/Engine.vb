@@ -77,6 +77,7 @@ Namespace DbUp.Engine
         Public Function PerformUpgrade() As DatabaseUpgradeResult
             Dim ausgefuehrt As New List(Of SqlScript)
             Dim aktuell As SqlScript = Nothing
+            Dim block As Integer = -1
             Try
                 Info("Beginning database upgrade")
                 Using conn = Open()
@@ -90,8 +91,10 @@ Namespace DbUp.Engine
                     For Each s In ausstehend
                         aktuell = s
                         Info("Executing Database Server script '{0}'", s.Name)
+                        block = -1
                         Using tx = conn.BeginTransaction()
                             For Each befehl In SqlCommandSplitter.SplitScriptIntoCommands(s.Contents)
+                                block += 1
                                 Using cmd As New SqlCommand(befehl, conn, tx)
                                     cmd.ExecuteNonQuery()
                                 End Using
@@ -105,7 +108,7 @@ Namespace DbUp.Engine
                 Info("Upgrade successful")
                 Return New DatabaseUpgradeResult(ausgefuehrt, True, Nothing)
             Catch ex As Exception
-                If aktuell IsNot Nothing Then Fehler("Script block number: {0}; Script: {1}; Message: {2}", ausgefuehrt.Count, aktuell.Name, ex.Message)
+                If aktuell IsNot Nothing Then Fehler("Script block number: {0}; Script: {1}; Message: {2}", block, aktuell.Name, ex.Message)
                 Fehler("Upgrade failed due to an unexpected exception:{0}{1}", Environment.NewLine, ex.ToString())
                 Return New DatabaseUpgradeResult(ausgefuehrt, False, ex)
             End Try
