@@ -366,7 +366,7 @@ Public Class BereichBeurteilungenMusterauswahl
 
                     Cursor = Cursors.WaitCursor
 
-                    Dim musterToCopy = New Organisationseinheit(CboBranchenMuster.SelectedValue)
+                    Dim musterToCopy = New Organisationseinheit(CInt(CboBranchenMuster.SelectedValue))
 
                     If musterToCopy Is Nothing Then
                         If AuswahlDialog.SingleUse("Es ist aktuell kein Musterunternehmen für die gewählte Branche verfügbar. Möchten Sie ein leeres Unternehmen mit Basis-Katalogen?",

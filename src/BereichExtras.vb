@@ -142,7 +142,7 @@ Public Class BereichExtras
             ub.Item2.Visible = ub.Item1 Is menuItem
             If ub.Item2.Visible Then
                 ub.Item2.BringToFront()
-                RtfInfo.Rtf = ub.Item3()
+                RtfInfo.Rtf = ub.Item3.Invoke()
             End If
         Next
         HighlightMenuItem(menuItem)

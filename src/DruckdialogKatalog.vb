@@ -551,6 +551,7 @@ Public Class DruckdialogKatalog
             For Each b In Berichte
                 b.DatenBinden(_dataset, "")
             Next 'berichte.datenbinden
+            _berichtDaten = _dataset
             r.SetValues(True, Nothing)
         Catch ex As Exception
             r.SetValues(False, ex.Message)
@@ -560,6 +561,51 @@ Public Class DruckdialogKatalog
         End Try
         Return r
     End Function
+    ''' <summary>
+    ''' Zuletzt bereitgestellte Berichtsdaten, für die Dateiausgabe zur Weiterverarbeitung.
+    ''' </summary>
+    Private _berichtDaten As DataSet
+
+    ''' <summary>
+    ''' Schreibt die bereitgestellten Berichtsdaten als Word-Dokument (.docx), je Tabelle eine Word-Tabelle mit Kopfzeile.
+    ''' </summary>
+    Private Function BerichtDatenBereitstellenUndNachWordAusgeben(zielPfad As String) As ReturnValue
+        NLogger.Log.Trace("")
+        Dim r As New ReturnValue(False, "")
+        Try
+            If _berichtDaten Is Nothing Then Return New ReturnValue(False, "Es wurden keine Daten bereitgestellt.")
+            Dim esc = Function(s As Object) Security.SecurityElement.Escape(If(s Is Nothing OrElse IsDBNull(s), "", s.ToString))
+            Dim zeile = Function(werte As IEnumerable(Of Object)) "<w:tr>" & String.Concat(werte.Select(Function(w) "<w:tc><w:p><w:r><w:t xml:space=""preserve"">" & esc(w) & "</w:t></w:r></w:p></w:tc>")) & "</w:tr>"
+            Dim body As New Text.StringBuilder
+            For Each dt As DataTable In _berichtDaten.Tables
+                ' Nur Textspalten ohne RTF: die Klartextfassungen (…TEXT) stehen daneben.
+                Dim spalten = dt.Columns.Cast(Of DataColumn).Where(Function(c) Not dt.Rows.Cast(Of DataRow).Any(Function(dr) dr(c).ToString.StartsWith("{tf"))).ToList
+                body.Append("<w:p><w:r><w:t>" & esc(dt.TableName) & "</w:t></w:r></w:p><w:tbl>")
+                body.Append(zeile(spalten.Select(Function(c) CObj(c.ColumnName))))
+                For Each dr As DataRow In dt.Rows
+                    body.Append(zeile(spalten.Select(Function(c) dr(c))))
+                Next
+                body.Append("</w:tbl>")
+            Next
+            If IO.File.Exists(zielPfad) Then IO.File.Delete(zielPfad)
+            Using zip = IO.Compression.ZipFile.Open(zielPfad, IO.Compression.ZipArchiveMode.Create)
+                Dim eintrag = Sub(name As String, inhalt As String)
+                                  Using w As New IO.StreamWriter(zip.CreateEntry(name).Open(), New Text.UTF8Encoding(False))
+                                      w.Write(inhalt)
+                                  End Using
+                              End Sub
+                eintrag("[Content_Types].xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Types xmlns=""http://schemas.openxmlformats.org/package/2006/content-types""><Default Extension=""rels"" ContentType=""application/vnd.openxmlformats-package.relationships+xml""/><Default Extension=""xml"" ContentType=""application/xml""/><Override PartName=""/word/document.xml"" ContentType=""application/vnd.openxmlformats-officedocument.wordprocessingml.document.main+xml""/></Types>")
+                eintrag("_rels/.rels", "<?xml version=""1.0"" encoding=""UTF-8""?><Relationships xmlns=""http://schemas.openxmlformats.org/package/2006/relationships""><Relationship Id=""rId1"" Type=""http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument"" Target=""word/document.xml""/></Relationships>")
+                eintrag("word/document.xml", "<?xml version=""1.0"" encoding=""UTF-8""?><w:document xmlns:w=""http://schemas.openxmlformats.org/wordprocessingml/2006/main""><w:body>" & body.ToString & "</w:body></w:document>")
+            End Using
+            r.SetValues(True, "")
+        Catch ex As Exception
+            r.SetValues(False, ex.Message)
+            NLogger.Log.Error(ex)
+        End Try
+        Return r
+    End Function
+
     Private Sub BerichteAusgeben()
         NLogger.Log.Trace("")
         ' Only the first report is output.

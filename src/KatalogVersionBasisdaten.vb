@@ -404,7 +404,7 @@ Public Class KatalogVersionBasisdaten
                     AuswahlGesperrtDurch.Add(Nutzer.Id, Nutzer.Benutzername)
                 ElseIf Nutzer.Berechtigung = Globales.BenutzerBerechtigung.SuperUser Then
                     AuswahlGesperrtDurch.Add(Nutzer.Id, Nutzer.Benutzername)
-                ElseIf Nutzer.Berechtigung >= Globales.BenutzerBerechtigung.Lesen AndAlso Nutzer.BranchenRollen.RolleErmitteln(Branche) >= Globales.BenutzerRolle.Redaktion Then
+                ElseIf Nutzer.Berechtigung >= Globales.BenutzerBerechtigung.Lesen AndAlso Nutzer.BranchenRollen.RolleErmitteln(Branche) >= Globales.BenutzerRolle.Redakteur Then
                     AuswahlGesperrtDurch.Add(Nutzer.Id, Nutzer.Benutzername)
                 End If
             Next
@@ -497,8 +497,8 @@ Public Class KatalogVersionBasisdaten
                             'ganz wichtig: Sperren darf man nur im Releasemanagement, daher wird SperrStatus nicht
                             'beeinflusst, außer in Redaktion (da gibt es keine Sperren)
                             Select Case Globales.AktuellerBenutzer.BranchenRollen.RolleErmitteln(ObjKatalog.Branche)
-                                Case Globales.BenutzerRolle.Kein,
-                                         Globales.BenutzerRolle.Lesen
+                                Case Globales.BenutzerRolle.Keine,
+                                         Globales.BenutzerRolle.Leser
                                     Bearbeitbar = False
                                     Loeschbar = False
                                     Sperrbar = False
@@ -558,7 +558,7 @@ Public Class KatalogVersionBasisdaten
                 'Status darf nur Super-Status ändern, Release-Manager nur bis Aktuell
                 If Globales.AktuellerBenutzer IsNot Nothing AndAlso
                     ObjKatalog IsNot Nothing AndAlso
-                    Globales.AktuellerBenutzer.BranchenRollen.RolleErmitteln(ObjKatalog.Branche) >= Globales.BenutzerRolle.Releasemanagement Then
+                    Globales.AktuellerBenutzer.BranchenRollen.RolleErmitteln(ObjKatalog.Branche) >= Globales.BenutzerRolle.Chefredakteur Then
                     'Statuswechsel weiterhin nur bis Aktuell möglich
                     Me.CboAktivStatus.Enabled = Loeschbar
                     ' With the Releasemanagement role or higher, the status combo follows
