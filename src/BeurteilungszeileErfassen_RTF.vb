@@ -418,11 +418,11 @@ Partial Public Class BeurteilungszeileErfassen_RTF
         AddHandler BtnRtfGefaehrdungFormatierung.Click, AddressOf AktiveRichtextbox_format_TextFormatierung
         AddHandler BtnRtfSchutzmassnahmenFormatierung.Click, AddressOf AktiveRichtextbox_format_TextFormatierung
         AddHandler BtnRtfInfotexteFormatierung.Click, AddressOf AktiveRichtextbox_format_TextFormatierung
-        ' All four appointment buttons share one handler, which tells them apart by sender.
-        AddHandler BtnMassnahmeMailTo.Click, AddressOf TerminVerschicken
-        AddHandler BtnMassnahmeMailToKalender.Click, AddressOf TerminVerschicken
-        AddHandler BtnWirksamkeitskontrolleMailTo.Click, AddressOf TerminVerschicken
-        AddHandler BtnWirksamkeitskontrolleMailToKalender.Click, AddressOf TerminVerschicken
+        ' All four appointment buttons end in TerminVerschicken, which tells them apart by sender.
+        AddHandler BtnMassnahmeMailTo.Click, AddressOf BtnMassnahmeMailTo_Click
+        AddHandler BtnMassnahmeMailToKalender.Click, AddressOf BtnMassnahmeMailToKalender_Click
+        AddHandler BtnWirksamkeitskontrolleMailTo.Click, AddressOf BtnWirksamkeitskontrolleMailTo_Click
+        AddHandler BtnWirksamkeitskontrolleMailToKalender.Click, AddressOf BtnWirksamkeitskontrolleMailToKalender_Click
 
         AddHandler BtnKiSucheGefaehrdung.Click, AddressOf suchen_Gefaehrdung
         AddHandler BtnKiSucheSchutzmassnahmen.Click, AddressOf suchen_Schutzmassnahme
@@ -437,6 +437,194 @@ Partial Public Class BeurteilungszeileErfassen_RTF
         'Speichern beim Schließen:
         AddHandler Me.FormClosing, AddressOf BeurteilungszeileErfassen_RTF_FormClosing
 
+    End Sub
+
+    Private Sub BilderOeffnen()
+        Bilder_Oeffnen()
+    End Sub
+
+    Private Sub LbBilder_Enter()
+        ErstesBildAuswaehlen()
+    End Sub
+
+    Private Sub BtnBilderNeu_Click()
+        Bilder_Hinzufuegen()
+    End Sub
+
+    Private Sub BtnBilderNeu_KeyUp(sender As Object, e As KeyEventArgs)
+        Bilder_Hinzufuegen_Taste(sender, e)
+    End Sub
+
+    Private Sub BtnBilderBearbeiten_Click()
+        Bilder_Bearbeiten()
+    End Sub
+
+    Private Sub BtnBilderBearbeiten_KeyUp(sender As Object, e As KeyEventArgs)
+        Bilder_Bearbeiten_Taste(sender, e)
+    End Sub
+
+    Private Sub BtnBilderLoeschen_Click()
+        Bilder_Loeschen()
+    End Sub
+
+    Private Sub BtnBilderLoeschen_KeyUp(sender As Object, e As KeyEventArgs)
+        Bilder_Loeschen_Taste(sender, e)
+    End Sub
+
+    Private Sub DokumenteOeffnen()
+        Dokumente_Oeffnen()
+    End Sub
+
+    Private Sub LbDokumente_Enter()
+        ErstesDokumentAuswaehlen()
+    End Sub
+
+    Private Sub BtnDokumenteNeu_Click()
+        Dokumente_Hinzufuegen()
+    End Sub
+
+    Private Sub BtnDokumenteNeu_KeyUp(sender As Object, e As KeyEventArgs)
+        Dokumente_Hinzufuegen_Taste(sender, e)
+    End Sub
+
+    Private Sub BtnDokumenteBearbeiten_Click()
+        Dokumente_Bearbeiten()
+    End Sub
+
+    Private Sub BtnDokumenteBearbeiten_KeyUp(sender As Object, e As KeyEventArgs)
+        Dokumente_Bearbeiten_Taste(sender, e)
+    End Sub
+
+    Private Sub BtnDokumenteLoeschen_Click()
+        Dokumente_Loeschen()
+    End Sub
+
+    Private Sub BtnDokumenteLoeschen_KeyUp(sender As Object, e As KeyEventArgs)
+        Dokumente_Loeschen_Taste(sender, e)
+    End Sub
+
+    Private Sub BtnSpeichern_Click()
+        GefaehrdungszeileSpeichern()
+    End Sub
+
+    Private Sub BtnSpeichern_KeyUp(sender As Object, e As KeyEventArgs)
+        Speichern_Taste(sender, e)
+    End Sub
+
+    Private Sub BtnAbbrechen_Click()
+        GefaehrdungszeileZuruecksetzen()
+    End Sub
+
+    Private Sub BtnAbbrechen_KeyUp(sender As Object, e As KeyEventArgs)
+        Zuruecksetzen_Taste(sender, e)
+    End Sub
+
+    Private Sub BtnSchließen_Click()
+        Schliessen()
+    End Sub
+
+    Private Sub BtnSchließen_KeyUp(sender As Object, e As KeyEventArgs)
+        Schliessen_Taste(sender, e)
+    End Sub
+
+    Private Sub BtnDrucken_Click()
+        GefaehrdungszeileDrucken()
+    End Sub
+
+    Private Sub BtnDrucken_KeyUp(sender As Object, e As KeyEventArgs)
+        Drucken_Taste(sender, e)
+    End Sub
+
+    Private Sub BtnLesezeichenBearbeiten_Click()
+        LesezeichenZuordnen()
+    End Sub
+
+    ''' <summary>
+    ''' Ein Klick auf eine Beschriftung markiert das zugehörige Feld.
+    ''' </summary>
+    Private Sub LabelClick(sender As Object, e As EventArgs)
+        Select Case True
+            Case sender Is LblArbeitsbereich : ArbeitsbereichMarkieren(sender, e)
+            Case sender Is LblArbeitsbedingungen : ArbeitsbeschreibungMarkieren()
+            Case sender Is LblTeilbereich : TeilbereichMarkieren()
+            Case sender Is LblGefaehrdung : GefaehrdungMarkieren()
+            Case sender Is LblInfotexte : InfotexteMarkieren()
+            Case sender Is LblSchutzmassnahmen : SchutzmassnahmenMarkieren()
+            Case sender Is GrpKommentar : KommentarMarkieren()
+            Case sender Is LblMassnahmeBis : MassnahmeTerminMarkieren()
+            Case sender Is LblMassnahmeWer : MassnahmeWerMarkieren()
+            ' DtpMassnahmeWann_Click and CboMassnahmeWer_Click select the Wirksamkeit fields.
+            Case sender Is LblWirksamkeitBis : DtpMassnahmeWann_Click()
+            Case sender Is LblWirksamkeitWer : CboMassnahmeWer_Click()
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Legt eine neue Person an: CboWirksamkeitWer_Click für den Verantwortlichen,
+    ''' CboWirksamkeitWer_EditValueChanged für den Prüfer.
+    ''' </summary>
+    Private Sub BtnPersonalNeu_Click(sender As Object, e As EventArgs)
+        If sender Is BtnVerantwortlicherNeu Then
+            CboWirksamkeitWer_Click()
+        Else
+            CboWirksamkeitWer_EditValueChanged()
+        End If
+    End Sub
+
+    Private Sub TxtBoxDetails_TextChanged()
+        DatenAendern(True)
+    End Sub
+
+    Private Sub RtfBoxDetails_TextChanged()
+        DatenAendern(True)
+    End Sub
+
+    Private Sub RbnMassnahmeWie_CheckedChanged()
+        DatenAendern(True)
+    End Sub
+
+    Private Sub RbnWirksamkeitWie_CheckedChanged()
+        DatenAendern(True)
+    End Sub
+
+    Private Sub DtpBoxDetails_SelectedDateChanged(sender As Object, e As EventArgs)
+        If sender Is DtpMassnahmeWann Then
+            DtpMassnahmeWann_SelectedDataChanged()
+        Else
+            DtpWirksamkeitWann_SelectedDataChanged()
+        End If
+    End Sub
+
+    Private Sub suchen_Gefaehrdung(sender As Object, e As EventArgs)
+        BtnKIsuchenGefaehrdung_Click(sender, e)
+    End Sub
+
+    Private Sub suchen_Schutzmassnahme(sender As Object, e As EventArgs)
+        BtnKIsuchenSchutzmassnahmen_Click(sender, e)
+    End Sub
+
+    Private Sub KI_Chat_Gefaehrdung(sender As Object, e As EventArgs)
+        BtnKIchatGefaehrdung_Click(sender, e)
+    End Sub
+
+    Private Sub KI_Chat_Schutzmassnahmen(sender As Object, e As EventArgs)
+        BtnKIchatSchutzmassnahmen_Click(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Strg+S speichert; Escape schließt über BeurteilungszeileErfassen_RTF_KeyDown.
+    ''' </summary>
+    Private Sub Ctrl_s_KeyDown(sender As Object, e As KeyEventArgs)
+        If e.Control AndAlso e.KeyCode = Keys.S Then GefaehrdungszeileSpeichern()
+        BeurteilungszeileErfassen_RTF_KeyDown(sender, e)
+    End Sub
+
+    Private Sub Ctrl_p_KeyDown(sender As Object, e As KeyEventArgs)
+        If e.Control AndAlso e.KeyCode = Keys.P Then GefaehrdungszeileDrucken()
+    End Sub
+
+    Private Sub BeurteilungszeileErfassen_RTF_FormClosing(sender As Object, e As FormClosingEventArgs)
+        BeurteilungszeileErfassen_RTF_Closing(sender, e)
     End Sub
 
 #End Region
@@ -2075,7 +2263,7 @@ Partial Public Class BeurteilungszeileErfassen_RTF
 
     ''' <summary>
     ''' Every way of closing ends here, including Escape. Unsaved changes lead to a prompt. Without
-    ''' changes, a line in mode Neu returns Cancel and any other mode returns OK.
+    ''' changes, a line in mode Neuanlage returns Cancel and any other mode returns OK.
     ''' </summary>
     Private Sub BeurteilungszeileErfassen_RTF_Closing(sender As Object, e As CancelEventArgs)
         If DatenGeaendert Then
@@ -2094,7 +2282,7 @@ Partial Public Class BeurteilungszeileErfassen_RTF
                     ' set and the close goes ahead with the current DialogResult.
                     e.Cancel = True
             End Select
-        ElseIf AktuellerAnzeigemodus = Globales.Bearbeitungsmodus.Neu Then
+        ElseIf AktuellerAnzeigemodus = Globales.Bearbeitungsmodus.Neuanlage Then
             DialogResult = DialogResult.Cancel
         Else
             DialogResult = DialogResult.OK
