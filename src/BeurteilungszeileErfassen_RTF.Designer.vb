@@ -275,9 +275,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         Me.PnlFelderLinks.Controls.Add(Me.RtfGefaehrdung)
         Me.PnlFelderLinks.Controls.Add(Me.LblRisiko)
         Me.PnlFelderLinks.Controls.Add(Me.RisikoFestlegen1)
-        Me.PnlFelderLinks.BackColor = System.Drawing.Color.FromArgb(CType(CType(250, Byte), Integer), CType(CType(250, Byte), Integer), CType(CType(250, Byte), Integer))
         Me.PnlFelderLinks.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.PnlFelderLinks.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.PnlFelderLinks.Location = New System.Drawing.Point(0, 0)
         Me.PnlFelderLinks.Margin = New System.Windows.Forms.Padding(0)
         Me.PnlFelderLinks.MausradGesperrt = False
@@ -519,9 +517,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         Me.PnlFelderRechts.Controls.Add(Me.GrpMa)
         Me.PnlFelderRechts.Controls.Add(Me.GrpWi)
         Me.PnlFelderRechts.Controls.Add(Me.GrpKommentar)
-        Me.PnlFelderRechts.BackColor = System.Drawing.Color.FromArgb(CType(CType(250, Byte), Integer), CType(CType(250, Byte), Integer), CType(CType(250, Byte), Integer))
         Me.PnlFelderRechts.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.PnlFelderRechts.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.PnlFelderRechts.Location = New System.Drawing.Point(700, 0)
         Me.PnlFelderRechts.Margin = New System.Windows.Forms.Padding(0)
         Me.PnlFelderRechts.MausradGesperrt = False
@@ -881,11 +877,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnBilderNeu
         '
         Me.BtnBilderNeu.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.BtnBilderNeu.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnBilderNeu.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnBilderNeu.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnBilderNeu.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnBilderNeu.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnBilderNeu.Location = New System.Drawing.Point(6, 93)
         Me.BtnBilderNeu.Name = "BtnBilderNeu"
         Me.BtnBilderNeu.Size = New System.Drawing.Size(80, 27)
@@ -897,11 +889,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnBilderBearbeiten
         '
         Me.BtnBilderBearbeiten.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.BtnBilderBearbeiten.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnBilderBearbeiten.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnBilderBearbeiten.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnBilderBearbeiten.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnBilderBearbeiten.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnBilderBearbeiten.Location = New System.Drawing.Point(90, 93)
         Me.BtnBilderBearbeiten.Name = "BtnBilderBearbeiten"
         Me.BtnBilderBearbeiten.Size = New System.Drawing.Size(85, 27)
@@ -913,11 +901,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnBilderLoeschen
         '
         Me.BtnBilderLoeschen.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.BtnBilderLoeschen.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnBilderLoeschen.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnBilderLoeschen.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnBilderLoeschen.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnBilderLoeschen.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnBilderLoeschen.Location = New System.Drawing.Point(179, 93)
         Me.BtnBilderLoeschen.Name = "BtnBilderLoeschen"
         Me.BtnBilderLoeschen.Size = New System.Drawing.Size(80, 27)
@@ -942,11 +926,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnDokumenteNeu
         '
         Me.BtnDokumenteNeu.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.BtnDokumenteNeu.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnDokumenteNeu.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnDokumenteNeu.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnDokumenteNeu.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnDokumenteNeu.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnDokumenteNeu.Location = New System.Drawing.Point(6, 93)
         Me.BtnDokumenteNeu.Name = "BtnDokumenteNeu"
         Me.BtnDokumenteNeu.Size = New System.Drawing.Size(80, 27)
@@ -958,11 +938,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnDokumenteBearbeiten
         '
         Me.BtnDokumenteBearbeiten.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.BtnDokumenteBearbeiten.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnDokumenteBearbeiten.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnDokumenteBearbeiten.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnDokumenteBearbeiten.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnDokumenteBearbeiten.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnDokumenteBearbeiten.Location = New System.Drawing.Point(90, 93)
         Me.BtnDokumenteBearbeiten.Name = "BtnDokumenteBearbeiten"
         Me.BtnDokumenteBearbeiten.Size = New System.Drawing.Size(85, 27)
@@ -974,11 +950,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnDokumenteLoeschen
         '
         Me.BtnDokumenteLoeschen.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.BtnDokumenteLoeschen.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnDokumenteLoeschen.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnDokumenteLoeschen.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnDokumenteLoeschen.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnDokumenteLoeschen.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnDokumenteLoeschen.Location = New System.Drawing.Point(179, 93)
         Me.BtnDokumenteLoeschen.Name = "BtnDokumenteLoeschen"
         Me.BtnDokumenteLoeschen.Size = New System.Drawing.Size(80, 27)
@@ -1015,11 +987,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnVerantwortlicherNeu
         '
         Me.BtnVerantwortlicherNeu.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BtnVerantwortlicherNeu.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnVerantwortlicherNeu.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnVerantwortlicherNeu.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnVerantwortlicherNeu.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnVerantwortlicherNeu.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnVerantwortlicherNeu.Location = New System.Drawing.Point(337, 24)
         Me.BtnVerantwortlicherNeu.Name = "BtnVerantwortlicherNeu"
         Me.BtnVerantwortlicherNeu.Size = New System.Drawing.Size(24, 24)
@@ -1054,11 +1022,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnMassnahmeMailTo
         '
         Me.BtnMassnahmeMailTo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.BtnMassnahmeMailTo.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnMassnahmeMailTo.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnMassnahmeMailTo.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnMassnahmeMailTo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnMassnahmeMailTo.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnMassnahmeMailTo.Location = New System.Drawing.Point(287, 56)
         Me.BtnMassnahmeMailTo.Name = "BtnMassnahmeMailTo"
         Me.BtnMassnahmeMailTo.Size = New System.Drawing.Size(34, 25)
@@ -1070,11 +1034,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnMassnahmeMailToKalender
         '
         Me.BtnMassnahmeMailToKalender.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.BtnMassnahmeMailToKalender.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnMassnahmeMailToKalender.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnMassnahmeMailToKalender.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnMassnahmeMailToKalender.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnMassnahmeMailToKalender.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnMassnahmeMailToKalender.Location = New System.Drawing.Point(325, 56)
         Me.BtnMassnahmeMailToKalender.Name = "BtnMassnahmeMailToKalender"
         Me.BtnMassnahmeMailToKalender.Size = New System.Drawing.Size(36, 25)
@@ -1150,11 +1110,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnPrueferNeu
         '
         Me.BtnPrueferNeu.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BtnPrueferNeu.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnPrueferNeu.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnPrueferNeu.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnPrueferNeu.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnPrueferNeu.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnPrueferNeu.Location = New System.Drawing.Point(337, 24)
         Me.BtnPrueferNeu.Name = "BtnPrueferNeu"
         Me.BtnPrueferNeu.Size = New System.Drawing.Size(24, 24)
@@ -1189,11 +1145,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnWirksamkeitskontrolleMailTo
         '
         Me.BtnWirksamkeitskontrolleMailTo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.BtnWirksamkeitskontrolleMailTo.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnWirksamkeitskontrolleMailTo.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnWirksamkeitskontrolleMailTo.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnWirksamkeitskontrolleMailTo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnWirksamkeitskontrolleMailTo.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnWirksamkeitskontrolleMailTo.Location = New System.Drawing.Point(287, 56)
         Me.BtnWirksamkeitskontrolleMailTo.Name = "BtnWirksamkeitskontrolleMailTo"
         Me.BtnWirksamkeitskontrolleMailTo.Size = New System.Drawing.Size(34, 25)
@@ -1205,11 +1157,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnWirksamkeitskontrolleMailToKalender
         '
         Me.BtnWirksamkeitskontrolleMailToKalender.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.BtnWirksamkeitskontrolleMailToKalender.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnWirksamkeitskontrolleMailToKalender.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnWirksamkeitskontrolleMailToKalender.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnWirksamkeitskontrolleMailToKalender.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnWirksamkeitskontrolleMailToKalender.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnWirksamkeitskontrolleMailToKalender.Location = New System.Drawing.Point(325, 56)
         Me.BtnWirksamkeitskontrolleMailToKalender.Name = "BtnWirksamkeitskontrolleMailToKalender"
         Me.BtnWirksamkeitskontrolleMailToKalender.Size = New System.Drawing.Size(36, 25)
@@ -1304,8 +1252,6 @@ Partial Class BeurteilungszeileErfassen_RTF
         Me.PnlButtonleiste.Controls.Add(Me.BtnSpeichern)
         Me.PnlButtonleiste.Controls.Add(Me.BtnSchließen)
         Me.PnlButtonleiste.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.PnlButtonleiste.BackColor = System.Drawing.Color.FromArgb(CType(CType(250, Byte), Integer), CType(CType(250, Byte), Integer), CType(CType(250, Byte), Integer))
-        Me.PnlButtonleiste.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.PnlButtonleiste.Location = New System.Drawing.Point(12, 744)
         Me.PnlButtonleiste.Margin = New System.Windows.Forms.Padding(0)
         Me.PnlButtonleiste.MausradGesperrt = False
@@ -1316,11 +1262,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnDrucken
         '
         Me.BtnDrucken.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.BtnDrucken.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnDrucken.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnDrucken.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnDrucken.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnDrucken.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnDrucken.Location = New System.Drawing.Point(0, 3)
         Me.BtnDrucken.Name = "BtnDrucken"
         Me.BtnDrucken.Size = New System.Drawing.Size(100, 27)
@@ -1331,11 +1273,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnAbbrechen
         '
         Me.BtnAbbrechen.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BtnAbbrechen.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnAbbrechen.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnAbbrechen.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnAbbrechen.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnAbbrechen.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnAbbrechen.Location = New System.Drawing.Point(929, 3)
         Me.BtnAbbrechen.Name = "BtnAbbrechen"
         Me.BtnAbbrechen.Size = New System.Drawing.Size(100, 27)
@@ -1346,11 +1284,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnSpeichern
         '
         Me.BtnSpeichern.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BtnSpeichern.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnSpeichern.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnSpeichern.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnSpeichern.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnSpeichern.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnSpeichern.Location = New System.Drawing.Point(1034, 3)
         Me.BtnSpeichern.Name = "BtnSpeichern"
         Me.BtnSpeichern.Size = New System.Drawing.Size(100, 27)
@@ -1361,11 +1295,7 @@ Partial Class BeurteilungszeileErfassen_RTF
         'BtnSchließen
         '
         Me.BtnSchließen.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BtnSchließen.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
-        Me.BtnSchließen.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.BtnSchließen.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(201, Byte), Integer))
         Me.BtnSchließen.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BtnSchließen.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BtnSchließen.Location = New System.Drawing.Point(1139, 3)
         Me.BtnSchließen.Name = "BtnSchließen"
         Me.BtnSchließen.Size = New System.Drawing.Size(100, 27)
