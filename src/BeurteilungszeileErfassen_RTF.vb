@@ -1298,7 +1298,7 @@ Partial Public Class BeurteilungszeileErfassen_RTF
             ' Highlighted when this row is the one GefaehrdungszeileSpeichern stored as the last
             ' saved.
             If AngezeigterDatensatz.Id = ConfigurationManager.LetzteGefaehrdungsZeileId Then
-                AllevanLesezeichenSymbolLetzteBearbeitung.Farbe = Farbschema.TORRITORBlau
+                AllevanLesezeichenSymbolLetzteBearbeitung.Farbe = Farbschema.DGUVBlau
             Else
                 AllevanLesezeichenSymbolLetzteBearbeitung.Farbe = AngewendetesFarbschema.TabellenKopf.Hintergrund
             End If
