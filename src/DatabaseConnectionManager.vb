@@ -51,7 +51,7 @@ Public Class DatabaseConnectionManager
             If CurrentConnection Is Nothing OrElse CurrentConnection.State = Data.ConnectionState.Closed Then
 
                 '# 2) Wenn CurrentConnectionSet auch fehlt oder leere Werte hat -> Aus Config lesen
-                If CurrentConnectionSet Is Nothing OrElse CurrentConnectionSet.ConnectionString = "" Or CurrentConnectionSet.ConnectionProvider = "" Then
+                If CurrentConnectionSet Is Nothing OrElse CurrentConnectionSet.ConnectionString = "" OrElse CurrentConnectionSet.ConnectionProvider = "" Then
                         ' Reloaded from configuration when the set is missing or was emptied by
                         ' Clear, as CloseCurrentConnection does.
                         CurrentConnectionSet = DatabaseConnectionManager.GetConnectionSetFromConfiguration()

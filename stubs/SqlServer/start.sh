@@ -3,6 +3,7 @@
 #   start.sh [start|stop|status] [FOLDER]
 # FOLDER (or $GEFBU_SQLSERVER_DIR, default ~/.gefbu-sqlserver) holds the local CA, the "localhost" certificate,
 # the data folder (one SQLite file per database), server.log and server.pid.
+# GEFBU_SQLSERVER_DATABASES (default GefBU_ALLEVAN) names the empty databases made on start when missing.
 # The stand-in listens on 127.0.0.1:${GEFBU_SQLSERVER_PORT:-1433} with SQL login gefbu / GefBU-lokal-2026.
 set -euo pipefail
 ACTION="${1:-start}"
@@ -53,9 +54,14 @@ certificates() {
 }
 
 start() {
+  mkdir -p "$DIR/data"
+  # The empty databases a DBA would have created on the server (default: the program's database).
+  for db in ${GEFBU_SQLSERVER_DATABASES-GefBU_ALLEVAN}; do
+    f="$DIR/data/$(tr '[:upper:]' '[:lower:]' <<<"$db").sqlite"
+    [ -f "$f" ] || : > "$f"
+  done
   if running; then echo "SQL Server stand-in already running (PID $(cat "$PIDFILE"))"; return 0; fi
   certificates
-  mkdir -p "$DIR/data"
   dotnet build "$HERE/SqlServer.vbproj" -c Release -nologo -v q >"$DIR/build.log" 2>&1 || { cat "$DIR/build.log"; exit 1; }
   nohup mono "$HERE/bin/Release/net48/SqlServerStandIn.exe" --port "$PORT" --user "$USER_NAME" --password "$PASSWORD" \
     --data "$DIR/data" --cert "$DIR/server.pfx" --cert-password "$PASSWORD" >>"$DIR/server.log" 2>&1 &
