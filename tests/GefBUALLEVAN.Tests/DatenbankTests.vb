@@ -1,0 +1,48 @@
+Public Class DatenbankTests
+
+    <Fact>
+    Public Sub SchemaWirdAngelegtUndProgrammVerwaltungGespeichertUndGeladen()
+        Testdatenbank.NeueDatenbank(False)
+        Assert.True(DatabaseTools.CheckDatabaseConnection().ToBoolean)
+        Assert.True(DatabaseUpdater.UpdateRequired().ToBoolean)
+        Assert.True(DatabaseUpdater.DoUpdate().ToBoolean)
+        Assert.False(DatabaseUpdater.UpdateRequired().ToBoolean)
+
+        DatabaseConnectionManager.GetCurrentConnection().Open()
+        ' Leere Tabelle: Success Nothing, dann legt das Programm den Datensatz an.
+        Assert.Null(ProgrammVerwaltung.LadenAusDb().Success)
+        ProgrammVerwaltung.KatalogStand = "20261215"
+        Assert.True(ProgrammVerwaltung.SpeichernInDB().ToBoolean)
+        ProgrammVerwaltung.KatalogStand = ""
+        Assert.True(ProgrammVerwaltung.LadenAusDb().ToBoolean)
+        Assert.Equal("20261215", ProgrammVerwaltung.KatalogStand)
+    End Sub
+
+    <Fact>
+    Public Sub PersonWirdGespeichertUndGeladen()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Dim person As New Personal With {.Vorname = "Jürgen", .Nachname = "Weiß", .Funktion = "Sicherheitsfachkraft", .Geburtsdatum = #3/4/1970#}
+        Assert.True(person.SpeichernInDB().ToBoolean)
+        Dim geladen As New Personal(person.Id)
+        Assert.Equal("Weiß", geladen.Nachname)
+        Assert.Equal(#3/4/1970#, geladen.Geburtsdatum.Value)
+        Assert.Equal(person.Uuid, geladen.Uuid)
+    End Sub
+
+    <Fact>
+    Public Sub FalschesPasswortMeldetKeineVerbindung()
+        Testdatenbank.NeueDatenbank(False)
+        Dim passwort = ConfigurationManager.SqlServerAuthPass
+        Try
+            DatabaseConnectionManager.CloseCurrentConnection()
+            ConfigurationManager.SqlServerAuthPass = "falsch"
+            Dim rv = DatabaseTools.CheckDatabaseConnection()
+            Assert.False(rv.ToBoolean)
+            Assert.Contains("Login failed", rv.Message)
+        Finally
+            ConfigurationManager.SqlServerAuthPass = passwort
+            DatabaseConnectionManager.CloseCurrentConnection()
+        End Try
+    End Sub
+
+End Class
