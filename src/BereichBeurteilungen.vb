@@ -5570,6 +5570,10 @@ fertig:
     End Sub
 
     Private Sub Cms_Baum_Opening(sender As Object, e As CancelEventArgs)
+        ' CmsBaum.Show unten löst Opening unter Mono erneut aus: dann nichts tun
+        Static imOeffnen As Boolean
+        If imOeffnen Then Exit Sub
+        imOeffnen = True
         'CMS Baum Einfügen einstellen
         If ZuKopierendeElemente IsNot Nothing Then
             CmsBaum_Einfuegen.Enabled = True
@@ -5597,6 +5601,7 @@ fertig:
         Catch ex As Exception
             NLogger.Log.Error(ex)
         End Try
+        imOeffnen = False
     End Sub
 
 #End Region
