@@ -1,4 +1,4 @@
-Imports Telerik.WinControls
+﻿Imports Telerik.WinControls
 Imports Telerik.WinControls.Data
 Imports Telerik.WinControls.Primitives
 Imports Telerik.WinControls.UI
@@ -127,9 +127,9 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
 #Region "Einfuegen eines Radrows"
 
     ''' <summary>
-    ''' This is Nothing until it is assigned.
+    ''' Starts as an empty list, so ZeilenAnzeigen can clear it on the first pass.
     ''' </summary>
-    Private _AnzuzeigendeZeilen As List(Of KatalogZeile)
+    Private _AnzuzeigendeZeilen As New List(Of KatalogZeile)
 
 #End Region
 
