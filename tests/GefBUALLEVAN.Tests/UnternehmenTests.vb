@@ -1,0 +1,126 @@
+Imports System.Windows.Forms
+
+Public Class UnternehmenTests
+
+    Private Shared Function UnternehmenAnlegen(name As String) As Organisationseinheit
+        Dim u As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Unternehmen, .Bezeichnung1 = name}
+        Assert.True(u.SpeichernInDB(True).ToBoolean, "Unternehmen speichern")
+        Return u
+    End Function
+
+    ' S7: bekannter Benutzer wird angemeldet; unbekannter ohne erlaubte Registrierung scheitert.
+    <Fact>
+    Public Sub AnmeldungAusEinstellungen()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Dim nutzer As Benutzer = Nothing
+        Assert.True(Benutzer.BenutzerAusEinstellungenLaden(nutzer).ToBoolean)
+        Assert.Equal(Benutzer.WindowsLoginNameErmitteln(), nutzer.Benutzername)
+
+        ProgrammVerwaltung.WindowsLoginsSindUsernamen = False
+        ProgrammVerwaltung.BenutzerRegistrierungErlauben = False
+        Try
+            ConfigurationManager.ProgrammBenutzerName = "niemand_" & Guid.NewGuid().ToString("N").Substring(0, 6)
+            nutzer = Nothing
+            Assert.False(Benutzer.BenutzerAusEinstellungenLaden(nutzer).ToBoolean)
+        Finally
+            ProgrammVerwaltung.WindowsLoginsSindUsernamen = True
+            ProgrammVerwaltung.BenutzerRegistrierungErlauben = True
+            ConfigurationManager.ProgrammBenutzerName = Benutzer.WindowsLoginNameErmitteln()
+        End Try
+    End Sub
+
+    ' S9: "Nicht mehr anzeigen" wird beim Schließen in VerborgeneDialoge gemerkt.
+    <Fact>
+    Public Sub HinweisNichtMehrAnzeigenWirdGemerkt()
+        Dim name As String = "TestHinweis" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Assert.False(ConfigurationManager.DialogVerbergen(name))
+        Using hinweis As New HinweisUpdateMitNichtMehrAnzeigen(name, "Das ist neu")
+            hinweis.Show()
+            CType(hinweis.Controls.Find("ChkNichtMehrAnzeigen", True)(0), CheckBox).Checked = True
+            hinweis.Close()
+        End Using
+        Assert.True(ConfigurationManager.DialogVerbergen(name))
+        Assert.False(ConfigurationManager.DialogVerbergen(" "))
+    End Sub
+
+    ' U1: Öffnen setzt das aktuelle Unternehmen und merkt es für den nächsten Start; eine Abteilung ist kein Unternehmen.
+    <Fact>
+    Public Sub UnternehmenOeffnen()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Dim u = UnternehmenAnlegen("Öffnen GmbH")
+        Dim abteilung As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Organisationseinheit,
+                                                       .Bezeichnung1 = "Lager", .OrgIdUnternehmen = u.Id, .OrgIdVater = u.Id}
+        Assert.True(abteilung.SpeichernInDB(True).ToBoolean)
+
+        Using bereich As New BereichUnternehmen
+            Assert.True(bereich.UnternehmenOeffnen(u.Id).ToBoolean)
+            Assert.Equal(u.Id, Globales.AktuellesUnternehmen.Id)
+            Assert.Equal(u.Id, ConfigurationManager.LetztesUnternehmenID)
+            Assert.False(bereich.UnternehmenOeffnen(abteilung.Id).ToBoolean)
+            Assert.Equal(u.Id, Globales.AktuellesUnternehmen.Id)
+        End Using
+    End Sub
+
+    ' U2: Stammdaten speichern legt das Unternehmen an und meldet seine neue Id.
+    <Fact>
+    Public Sub UnternehmenAnlegenUeberStammdaten()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Globales.AktuellesUnternehmen = Nothing
+        Using stammdaten As New BereichUnternehmenStammdaten
+            stammdaten.Initialisieren()
+            Dim neueId As Integer = 0
+            AddHandler stammdaten.NeuesUnternehmenAngelegt, Sub(s, e) neueId = e.OrgIdUnternehmen
+            stammdaten.NeuesUnternehmenKopieAnlegen(New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Unternehmen,
+                                                                                 .Bezeichnung1 = "  Neu AG  ", .Anschrift1 = "Hauptstr. 1"})
+            Assert.True(stammdaten.DatenSpeichern().ToBoolean)
+            Assert.False(stammdaten.DatenGeaendert)
+            Assert.True(neueId > 0)
+            Dim geladen As New Organisationseinheit(neueId)
+            Assert.Equal("Neu AG", geladen.Bezeichnung1)
+            Assert.Equal("Hauptstr. 1", geladen.Anschrift1)
+            Assert.True(geladen.IstUnternehmen)
+        End Using
+    End Sub
+
+    ' U3: Bearbeiten speichert unter derselben Id; Löschen entfernt Unternehmen, Abteilungen und Personal.
+    <Fact>
+    Public Sub UnternehmenBearbeitenUndLoeschen()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Dim u = UnternehmenAnlegen("Alt GmbH")
+        Dim abteilung As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Organisationseinheit,
+                                                       .Bezeichnung1 = "Büro", .OrgIdUnternehmen = u.Id, .OrgIdVater = u.Id}
+        Assert.True(abteilung.SpeichernInDB(True).ToBoolean)
+        Dim person As New Personal With {.UnternehmensId = u.Id, .Vorname = "Eva", .Nachname = "Beispiel"}
+        Assert.True(person.SpeichernInDB().ToBoolean)
+
+        u.Bezeichnung1 = "Neu GmbH"
+        Assert.True(u.SpeichernInDB(False).ToBoolean)
+        Assert.Equal("Neu GmbH", New Organisationseinheit(u.Id).Bezeichnung1)
+
+        Personal.PersonalListeLadenAusDb()
+        Dim zuLoeschen As New Organisationseinheit(u.Id)
+        zuLoeschen.OrganisationseinheitenLaden(True)
+        zuLoeschen.LoeschenRekursiv()
+        Assert.DoesNotContain(Organisationseinheit.ListeLadenAusDB(), Function(o) o.Id = u.Id OrElse o.Id = abteilung.Id)
+        Assert.DoesNotContain(Personal.ListeLadenAusDB(), Function(p) p.Id = person.Id AndAlso Not p.IstGeloescht)
+    End Sub
+
+    ' U4: Personal wird dem Unternehmen zugeordnet gespeichert, geändert und gelöscht.
+    <Fact>
+    Public Sub PersonalPflegen()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Dim u = UnternehmenAnlegen("Personal KG")
+        Dim person As New Personal With {.UnternehmensId = u.Id, .Vorname = "Max", .Nachname = "Muster", .Funktion = "SiFa"}
+        Assert.True(person.SpeichernInDB().ToBoolean)
+        person.Nachname = "Mustermann"
+        Assert.True(person.SpeichernInDB().ToBoolean)
+        Dim geladen As New Personal(person.Id)
+        Assert.Equal("Mustermann", geladen.Nachname)
+        Assert.Equal(u.Id, geladen.UnternehmensId)
+        Assert.Equal("Max Mustermann (SiFa)", geladen.DisplayMember)
+
+        Assert.True(person.LoeschenInDB().ToBoolean)
+        Assert.DoesNotContain(Personal.ListeLadenAusDB(), Function(p) p.Id = person.Id AndAlso Not p.IstGeloescht)
+    End Sub
+
+End Class
