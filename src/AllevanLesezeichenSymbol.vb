@@ -166,15 +166,11 @@ Public Class AllevanHauptMenuRenderer
 
     <DebuggerStepThrough()>
     Protected Overrides Sub OnRenderItemText(ByVal e As ToolStripItemTextRenderEventArgs)
-        ' A disabled item is enabled only while the base renderer draws it, so that it uses the
-        ' scheme colour instead of its own disabled text colour. Enabled must be reset to False
-        ' afterwards.
+        ' A disabled item gets its text drawn directly in the scheme colour instead of the
+        ' renderer's disabled text colour (switching Enabled while painting repaints endlessly).
         If e.Item.Enabled = False Then
 
-            e.Item.Enabled = True
-            e.TextColor = AngewendetesFarbschema.HauptmenueInaktiv.Vordergrund
-            MyBase.OnRenderItemText(e)
-            e.Item.Enabled = False
+            TextRenderer.DrawText(e.Graphics, e.Text, e.TextFont, e.TextRectangle, AngewendetesFarbschema.HauptmenueInaktiv.Vordergrund, e.TextFormat)
         Else
             If e.Item.Selected Then
                 e.TextColor = AngewendetesFarbschema.HauptmenueAngesteuert.Vordergrund

@@ -13,7 +13,7 @@ Partial Class MyApplication
     ''' </summary>
     Private Sub MyApplication_UnhandledException(sender As Object, e As ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
 
-        NLogger.Log.Error(e)
+        NLogger.Log.Error(e.Exception)
 
     End Sub
 
