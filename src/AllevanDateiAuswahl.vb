@@ -329,6 +329,10 @@ Public Class AllevanDateiAuswahl
     ''' read-only.
     ''' </summary>
     Private Sub DateiAuswahlEnter()
+        ' Select löst Enter unter Mono erneut aus: dann nichts tun
+        Static imEnter As Boolean
+        If imEnter Then Exit Sub
+        imEnter = True
 
         If Me.DirektePfadeEingabeErlauben Then
             Me.TxtPfad.Select()
@@ -336,6 +340,7 @@ Public Class AllevanDateiAuswahl
         Else
             Me.BtnAuswahl.Select()
         End If
+        imEnter = False
 
     End Sub
 

@@ -520,7 +520,7 @@ Partial Class BereichBeurteilungen
         Me.BtnDokumenteLeerInfo.Name = "BtnDokumenteLeerInfo"
         Me.BtnDokumenteLeerInfo.Size = New System.Drawing.Size(771, 139)
         Me.BtnDokumenteLeerInfo.TabIndex = 1
-        Me.BtnDokumenteLeerInfo.Text = ""
+        Me.BtnDokumenteLeerInfo.Text = "Zu dieser Organisationseinheit sind noch keine Dokumente erfasst." & vbNewLine & vbNewLine & "Klicken Sie HIER um ein erstes Dokument zu erfassen." & vbNewLine & vbNewLine & "Weitere Dokumente können über [ Dokumente > Neues Dokument anlegen ] erfasst werden."
         Me.BtnDokumenteLeerInfo.UseVisualStyleBackColor = False
         Me.BtnDokumenteLeerInfo.Visible = False
         '
