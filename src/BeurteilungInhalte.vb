@@ -1794,6 +1794,8 @@ Partial Public Class BeurteilungInhalte
                     End Try
                 End If
             Next
+
+            Me.ColsContainer.ResumeLayout()
         Catch ex As Exception
             NLogger.Log.Error(ex)
             ' Any other error stops the rest of the refresh and is shown to the user.
