@@ -1,0 +1,95 @@
+Imports System.Reflection
+
+''' <summary>Testdaten über die Klassen des Programms: ein Unternehmen, eine Beurteilung, Zeilen.</summary>
+Public Module Testdaten
+
+    Public Function UnternehmenAnlegen(name As String) As Organisationseinheit
+        Dim u As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Unternehmen, .Bezeichnung1 = name}
+        Assert.True(u.SpeichernInDB().ToBoolean, "Unternehmen speichern")
+        Return u
+    End Function
+
+    Public Function BeurteilungAnlegen(oe As Organisationseinheit, bezeichnung As String) As GefaehrdungsBeurteilung
+        Dim b As New GefaehrdungsBeurteilung With {.OrgId = oe.Id, .Bezeichnung = bezeichnung}
+        Assert.True(b.SpeichernInDB().ToBoolean, "Beurteilung speichern")
+        Return b
+    End Function
+
+    Public Function ZeileAnlegen(b As GefaehrdungsBeurteilung, text As String, Optional wann As Date? = Nothing, Optional durchgefuehrt As Boolean = False,
+                                 Optional wirksamkeitWann As Date? = Nothing) As GefaehrdungsZeile
+        Dim z As New GefaehrdungsZeile With {.GefaehrdungsbeurteilungId = b.Id, .Gefaehrdung = text, .GefaehrdungTEXT = text,
+                                             .MassnahmeWann = wann, .MassnahmeWie = durchgefuehrt, .WirksamkeitWann = wirksamkeitWann}
+        Assert.True(z.SpeichernInDB().ToBoolean, "Zeile speichern")
+        Return z
+    End Function
+
+    Public Function Feld(Of T)(objekt As Object, name As String) As T
+        Return CType(objekt.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(objekt), T)
+    End Function
+
+    Public Sub Aufrufen(objekt As Object, name As String)
+        objekt.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objekt, Nothing)
+    End Sub
+
+End Module
+
+Public Class DashboardTests
+
+    ' D1: das Dashboard lädt (wie sein Hintergrund-Worker) die Zeilen des gewählten Unternehmens in seine Bereiche.
+    <Fact>
+    Public Sub DashboardVerteiltZeilenDesUnternehmensAufDieBereiche()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Dim u = UnternehmenAnlegen("Dashboard GmbH")
+        Dim b = BeurteilungAnlegen(u, "Lager")
+        Dim ohneTermin = ZeileAnlegen(b, "Stolpern")
+        Dim baldFaellig = ZeileAnlegen(b, "Absturz", Date.Today.AddDays(5))
+        Dim zuPruefen = ZeileAnlegen(b, "Laerm", Date.Today.AddDays(-3), True, Date.Today.AddDays(60))
+        Dim lz As New GefaehrdungsZeileLesezeichen With {.GefaehrdungsZeileId = baldFaellig.Id, .LesezeichenTypId = Globales.BenutzerLesezeichenTypen(0).Id,
+                                                         .BenutzerId = Globales.AktuellerBenutzer.Id, .OrgId = u.Id, .OrgIdUnternehmen = u.Id}
+        Assert.True(lz.SpeichernInDB().ToBoolean)
+        Globales.AktuellesUnternehmen = u
+
+        Using d As New BereichDashboardDashboard
+            d.UnternehmenslisteLaden()
+            Aufrufen(d, "BGW_DatenLaden")
+            Dim termine = Feld(Of List(Of Tuple(Of Date, GefaehrdungsZeile, Integer)))(d, "GefaehrdungszeilenTerminliste")
+            Assert.Equal({baldFaellig.Id}, termine.Select(Function(t) t.Item2.Id))
+            Assert.Equal({ohneTermin.Id}, Feld(Of List(Of GefaehrdungsZeile))(d, "GefaehrdungszeilenMassnahmePlanung").Select(Function(z) z.Id))
+            Assert.Equal({baldFaellig.Id}, Feld(Of List(Of GefaehrdungsZeile))(d, "GefaehrdungszeilenMassnahmeDurchfuehrung").Select(Function(z) z.Id))
+            Assert.Equal({zuPruefen.Id}, Feld(Of List(Of GefaehrdungsZeile))(d, "GefaehrdungszeilenMassnahmeUeberpruefung").Select(Function(z) z.Id))
+            Assert.Equal({baldFaellig.Id}, Feld(Of List(Of GefaehrdungsZeileLesezeichen))(d, "LesezeichenGewaehlterUnternehmen").Select(Function(l) l.GefaehrdungsZeileId))
+        End Using
+    End Sub
+
+    ' Termine: nicht durchgeführte Maßnahmen und ungeprüfte Wirksamkeit, überfällig oder in den nächsten 30 Tagen.
+    <Fact>
+    Public Sub TermineReichenBisDreissigTageUndSchliessenErledigtesAus()
+        Dim b As New GefaehrdungsBeurteilung
+        Assert.True(b.FilterZeileTerminLoeschbestimmung(New GefaehrdungsZeile With {.MassnahmeWann = Date.Today.AddDays(-10)}))
+        Assert.True(b.FilterZeileTerminLoeschbestimmung(New GefaehrdungsZeile With {.MassnahmeWann = Date.Today.AddDays(30)}))
+        Assert.False(b.FilterZeileTerminLoeschbestimmung(New GefaehrdungsZeile With {.MassnahmeWann = Date.Today.AddDays(31)}))
+        Assert.False(b.FilterZeileTerminLoeschbestimmung(New GefaehrdungsZeile With {.MassnahmeWann = Date.Today, .MassnahmeWie = True}))
+        Assert.False(b.FilterZeileTerminLoeschbestimmung(New GefaehrdungsZeile With {.MassnahmeWann = Date.Today, .IstAusgeblendet = True}))
+
+        Assert.True(b.FilterZeileWirksamkeitsterminLoeschbestimmung(New GefaehrdungsZeile With {.WirksamkeitWann = Date.Today.AddDays(30)}))
+        Assert.False(b.FilterZeileWirksamkeitsterminLoeschbestimmung(New GefaehrdungsZeile With {.WirksamkeitWann = Date.Today.AddDays(31)}))
+        Assert.False(b.FilterZeileWirksamkeitsterminLoeschbestimmung(New GefaehrdungsZeile With {.WirksamkeitWann = Date.Today, .WirksamkeitWie = False}))
+        Assert.False(b.FilterZeileWirksamkeitsterminLoeschbestimmung(New GefaehrdungsZeile))
+    End Sub
+
+    ' Planen / Durchführen / Überprüfen: jede offene Zeile steht in genau einem der drei Bereiche.
+    <Fact>
+    Public Sub MassnahmenBereicheTeilenOffeneZeilenAuf()
+        Dim b As New GefaehrdungsBeurteilung
+        Dim bereiche = Function(z As GefaehrdungsZeile) New Boolean() {b.FilterZeileMassnahmePlanLoeschbestimmung(z),
+                                                                      b.FilterZeileMassnahmeDurchfuehrungLoeschbestimmung(z),
+                                                                      b.FilterZeileMassnahmeUeberpruefungLoeschbestimmung(z)}
+        Assert.Equal({True, False, False}, bereiche(New GefaehrdungsZeile))
+        Assert.Equal({False, True, False}, bereiche(New GefaehrdungsZeile With {.MassnahmeWer = 7}))
+        Assert.Equal({False, True, False}, bereiche(New GefaehrdungsZeile With {.MassnahmeWann = Date.Today.AddDays(100)}))
+        Assert.Equal({False, False, True}, bereiche(New GefaehrdungsZeile With {.MassnahmeWie = True}))
+        Assert.Equal({False, False, False}, bereiche(New GefaehrdungsZeile With {.MassnahmeWie = True, .WirksamkeitWie = True}))
+        Assert.Equal({False, False, False}, bereiche(New GefaehrdungsZeile With {.IstAusgeblendet = True}))
+    End Sub
+
+End Class
