@@ -276,6 +276,7 @@ Public Class DruckdialogKatalog
                         Do Until s.IsAlive = True
                         Loop
                         Do Until s.IsAlive = False
+                            Application.DoEvents()
                         Loop
                         Cursor = Cursors.Default
                         If _pdfAusgabe = True AndAlso _abbruch = False Then
@@ -579,7 +580,7 @@ Public Class DruckdialogKatalog
             Dim body As New Text.StringBuilder
             For Each dt As DataTable In _berichtDaten.Tables
                 ' Nur Textspalten ohne RTF: die Klartextfassungen (…TEXT) stehen daneben.
-                Dim spalten = dt.Columns.Cast(Of DataColumn).Where(Function(c) Not dt.Rows.Cast(Of DataRow).Any(Function(dr) dr(c).ToString.StartsWith("{tf"))).ToList
+                Dim spalten = dt.Columns.Cast(Of DataColumn).Where(Function(c) Not dt.Rows.Cast(Of DataRow).Any(Function(dr) dr(c).ToString.StartsWith("{\rtf"))).ToList
                 body.Append("<w:p><w:r><w:t>" & esc(dt.TableName) & "</w:t></w:r></w:p><w:tbl>")
                 body.Append(zeile(spalten.Select(Function(c) CObj(c.ColumnName))))
                 For Each dr As DataRow In dt.Rows
