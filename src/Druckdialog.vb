@@ -372,7 +372,7 @@ Public Class Druckdialog
                     Dim ausgabeThread As New System.Threading.Thread(AddressOf Me.BerichteAusgeben)
                     ausgabeThread.Start()
                     Do : Loop Until ausgabeThread.IsAlive
-                    Do : Application.DoEvents() : Loop While ausgabeThread.IsAlive
+                    Do : Loop While ausgabeThread.IsAlive
                     Me.Cursor = Cursors.Default
 
                     'Info-Meldung anzeigen, wenn alles soweit geklappt hat

@@ -199,7 +199,6 @@ Public Class DruckdialogBeurteilungszeile
 
                     'Abwarten, bis der Thread abgearbeitet wurde
                     Do Until ausgabeThread.IsAlive = False
-                        Application.DoEvents()
                     Loop
 
                     ' The completion message is shown only for PDF output, never after printing.

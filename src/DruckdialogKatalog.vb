@@ -276,7 +276,6 @@ Public Class DruckdialogKatalog
                         Do Until s.IsAlive = True
                         Loop
                         Do Until s.IsAlive = False
-                            Application.DoEvents()
                         Loop
                         Cursor = Cursors.Default
                         If _pdfAusgabe = True AndAlso _abbruch = False Then

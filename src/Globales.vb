@@ -674,9 +674,10 @@ Public Module Globales
     Public Function GetDPIScale() As SizeF
 
         Dim ret As Drawing.SizeF
-        ' 96 dpi is the 100 % baseline, so 144 dpi gives a scale of 1.5. Hauptfenster must already
-        ' exist to create its Graphics.
-        Dim hauptform As Drawing.Graphics = Hauptfenster.CreateGraphics()
+        ' 96 dpi is the 100 % baseline, so 144 dpi gives a scale of 1.5. The screen's Graphics, not
+        ' Hauptfenster's: its default instance is per thread, and a dialog on the print thread would
+        ' build a second main window.
+        Dim hauptform As Drawing.Graphics = Drawing.Graphics.FromHwnd(IntPtr.Zero)
         ret = New SizeF(hauptform.DpiX / 96, hauptform.DpiY / 96)
         Return ret
 
