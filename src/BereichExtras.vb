@@ -76,6 +76,8 @@ Public Class BereichExtras
                 PnlInfo.Collapsed = ConfigurationManager.InfoAnzeigenEinstellungen
                 IstInitialisiert = True
             End If
+            ' Ohne angemeldeten Benutzer meldet man sich in den Benutzereinstellungen an (Login), sonst bearbeitet man dort die eigenen Daten.
+            BereichEinstellungenBenutzer.AnzeigeModus = If(Programm.InitialisierungsErgebnis = False, BereichEinstellungenBenutzer.BereichBenutzerAnzeigeModus.Login, BereichEinstellungenBenutzer.BereichBenutzerAnzeigeModus.Bearbeiten)
             BereichEinstellungenBenutzer.Initialisieren()
             BereichEinstellungenDatenbank.Initialisieren()
             BereichAdministrationAnmeldungAbmeldung.Initialisieren()

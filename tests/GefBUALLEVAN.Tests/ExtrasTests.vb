@@ -1,0 +1,163 @@
+Imports System.IO
+
+''' <summary>
+''' Bereich Extras: Export und Import, Benutzer und Passwörter, Programmverwaltung, Lesezeichentypen, Datenbank.
+''' </summary>
+Public Class ExtrasTests
+
+    Private Shared Function NeueOE(name As String, Optional vater As Organisationseinheit = Nothing) As Organisationseinheit
+        Dim oe As New Organisationseinheit With {.Bezeichnung1 = name}
+        If vater Is Nothing Then
+            oe.OrganisationsTyp = Organisationstyp.Unternehmen
+        Else
+            oe.OrganisationsTyp = Organisationstyp.Organisationseinheit
+            oe.OrgIdUnternehmen = vater.Id
+            oe.OrgIdVater = vater.Id
+        End If
+        Assert.True(oe.SpeichernInDB().ToBoolean, "OE speichern")
+        Return oe
+    End Function
+
+    Private Shared Function Zeilen(sql As String, id As Integer) As Integer
+        Using cmd As New SqlClient.SqlCommand(sql, DatabaseConnectionManager.CurrentConnection)
+            cmd.Parameters.AddWithValue("@Id", id)
+            Return CInt(cmd.ExecuteScalar())
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub ExportierteBeurteilungenLassenSichInAnderesUnternehmenImportieren()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Dim firmaA = NeueOE("Firma A")
+        Dim lager = NeueOE("Lager", firmaA)
+        Dim bu As New GefaehrdungsBeurteilung With {.OrgId = lager.Id, .Bezeichnung = "Staplerbetrieb", .ErgaenzendeAngaben = "Halle 2"}
+        Assert.True(bu.SpeichernInDB().ToBoolean)
+
+        ' X2: die Einheit mit ihren Beurteilungen in eine .oe.vbgx-Datei exportieren
+        Dim ziel = Path.Combine(Path.GetTempPath(), "j18-Export-" & Guid.NewGuid().ToString("N") & ".oe.vbgx")
+        Dim rv = ImExport.Exportieren(ImExport.ImExportObjektTyp.Organisationseinheit, New List(Of ImExportDateiDefinition) From {New ImExportDateiDefinition(New Organisationseinheit(lager.Id))},
+                                      ziel, New ImExportOptionen With {.Namen = True, .Termine = True})
+        Assert.True(rv.ToBoolean, rv.Message)
+        Assert.True(File.Exists(ziel))
+
+        ' X1: Datei lesen wie BereichImport.ImportLesen, Beurteilungen in ein anderes Unternehmen importieren
+        Dim dateien = ImExport.ObjekteZumImportVerfuegbar(ImExport.ImExportObjektTyp.GefaehrdungsBeurteilung, ziel, True)
+        Assert.True(ImExport.InhaltLesen(dateien).ToBoolean)
+        Dim quelle As New Organisationseinheit
+        Assert.True(quelle.ImportAusString(dateien(0).DateiInhalt, ImExport.ImExportObjektTyp.Organisationseinheit, ImExport.ImportAbgleichOption.EinfachImportieren).ToBoolean)
+        Assert.Equal("Lager", quelle.Bezeichnung1)
+        Dim importBUs As New List(Of GefaehrdungsBeurteilung)
+        ImExport.AlleBeurteilungenAusOrganisationseinheiten(importBUs, quelle, True)
+        Assert.Single(importBUs)
+
+        Dim firmaB = NeueOE("Firma B")
+        Dim zielOE = NeueOE("Lager B", firmaB)
+        Globales.AktuellesUnternehmen = New Organisationseinheit(firmaB.Id)
+        rv = New BereichImport().BUsImportieren(zielOE, importBUs)
+        Assert.True(rv.ToBoolean, rv.Message)
+
+        Dim neu = GefaehrdungsBeurteilung.ListeLadenAusDB(zielOE.Id, False)
+        Assert.Single(neu)
+        Assert.Equal("Staplerbetrieb", neu(0).Bezeichnung)
+        Assert.Equal("Halle 2", neu(0).ErgaenzendeAngaben)
+        Assert.NotEqual(bu.Id, neu(0).Id)
+        ' Das Original bleibt unverändert in Firma A.
+        Assert.Single(GefaehrdungsBeurteilung.ListeLadenAusDB(lager.Id, False))
+        Assert.Equal(Zeilen("SELECT COUNT(*) FROM GefaehrdungsZeile WHERE GefaehrdungsBeurteilungId = @Id", bu.Id),
+                     Zeilen("SELECT COUNT(*) FROM GefaehrdungsZeile WHERE GefaehrdungsBeurteilungId = @Id", neu(0).Id))
+    End Sub
+
+    <Fact>
+    Public Sub AnmeldungPrueftPasswortSperreUndLoeschung()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        ' X8: Registrierung speichert das Passwort nur verschlüsselt
+        Dim erika As New Benutzer With {.Benutzername = "erika", .Passwort = Benutzer.PasswortVerschluesseln("geheim1"), .Berechtigung = Globales.BenutzerBerechtigung.Schreiben}
+        Assert.True(erika.SpeichernInDB().ToBoolean)
+        ProgrammVerwaltung.WindowsLoginsSindUsernamen = False
+
+        Assert.True(New Benutzer().LadenAusDB("erika", Benutzer.PasswortVerschluesseln("geheim1"), True).ToBoolean)
+        Assert.False(New Benutzer().LadenAusDB("erika", Benutzer.PasswortVerschluesseln("falsch"), True).ToBoolean)
+        Assert.False(New Benutzer().LadenAusDB("erika", "geheim1", True).ToBoolean, "unverschlüsselt")
+        Dim unbekannt As New Benutzer
+        Assert.False(unbekannt.LadenAusDB("niemand", Benutzer.PasswortVerschluesseln("x"), True).ToBoolean)
+        Assert.Equal(BenutzerLoginStatus.FehlerNichtGefunden, unbekannt.LoginStatus)
+
+        ' Mit Windows-Logins als Benutzernamen zählt das Passwort nur, wo es eingegeben werden kann.
+        ProgrammVerwaltung.WindowsLoginsSindUsernamen = True
+        Assert.True(New Benutzer().LadenAusDB("erika", Benutzer.PasswortVerschluesseln("falsch"), False).ToBoolean)
+        Assert.False(New Benutzer().LadenAusDB("erika", Benutzer.PasswortVerschluesseln("falsch"), True).ToBoolean)
+
+        ' Gesperrte und gelöschte Benutzer kommen nicht herein.
+        erika.IstGesperrt = True
+        Assert.True(erika.SpeichernInDB().ToBoolean)
+        Assert.False(New Benutzer().LadenAusDB("erika", Benutzer.PasswortVerschluesseln("geheim1"), True).ToBoolean)
+        erika.IstGesperrt = False
+        erika.IstGeloescht = True
+        Assert.True(erika.SpeichernInDB().ToBoolean)
+        Assert.False(New Benutzer().LadenAusDB("erika", Benutzer.PasswortVerschluesseln("geheim1"), True).ToBoolean)
+    End Sub
+
+    <Fact>
+    Public Sub AdministratorMeldetSichMitVorgegebenemPasswortAn()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        ' X10: der vorgegebene Administrator ist SuperUser und meldet sich mit "allevan" an, nicht mit anderem.
+        Dim admin As New Benutzer
+        Assert.True(admin.LadenAusDB("Administrator", Benutzer.PasswortVerschluesseln("allevan"), True).ToBoolean)
+        Assert.Equal(Globales.BenutzerBerechtigung.SuperUser, admin.Berechtigung)
+        Assert.False(New Benutzer().LadenAusDB("Administrator", Benutzer.PasswortVerschluesseln("Allevan"), True).ToBoolean)
+        ' Der Windows-Benutzer des Tests ist kein SuperUser.
+        Assert.NotEqual(Globales.BenutzerBerechtigung.SuperUser, Globales.AktuellerBenutzer.Berechtigung)
+    End Sub
+
+    <Fact>
+    Public Sub ProgrammverwaltungBleibtNachNeuemLadenErhalten()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        ' X11
+        ProgrammVerwaltung.WindowsLoginsSindUsernamen = False
+        ProgrammVerwaltung.BenutzerRegistrierungErlauben = False
+        ProgrammVerwaltung.StandardBenutzerBerechtigung = Globales.BenutzerBerechtigung.Lesen
+        Assert.True(ProgrammVerwaltung.SpeichernInDB().ToBoolean)
+        ProgrammVerwaltung.WindowsLoginsSindUsernamen = True
+        ProgrammVerwaltung.BenutzerRegistrierungErlauben = True
+        Assert.True(ProgrammVerwaltung.LadenAusDb().ToBoolean)
+        Assert.False(ProgrammVerwaltung.WindowsLoginsSindUsernamen)
+        Assert.False(ProgrammVerwaltung.BenutzerRegistrierungErlauben)
+        Assert.Equal(Globales.BenutzerBerechtigung.Lesen, ProgrammVerwaltung.StandardBenutzerBerechtigung)
+    End Sub
+
+    <Fact>
+    Public Sub LesezeichentypNameUndFarbeWerdenGespeichert()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        ' X7
+        Dim typ = LesezeichenTyp.ListeLadenAusDB(Globales.AktuellerBenutzer.Id)(0)
+        typ.Bezeichnung = "Dringend"
+        typ.Farbe = Drawing.Color.Blue
+        Assert.True(typ.SpeichernInDB().ToBoolean)
+        Dim neu = LesezeichenTyp.ListeLadenAusDB(Globales.AktuellerBenutzer.Id).Single(Function(t) t.Id = typ.Id)
+        Assert.Equal("Dringend", neu.Bezeichnung)
+        Assert.Equal(Drawing.Color.Blue.ToArgb, neu.Farbe.ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub NeueDatenbankWirdAngelegtUndFalscherServerScheitert()
+        ' X9: eine noch nicht vorhandene Datenbank wird angelegt und erhält das Schema.
+        Testdatenbank.NeueDatenbank()
+        Dim verbindung = DatabaseConnectionManager.GetCurrentConnection()
+        verbindung.Open()
+        Using cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM ProgrammVerwaltung", verbindung)
+            cmd.ExecuteScalar()
+        End Using
+        DatabaseConnectionManager.CloseCurrentConnection()
+
+        ' Ein leerer Servername führt zu keiner Verbindung.
+        Dim server = ConfigurationManager.SqlServerServerName
+        Try
+            ConfigurationManager.SqlServerServerName = ""
+            Assert.ThrowsAny(Of Exception)(Sub() DatabaseConnectionManager.GetCurrentConnection().Open())
+        Finally
+            DatabaseConnectionManager.CloseCurrentConnection()
+            ConfigurationManager.SqlServerServerName = server
+        End Try
+    End Sub
+
+End Class
