@@ -1,0 +1,75 @@
+''' <summary>
+''' Datenbank-Update beim Start (S3), Programm-Updates (S5/X5) gegen den Update-Server-Ersatz
+''' (https://gedoku.beispielverlag.example, stubs/UpdateServer).
+''' </summary>
+Public Class UpdateTests
+
+    <Fact>
+    Public Sub DatenbankUpdateIstNurVorDemSchemaErforderlich()
+        Testdatenbank.NeueDatenbank(schemaAnlegen:=False)
+        Dim vorher = DatabaseUpdater.UpdateRequired(extendedUpdateInfo:=True)
+        Assert.True(vorher.ToBoolean, vorher.Message)
+        Assert.Contains("* ", vorher.Message)
+        Assert.True(DatabaseUpdater.DoUpdate().ToBoolean)
+        Dim nachher = DatabaseUpdater.UpdateRequired()
+        Assert.False(nachher.ToBoolean)
+        Assert.Equal("Kein Datenbank-Update nötig.", nachher.Message)
+    End Sub
+
+    <Fact>
+    Public Sub UpdatePruefungZeigtAngeboteneVersionUndReleaseNotes()
+        Dim rv = Updater.UpdatePruefen(Updater.UpdatePruefoption.MitAusfuehrlichemStatus)
+        Assert.True(rv.ToBoolean, rv.Message)
+        Assert.Contains("Online ist Version 2.0.0.0 verfügbar.", rv.Message)
+        Assert.Equal(Updater.UpdateKomponente.Programm, Updater.UpdateDateiDefinitionen.Single().KomponentenTyp)
+        Assert.True(Updater.UpdateReleaseNotes.ToBoolean)
+        Assert.Contains("Neuerungen in Version 2.0.0.0", Updater.UpdateReleaseNotes.Message)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateSucheImBereichSpeichertPruefdatumUndIntervall()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Using bereich As New BereichAktualisierungen()
+            bereich.Initialisieren()
+            bereich.UpdatesSuchenUndStatusSetzen()
+            CType(bereich.Controls.Find("RbnIntervallWoechentlich", True).Single(), Windows.Forms.RadioButton).Checked = True
+        End Using
+        ProgrammVerwaltung.UpdateGesuchtAm = #01/01/2018#
+        ProgrammVerwaltung.UpdateIntervall = Globales.UpdateIntervall.Manuell
+        Assert.True(ProgrammVerwaltung.LadenAusDb().ToBoolean)
+        Assert.Equal(Date.Today, ProgrammVerwaltung.UpdateGesuchtAm.Date)
+        Assert.Equal(Globales.UpdateIntervall.Woechentlich, ProgrammVerwaltung.UpdateIntervall)
+    End Sub
+
+    <Fact>
+    Public Sub VersionWirdAusDemDateinamenGelesen()
+        Assert.Equal(New Version(2, 0, 0, 0), Updater.VersionAusDateinamen("https://x/updates/GEDOKU_Setup_2.0.0.0.exe"))
+        Assert.Equal(New Version(20, 26, 12, 1), Updater.VersionAusDateinamen("https://x/updates/GEDOKU_Kataloge_20261201.katalog.vbgx"))
+        Assert.Equal(New Version(2, 1, 0, 0), Updater.VersionAusDateinamen("GEDOKU_Setup_21.exe"))
+        Assert.Equal(New Version(0, 0, 0, 0), Updater.VersionAusDateinamen("GEDOKU_Setup_neu.exe"))
+        Assert.True(New Updater.UpdateDateiDefinition With {.VersionNeu = New Version(2, 0, 0, 0), .VersionVorhanden = New Version(1, 9, 9, 9)}.UpdateVorhanden)
+        Assert.False(New Updater.UpdateDateiDefinition With {.VersionNeu = New Version(2, 0, 0, 0), .VersionVorhanden = New Version(2, 0, 0, 0)}.UpdateVorhanden)
+    End Sub
+
+    <Fact>
+    Public Sub AutomatischePruefungFolgtDemIntervall()
+        Dim alt = (ProgrammVerwaltung.UpdateIntervall, ProgrammVerwaltung.UpdateGesuchtAm)
+        Try
+            ProgrammVerwaltung.UpdateGesuchtAm = Date.Today
+            ProgrammVerwaltung.UpdateIntervall = Globales.UpdateIntervall.Manuell
+            Assert.False(Updater.AutomatischPruefen())
+            ProgrammVerwaltung.UpdateIntervall = Globales.UpdateIntervall.Programmstart
+            Assert.True(Updater.AutomatischPruefen())
+            ProgrammVerwaltung.UpdateIntervall = Globales.UpdateIntervall.Woechentlich
+            Assert.False(Updater.AutomatischPruefen())
+            ProgrammVerwaltung.UpdateGesuchtAm = Date.Today.AddDays(-8)
+            Assert.True(Updater.AutomatischPruefen())
+            ProgrammVerwaltung.UpdateIntervall = Globales.UpdateIntervall.Monatlich
+            Assert.Equal(Date.Today.Month <> Date.Today.AddDays(-8).Month, Updater.AutomatischPruefen())
+        Finally
+            ProgrammVerwaltung.UpdateIntervall = alt.Item1
+            ProgrammVerwaltung.UpdateGesuchtAm = alt.Item2
+        End Try
+    End Sub
+
+End Class
