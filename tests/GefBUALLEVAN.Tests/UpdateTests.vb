@@ -29,10 +29,14 @@ Public Class UpdateTests
     <Fact>
     Public Sub UpdateSucheImBereichSpeichertPruefdatumUndIntervall()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        ' In der Netzwerkfassung stellt nur ein Administrator das Intervall ein.
+        Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.SuperUser
         Using bereich As New BereichAktualisierungen()
             bereich.Initialisieren()
             bereich.UpdatesSuchenUndStatusSetzen()
-            CType(bereich.Controls.Find("RbnIntervallWoechentlich", True).Single(), Windows.Forms.RadioButton).Checked = True
+            Dim woechentlich = CType(bereich.Controls.Find("RbnIntervallWoechentlich", True).Single(), Windows.Forms.RadioButton)
+            Assert.True(bereich.Controls.Find("GrpUpdatePruefInterval", True).Single().Enabled)
+            woechentlich.Checked = True
         End Using
         ProgrammVerwaltung.UpdateGesuchtAm = #01/01/2018#
         ProgrammVerwaltung.UpdateIntervall = Globales.UpdateIntervall.Manuell
