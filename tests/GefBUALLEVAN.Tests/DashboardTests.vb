@@ -27,8 +27,8 @@ Public Module Testdaten
         Return CType(objekt.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(objekt), T)
     End Function
 
-    Public Sub Aufrufen(objekt As Object, name As String)
-        objekt.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objekt, Nothing)
+    Public Sub Aufrufen(objekt As Object, name As String, ParamArray argumente As Object())
+        objekt.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objekt, If(argumente.Length = 0, Nothing, argumente))
     End Sub
 
 End Module
@@ -58,6 +58,55 @@ Public Class DashboardTests
             Assert.Equal({baldFaellig.Id}, Feld(Of List(Of GefaehrdungsZeile))(d, "GefaehrdungszeilenMassnahmeDurchfuehrung").Select(Function(z) z.Id))
             Assert.Equal({zuPruefen.Id}, Feld(Of List(Of GefaehrdungsZeile))(d, "GefaehrdungszeilenMassnahmeUeberpruefung").Select(Function(z) z.Id))
             Assert.Equal({baldFaellig.Id}, Feld(Of List(Of GefaehrdungsZeileLesezeichen))(d, "LesezeichenGewaehlterUnternehmen").Select(Function(l) l.GefaehrdungsZeileId))
+        End Using
+    End Sub
+
+    ' D2: ein Klick auf den Link eines Eintrags meldet dessen Zeile und Organisationseinheit an das Hauptfenster weiter.
+    <Fact>
+    Public Sub KlickAufEintragMeldetZeileUndUnternehmen()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Dim u = UnternehmenAnlegen("Sprung KG")
+        Dim z = ZeileAnlegen(BeurteilungAnlegen(u, "Halle"), "Schneiden")
+        Globales.AktuellesUnternehmen = u
+
+        Using d As New BereichDashboardDashboard
+            d.Initialisieren()
+            Aufrufen(d, "BGW_DatenLaden")
+            Aufrufen(d, "BGW_DatenAnzeigen")
+            Dim gemeldet As GefaehrdungsZeile = Nothing, oe As Organisationseinheit = Nothing
+            AddHandler d.GefaehrdungsZeileSollAngezeigtwerden, Sub(zeile, org)
+                                                                   gemeldet = zeile
+                                                                   oe = org
+                                                               End Sub
+            Dim eintrag = Feld(Of List(Of ALLEVANDashboardElement))(d, "dbeMassnahmePlanung")(0)
+            Assert.True(eintrag.Visible)
+            eintrag.GetType().GetMethod("lblLink_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(eintrag, {Nothing, Nothing})
+            Assert.Equal(z.Id, gemeldet.Id)
+            Assert.Equal(u.Id, oe.Id)
+        End Using
+    End Sub
+
+    ' D3: ausgeblendete Bereiche werden mit der Anordnung gespeichert; Zurücksetzen zeigt wieder alle, Laden stellt die gespeicherte her.
+    <Fact>
+    Public Sub AnordnungSpeichernZuruecksetzenUndLaden()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Using d As New BereichDashboardDashboard
+            d.Initialisieren()
+            Dim termine = CType(d.GetType().GetProperty("ChkAnzeigeTermine", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), System.Windows.Forms.CheckBox)
+            termine.Checked = False
+            Dim fenster = CType(d.GetType().GetProperty("dwTermine", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), Telerik.WinControls.UI.Docking.DockWindow)
+            Assert.Equal(Telerik.WinControls.UI.Docking.DockState.Hidden, fenster.DockState)
+            Aufrufen(d, "BtnAnordnungSpeichern_Click", Nothing, EventArgs.Empty)
+            Dim gespeichert = ConfigurationManager.DashboardAnordnung
+
+            Aufrufen(d, "BtnAnordnungZurücksetzen_Click", Nothing, EventArgs.Empty)
+            Assert.True(termine.Checked)
+            Assert.NotEqual(Telerik.WinControls.UI.Docking.DockState.Hidden, fenster.DockState)
+
+            ConfigurationManager.DashboardAnordnung = gespeichert
+            Aufrufen(d, "BtnAnordnungLaden_Click", Nothing, EventArgs.Empty)
+            Assert.False(termine.Checked)
+            Assert.Equal(Telerik.WinControls.UI.Docking.DockState.Hidden, fenster.DockState)
         End Using
     End Sub
 
