@@ -512,8 +512,9 @@ Public Class BereichUnternehmenPersonal
                 PersRow.Cells(ColErsteller.Index).Value = Pers.IstErsteller
                 PersRow.Cells(ColVerantwortlicher.Index).Value = Pers.IstVerantwortlicher
                 PersRow.Cells(ColWirksamkeit.Index).Value = Pers.IstPruefer
-                PersRow.Cells(ColDelete.Index).Value = "Löschen"
+                ' Mono reads a button cell's value through its grid, so the text is set once the row is in the grid.
                 DgvPersonalListe.Rows.Add(PersRow)
+                PersRow.Cells(ColDelete.Index).Value = "Löschen"
             Next
 
             DgvPersonalListe.Sort(ColNachname, System.ComponentModel.ListSortDirection.Ascending)
