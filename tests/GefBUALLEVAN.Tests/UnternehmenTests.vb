@@ -2,6 +2,11 @@ Imports System.Windows.Forms
 
 Public Class UnternehmenTests
 
+    Private Shared Sub Starten()
+        Dim rv = Testdatenbank.ProgrammStarten()
+        Assert.True(rv.ToBoolean, rv.Message)
+    End Sub
+
     Private Shared Function UnternehmenAnlegen(name As String) As Organisationseinheit
         Dim u As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Unternehmen, .Bezeichnung1 = name}
         Assert.True(u.SpeichernInDB(True).ToBoolean, "Unternehmen speichern")
@@ -11,7 +16,7 @@ Public Class UnternehmenTests
     ' S7: bekannter Benutzer wird angemeldet; unbekannter ohne erlaubte Registrierung scheitert.
     <Fact>
     Public Sub AnmeldungAusEinstellungen()
-        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Starten()
         Dim nutzer As Benutzer = Nothing
         Assert.True(Benutzer.BenutzerAusEinstellungenLaden(nutzer).ToBoolean)
         Assert.Equal(Benutzer.WindowsLoginNameErmitteln(), nutzer.Benutzername)
@@ -46,7 +51,7 @@ Public Class UnternehmenTests
     ' U1: Öffnen setzt das aktuelle Unternehmen und merkt es für den nächsten Start; eine Abteilung ist kein Unternehmen.
     <Fact>
     Public Sub UnternehmenOeffnen()
-        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Starten()
         Dim u = UnternehmenAnlegen("Öffnen GmbH")
         Dim abteilung As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Organisationseinheit,
                                                        .Bezeichnung1 = "Lager", .OrgIdUnternehmen = u.Id, .OrgIdVater = u.Id}
@@ -64,7 +69,7 @@ Public Class UnternehmenTests
     ' U2: Stammdaten speichern legt das Unternehmen an und meldet seine neue Id.
     <Fact>
     Public Sub UnternehmenAnlegenUeberStammdaten()
-        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Starten()
         Globales.AktuellesUnternehmen = Nothing
         Using stammdaten As New BereichUnternehmenStammdaten
             stammdaten.Initialisieren()
@@ -72,7 +77,8 @@ Public Class UnternehmenTests
             AddHandler stammdaten.NeuesUnternehmenAngelegt, Sub(s, e) neueId = e.OrgIdUnternehmen
             stammdaten.NeuesUnternehmenKopieAnlegen(New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Unternehmen,
                                                                                  .Bezeichnung1 = "  Neu AG  ", .Anschrift1 = "Hauptstr. 1"})
-            Assert.True(stammdaten.DatenSpeichern().ToBoolean)
+            Dim rv = stammdaten.DatenSpeichern()
+            Assert.True(rv.ToBoolean, rv.Message)
             Assert.False(stammdaten.DatenGeaendert)
             Assert.True(neueId > 0)
             Dim geladen As New Organisationseinheit(neueId)
@@ -85,7 +91,7 @@ Public Class UnternehmenTests
     ' U3: Bearbeiten speichert unter derselben Id; Löschen entfernt Unternehmen, Abteilungen und Personal.
     <Fact>
     Public Sub UnternehmenBearbeitenUndLoeschen()
-        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Starten()
         Dim u = UnternehmenAnlegen("Alt GmbH")
         Dim abteilung As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Organisationseinheit,
                                                        .Bezeichnung1 = "Büro", .OrgIdUnternehmen = u.Id, .OrgIdVater = u.Id}
@@ -108,7 +114,7 @@ Public Class UnternehmenTests
     ' U4: Personal wird dem Unternehmen zugeordnet gespeichert, geändert und gelöscht.
     <Fact>
     Public Sub PersonalPflegen()
-        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Starten()
         Dim u = UnternehmenAnlegen("Personal KG")
         Dim person As New Personal With {.UnternehmensId = u.Id, .Vorname = "Max", .Nachname = "Muster", .Funktion = "SiFa"}
         Assert.True(person.SpeichernInDB().ToBoolean)
@@ -121,6 +127,40 @@ Public Class UnternehmenTests
 
         Assert.True(person.LoeschenInDB().ToBoolean)
         Assert.DoesNotContain(Personal.ListeLadenAusDB(), Function(p) p.Id = person.Id AndAlso Not p.IstGeloescht)
+    End Sub
+
+    ' U6: aktive Musterunternehmen werden in eine .muster.vbgx exportiert und in eine andere Datenbank eingelesen.
+    <Fact>
+    Public Sub MusterExportierenUndImportieren()
+        Starten()
+        Dim muster As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Unternehmen, .Bezeichnung1 = "Muster Bäckerei",
+                                                   .IstMuster = True, .AktivStatusCode = Globales.AktivStatus.Aktuell}
+        Assert.True(muster.SpeichernInDB(True).ToBoolean)
+        Dim entwurf As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Unternehmen, .Bezeichnung1 = "Entwurf", .IstMuster = True}
+        Assert.True(entwurf.SpeichernInDB(True).ToBoolean)
+
+        Dim auswahl = ImExport.MusterZumExportVerfuegbar()
+        Assert.Equal({"Muster Bäckerei"}, auswahl.Select(Function(d) d.Bezeichnung).ToArray())
+        ' Wie MusterExportieren, aber mit vorhandenem Zielordner statt der Ordnerauswahl.
+        Dim ziel As String = IO.Path.Combine(IO.Path.GetTempPath(), "MusterTest_" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        IO.Directory.CreateDirectory(ziel)
+        Dim rv = ImExport.Exportieren(ImExport.ImExportObjektTyp.Muster, auswahl, ziel, New ImExportOptionen())
+        Assert.True(rv.ToBoolean, rv.Message)
+        Dim datei As String = IO.Directory.GetFiles(ziel, "*.muster.vbgx").Single()
+
+        Testdatenbank.NeueDatenbank()
+        DatabaseConnectionManager.GetCurrentConnection().Open()
+        Dim alterPfad As String = ImExport.ImportPfad
+        Try
+            ImExport.ImportPfad = datei
+            Dim import = ImExport.MusterZumImportVerfuegbar(True)
+            Assert.Single(import)
+            Dim rvImport = ImExport.MusterImportieren(import)
+            Assert.True(rvImport.ToBoolean, rvImport.Message)
+        Finally
+            ImExport.ImportPfad = alterPfad
+        End Try
+        Assert.Contains(Organisationseinheit.ListeLadenAusDB(0, 1), Function(o) o.Bezeichnung1 = "Muster Bäckerei" AndAlso o.IstMuster)
     End Sub
 
 End Class
