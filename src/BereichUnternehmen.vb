@@ -86,11 +86,14 @@ Public Class BereichUnternehmen
 
         AddHandler BereichUnternehmenListe1.UnternehmenOeffnen, Sub(id As Integer) UnternehmenOeffnen(id)
         AddHandler BereichUnternehmenMusterListe1.UnternehmenOeffnen, Sub(id As Integer) UnternehmenOeffnen(id)
-        AddHandler BereichUnternehmenListe1.BtnNeuesUnternehmen.Click,
-            Sub()
-                BereichUnternehmenStammdaten1.NeuesUnternehmenErfassen()
-                UnterbereichAnzeigen(MiStammdaten)
-            End Sub
+        ' In der Redaktion legt der Knopf der Musterliste ebenso ein neues Unternehmen an.
+        For Each btnNeu In New Button() {BereichUnternehmenListe1.BtnNeuesUnternehmen, BereichUnternehmenMusterListe1.BtnMuNeu}
+            AddHandler btnNeu.Click,
+                Sub()
+                    BereichUnternehmenStammdaten1.NeuesUnternehmenErfassen()
+                    UnterbereichAnzeigen(MiStammdaten)
+                End Sub
+        Next
 
         AddHandler BereichUnternehmenStammdaten1.NeuesUnternehmenAnlegen, Sub(sender As Object, e As BereichUnternehmenStammdaten.UnternehmenBearbeitenEventArgs) RaiseEvent NeuesUnternehmenAnlegen(Me, e)
         AddHandler BereichUnternehmenStammdaten1.NeuesUnternehmenAngelegt, Sub(sender As Object, e As BereichUnternehmenStammdaten.UnternehmenBearbeitenEventArgs) RaiseEvent NeuesUnternehmenAngelegt(Me, e)
