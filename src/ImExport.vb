@@ -175,7 +175,7 @@ Public Class ImExport
     ''' a version number. A missing comment is only a warning.
     ''' </summary>
     Public Shared Function KatalogeZumExportPruefen() As ReturnValue
-        Dim RV_Result As New ReturnValue(False, "")
+        Dim RV_Result As New ReturnValue(True, "")
 
         Try
             If Not Katalog.Kataloge.Any() Then

@@ -1,0 +1,154 @@
+''' <summary>
+''' Kataloge im Redaktionsmodus (S2, C1-C9): über die Klassen des Programms, auf einer frisch gestarteten Datenbank
+''' mit dem mitgelieferten Katalog.
+''' </summary>
+Public Class KatalogTests
+    Implements IDisposable
+
+    Public Sub New()
+        Dim rv = Testdatenbank.ProgrammStarten()
+        Assert.True(rv.ToBoolean, rv.Message)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Globales.AktuellerBetriebsmodus = Globales.Betriebsmodus.Anwender
+        ConfigurationManager.JV_DEBUG_DEV_redaktionseinstellung_ueberschreiben = False
+        ImExport.ImportPfad = My.Application.Info.DirectoryPath & "\KatalogeUndMuster"
+    End Sub
+
+    Private Shared Function Basiskatalog() As Katalog
+        Return Katalog.ListeLadenAusDB().Single(Function(k) k.Bezeichnung = "Basiskatalog Arbeitsschutz")
+    End Function
+
+    Private Shared Function NeueVersion(kat As Katalog, nummer As String) As KatalogVersion
+        Dim ver As New KatalogVersion With {.KatalogId = kat.Id, .Bezeichnung = kat.Bezeichnung & " " & nummer, .VersionsNummer = nummer,
+                                            .Kommentar = "Test", .AktivStatus = Globales.AktivStatus.Neu}
+        Assert.True(ver.SpeichernInDB().ToBoolean)
+        Return ver
+    End Function
+
+    ' S2: im Redaktionsmodus braucht der Start mindestens einen aktuellen Katalog mit Zeilen.
+    <Fact>
+    Public Sub RedaktionsmodusLaedtNurAktuelleKatalogeUndScheitertOhneKatalog()
+        ' wie mit -REDAKTIONLOKAL: Redaktionsmodus mit den lokalen Datenbankeinstellungen
+        Globales.AktuellerBetriebsmodus = Globales.Betriebsmodus.Redaktion
+        ConfigurationManager.JV_DEBUG_DEV_redaktionseinstellung_ueberschreiben = True
+        Assert.True(Katalog.DatenLaden(True).ToBoolean)
+        Assert.True(Katalog.Daten.Rows.Count > 0)
+        Assert.All(Katalog.Daten.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(1, CInt(r("KatalogVersion_AktivStatusCode"))))
+
+        Testdatenbank.NeueDatenbank()
+        DatabaseConnectionManager.GetCurrentConnection().Open()
+        Assert.False(Katalog.DatenLaden(True).ToBoolean)
+    End Sub
+
+    ' C1: Kataloge und ihre Versionen aus der Datenbank.
+    <Fact>
+    Public Sub KatalogeUndVersionenAnzeigen()
+        Dim kat = Basiskatalog()
+        Assert.Single(kat.KatalogVersionen)
+        Assert.Equal(Globales.AktivStatus.Aktuell, kat.KatalogVersionAktuell.AktivStatus)
+    End Sub
+
+    ' C2: Katalog anlegen, ändern, sperren und löschen.
+    <Fact>
+    Public Sub KatalogAnlegenSperrenLoeschen()
+        Dim kat As New Katalog With {.Bezeichnung = "Brandschutz", .KatalogThema = "Feuer", .KatalogTypCode = 4, .BrancheCode = Globales.Branche.Keine,
+                                     .AktivStatus = Globales.AktivStatus.Neu}
+        Assert.True(kat.SpeichernInDB().ToBoolean)
+        kat.Bezeichnung = "Brandschutz neu"
+        Assert.True(kat.Sperren().ToBoolean)
+        Dim geladen As New Katalog(kat.Id)
+        Assert.Equal("Brandschutz neu", geladen.Bezeichnung)
+        Assert.Equal(Globales.AktuellerBenutzer.Id, geladen.GesperrtDurchBenutzerId)
+        Assert.True(geladen.LoeschenInDB().ToBoolean)
+        Assert.DoesNotContain(Katalog.ListeLadenAusDB(), Function(k) k.Id = kat.Id)
+    End Sub
+
+    ' C3: neue Version, Kopie mit Zeilen; eine Version ohne Katalog wird nicht gespeichert.
+    <Fact>
+    Public Sub VersionAnlegenUndKopieren()
+        Dim kat = Basiskatalog()
+        Dim aktuell = kat.KatalogVersionAktuell
+        aktuell.KatalogZeilenLaden()
+        Dim kopie = aktuell.Copy(True)
+        Assert.False(kopie.SpeichernInDB().ToBoolean)
+        kopie.KatalogId = kat.Id
+        kopie.VersionsNummer = "2"
+        kopie.AktivStatus = Globales.AktivStatus.Neu
+        Assert.True(kopie.SpeichernInDB(True).ToBoolean)
+        Assert.Equal(aktuell.KatalogZeilen.Count, KatalogZeile.ListeLadenAusDB(kopie.Id).Count)
+        Assert.Equal(2, KatalogVersion.ListeLadenAusDB(kat.Id).Count)
+    End Sub
+
+    ' C4: Zeile neu, ändern, löschen.
+    <Fact>
+    Public Sub ZeileAnlegenAendernLoeschen()
+        Dim ver = NeueVersion(Basiskatalog(), "2")
+        Dim zeile As New KatalogZeile With {.KatalogVersionId = ver.Id, .Arbeitsbereich = "Lager", .GefaehrdungTEXT = "Funkenflug"}
+        Assert.True(zeile.SpeichernInDB().ToBoolean)
+        zeile.SchutzmassnahmenTEXT = "Feuerlöscher"
+        Assert.True(zeile.SpeichernInDB().ToBoolean)
+        Assert.Equal("Feuerlöscher", KatalogZeile.ListeLadenAusDB(ver.Id).Single().SchutzmassnahmenTEXT)
+        Assert.True(zeile.LoeschenInDB().ToBoolean)
+        Assert.Empty(KatalogZeile.ListeLadenAusDB(ver.Id))
+    End Sub
+
+    ' C5 + C7: Export der aktuellen Kataloge in eine Datei und Import in eine neue Datenbank mit denselben Zeilen.
+    <Fact>
+    Public Sub ExportUndImportInNeueDatenbank()
+        Katalog.KatalogeLaden()
+        Dim quelle = Basiskatalog()
+        quelle.KatalogVersionAktuell.KatalogZeilenLaden()
+        Dim zeilenVorher = quelle.KatalogVersionAktuell.KatalogZeilen.Select(Function(z) z.Uuid.ToString & z.GefaehrdungTEXT).OrderBy(Function(s) s).ToList()
+        ' KatalogeExportieren fragt per Dialog nach dem Zielordner; hier wird er direkt übergeben.
+        Dim ordner = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        Dim rv = ImExport.Exportieren(ImExport.ImExportObjektTyp.Katalog, ImExport.KatalogeZumExportVerfuegbar(), ordner, New ImExportOptionen())
+        Assert.True(rv.ToBoolean, rv.Message)
+        Dim datei = rv.Message.Trim
+        Assert.True(IO.File.Exists(datei), datei)
+
+        Testdatenbank.NeueDatenbank()
+        DatabaseConnectionManager.GetCurrentConnection().Open()
+        ImExport.ImportPfad = datei
+        Dim auswahl = ImExport.KatalogeZumImportVerfuegbar(True)
+        Assert.Single(auswahl)
+        Assert.True(ImExport.KatalogeImportieren(auswahl).ToBoolean)
+        Dim ziel = Basiskatalog()
+        Dim zeilenNachher = KatalogZeile.ListeLadenAusDB(ziel.KatalogVersionAktuell.Id).Select(Function(z) z.Uuid.ToString & z.GefaehrdungTEXT).OrderBy(Function(s) s).ToList()
+        Assert.Equal(zeilenVorher, zeilenNachher)
+    End Sub
+
+    ' C6: Export prüfen und Versionskommentare ausgeben; zwei aktuelle Versionen sind ein Fehler.
+    <Fact>
+    Public Sub ExportPruefenUndKommentare()
+        Katalog.KatalogeLaden()
+        Assert.True(ImExport.KatalogeZumExportPruefen().ToBoolean)
+        Assert.Contains("Basiskatalog Arbeitsschutz", ImExport.KatalogeZumExportKommentare().Message)
+
+        Dim zweite = NeueVersion(Basiskatalog(), "2")
+        zweite.AktivStatus = Globales.AktivStatus.Aktuell
+        Assert.True(zweite.SpeichernInDB().ToBoolean)
+        Katalog.KatalogeLaden()
+        Dim pruefung = ImExport.KatalogeZumExportPruefen()
+        Assert.False(pruefung.ToBoolean)
+        Assert.Contains("MEHRERE", pruefung.Message)
+    End Sub
+
+    ' Rollen je Branche: ohne Eintrag gilt die Standardrolle, gesetzte Rollen überstehen Speichern und Laden.
+    <Fact>
+    Public Sub BranchenRollenSetzenSpeichernLaden()
+        Dim nutzer = Globales.AktuellerBenutzer
+        Assert.Equal(ProgrammVerwaltung.StandardBenutzerRolle, nutzer.BranchenRollen.RolleErmitteln(Globales.Branche.Kirchen))
+        Assert.Empty(nutzer.BranchenRollen.BranchenErmitteln(Globales.BenutzerRolle.Chefredakteur))
+        Assert.True(nutzer.BranchenRollen.RolleSetzen(Globales.Branche.Kirchen, Globales.BenutzerRolle.Chefredakteur).ToBoolean)
+        Assert.True(nutzer.SpeichernInDB().ToBoolean)
+
+        BenutzerBrancheRolle.BenutzerBrancheRolleListeLadenAusDb()
+        Dim geladen As New BranchenRollen(nutzer.Id)
+        Assert.Equal(Globales.BenutzerRolle.Chefredakteur, geladen.RolleErmitteln(Globales.Branche.Kirchen))
+        Assert.Equal({Globales.Branche.Kirchen}, geladen.BranchenErmitteln(Globales.BenutzerRolle.Chefredakteur).ToArray())
+        Assert.False(New BranchenRollen().RolleSetzen(Globales.Branche.Kirchen, Globales.BenutzerRolle.Redakteur).ToBoolean)
+    End Sub
+
+End Class
