@@ -135,10 +135,12 @@ Public Class KatalogTests
         Assert.Contains("MEHRERE", pruefung.Message)
     End Sub
 
-    ' Rollen je Branche: ohne Eintrag gilt die Standardrolle, gesetzte Rollen überstehen Speichern und Laden.
+    ' Rollen je Branche (Redaktionsrechte): ohne Eintrag gilt die Standardrolle, gesetzte Rollen überstehen Speichern und Laden.
     <Fact>
     Public Sub BranchenRollenSetzenSpeichernLaden()
-        Dim nutzer = Globales.AktuellerBenutzer
+        ' Die Rollen hängen nur im Redaktionsmodus am geladenen Benutzer.
+        Globales.AktuellerBetriebsmodus = Globales.Betriebsmodus.Redaktion
+        Dim nutzer As New Benutzer(Globales.AktuellerBenutzer.Id)
         Assert.Equal(ProgrammVerwaltung.StandardBenutzerRolle, nutzer.BranchenRollen.RolleErmitteln(Globales.Branche.Kirchen))
         Assert.Empty(nutzer.BranchenRollen.BranchenErmitteln(Globales.BenutzerRolle.Chefredakteur))
         Assert.True(nutzer.BranchenRollen.RolleSetzen(Globales.Branche.Kirchen, Globales.BenutzerRolle.Chefredakteur).ToBoolean)
