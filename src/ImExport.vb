@@ -971,7 +971,7 @@ Public Class ImExport
     ''' missing Stand also stops the checks for that company.
     ''' </summary>
     Public Shared Function MusterZumExportPruefen()
-        Dim RV_Result As New ReturnValue(False, "")
+        Dim RV_Result As New ReturnValue(True, "")
 
         Try
             Dim orgns As List(Of Organisationseinheit) = Organisationseinheit.ListeLadenAusDB(0, 1, False, False)

@@ -9,6 +9,12 @@ Public Module Testdatenbank
     Public Function NeueDatenbank(Optional schemaAnlegen As Boolean = True) As String
         Dim name As String = "GefBU_Test_" & Guid.NewGuid().ToString("N").Substring(0, 12)
         DatabaseConnectionManager.CloseCurrentConnection()
+        ' Verbindung wie in den Standardeinstellungen, auch wenn ein früherer Test sie geändert hat.
+        ConfigurationManager.DBTyp = Globales.DatenbankTyp.SqlServer
+        ConfigurationManager.SqlServerServerName = "localhost"
+        ConfigurationManager.SqlServerAuthTrusted = False
+        ConfigurationManager.SqlServerAuthUser = "gefbu"
+        ConfigurationManager.SqlServerAuthPass = "GefBU-lokal-2026"
         ConfigurationManager.SqlServerDBName = name
         Assert.True(DatabaseTools.CreateDatabase().ToBoolean, "Datenbank anlegen")
         If schemaAnlegen Then Assert.True(DatabaseUpdater.DoUpdate().ToBoolean, "Schema anlegen")
