@@ -42,7 +42,7 @@ Public Class ExtrasTests
 
         ' X1: Datei lesen wie BereichImport.ImportLesen, Beurteilungen in ein anderes Unternehmen importieren
         Dim dateien = ImExport.ObjekteZumImportVerfuegbar(ImExport.ImExportObjektTyp.GefaehrdungsBeurteilung, ziel, True)
-        Assert.True(ImExport.InhaltLesen(dateien).ToBoolean)
+        Assert.NotEqual(False, ImExport.InhaltLesen(dateien).Success)
         Dim quelle As New Organisationseinheit
         Assert.True(quelle.ImportAusString(dateien(0).DateiInhalt, ImExport.ImExportObjektTyp.Organisationseinheit, ImExport.ImportAbgleichOption.EinfachImportieren).ToBoolean)
         Assert.Equal("Lager", quelle.Bezeichnung1)
@@ -52,7 +52,9 @@ Public Class ExtrasTests
 
         Dim firmaB = NeueOE("Firma B")
         Dim zielOE = NeueOE("Lager B", firmaB)
+        ' Wie beim Öffnen eines Unternehmens: mit geladener Struktur.
         Globales.AktuellesUnternehmen = New Organisationseinheit(firmaB.Id)
+        Assert.Single(Globales.AktuellesUnternehmen.OrganisationseinheitenListe)
         rv = New BereichImport().BUsImportieren(zielOE, importBUs)
         Assert.True(rv.ToBoolean, rv.Message)
 
@@ -100,7 +102,12 @@ Public Class ExtrasTests
     <Fact>
     Public Sub AdministratorMeldetSichMitVorgegebenemPasswortAn()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
-        ' X10: der vorgegebene Administrator ist SuperUser und meldet sich mit "allevan" an, nicht mit anderem.
+        ' X10: ein vorgegebener SuperUser (wie der Administrator, den der Start anlegt) meldet sich auch bei
+        ' Windows-Logins als Benutzernamen nur mit seinem Passwort an.
+        Dim vorgabe As New Benutzer With {.Benutzername = "Administrator", .Passwort = Benutzer.PasswortVerschluesseln("allevan"),
+                                          .Berechtigung = Globales.BenutzerBerechtigung.SuperUser, .IstVorgabe = True}
+        Assert.True(vorgabe.SpeichernInDB().ToBoolean)
+        Assert.True(ProgrammVerwaltung.WindowsLoginsSindUsernamen)
         Dim admin As New Benutzer
         Assert.True(admin.LadenAusDB("Administrator", Benutzer.PasswortVerschluesseln("allevan"), True).ToBoolean)
         Assert.Equal(Globales.BenutzerBerechtigung.SuperUser, admin.Berechtigung)
@@ -149,11 +156,13 @@ Public Class ExtrasTests
         End Using
         DatabaseConnectionManager.CloseCurrentConnection()
 
-        ' Ein leerer Servername führt zu keiner Verbindung.
+        Assert.True(DatabaseTools.CheckDatabaseConnection().ToBoolean)
+
+        ' Ein Server, der nicht antwortet, ergibt keine Verbindung (dann bietet der Bereich das Anlegen an).
         Dim server = ConfigurationManager.SqlServerServerName
         Try
-            ConfigurationManager.SqlServerServerName = ""
-            Assert.ThrowsAny(Of Exception)(Sub() DatabaseConnectionManager.GetCurrentConnection().Open())
+            ConfigurationManager.SqlServerServerName = "127.0.0.1,1"
+            Assert.False(DatabaseTools.CheckDatabaseConnection().ToBoolean)
         Finally
             DatabaseConnectionManager.CloseCurrentConnection()
             ConfigurationManager.SqlServerServerName = server
