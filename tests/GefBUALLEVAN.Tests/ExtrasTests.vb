@@ -169,4 +169,25 @@ Public Class ExtrasTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub RollenJeBrancheWerdenMitDemBenutzerGespeichert()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        ' X12: "Rolle generell übernehmen" und einzelne Branchen, gespeichert mit dem Benutzer.
+        Dim redakteur As New Benutzer With {.Benutzername = "redakteur", .Passwort = Benutzer.PasswortVerschluesseln("x"), .Berechtigung = Globales.BenutzerBerechtigung.Schreiben}
+        Assert.True(redakteur.SpeichernInDB().ToBoolean)
+        redakteur.BranchenRollen = New BranchenRollen(redakteur.Id)
+        Assert.True(redakteur.BranchenRollen.RollenSetzen(Globales.BenutzerRolle.Redakteur, True).ToBoolean)
+        Assert.True(redakteur.BranchenRollen.RolleSetzen(Globales.Branche.Bildungseinrichtungen, Globales.BenutzerRolle.Keine).ToBoolean)
+        ' Benutzer.SpeichernInDB ruft dies im Redaktionsmodus auf (nur dort gibt es die Benutzerverwaltung).
+        Assert.True(redakteur.BranchenRollen.SpeichernInDB().ToBoolean)
+
+        BenutzerBrancheRolle.BenutzerBrancheRolleListeLadenAusDb()
+        Dim geladen As New BranchenRollen(redakteur.Id)
+        Assert.Equal(Globales.BenutzerRolle.Keine, geladen.RolleErmitteln(Globales.Branche.Bildungseinrichtungen))
+        Assert.Equal(Globales.BenutzerRolle.Redakteur, geladen.RolleErmitteln(Globales.Branche.Keine))
+        Assert.Equal([Enum].GetValues(GetType(Globales.Branche)).Length, BenutzerBrancheRolle.ListeLadenAusDB(redakteur.Id).Count)
+        ' Ohne Eintrag gilt die Standardrolle.
+        Assert.Equal(ProgrammVerwaltung.StandardBenutzerRolle, New BranchenRollen(redakteur.Id + 1).RolleErmitteln(Globales.Branche.Keine))
+    End Sub
+
 End Class
