@@ -22,7 +22,36 @@ Partial Class BereichAdministrationBenutzerVerwaltung
         components = New ComponentModel.Container()
         BereichAdministrationBenutzerBrancheRolle1 = New BereichAdministrationBenutzerBrancheRolle()
         BereichAdministrationAnmeldung1 = New BereichAdministrationAnmeldung()
+        PnlAuswahl = New Panel()
+        LblBenutzer = New Label()
+        CboBenutzer = New AllevanComboBox()
+        PnlAuswahl.SuspendLayout()
         SuspendLayout()
+        ' 
+        ' PnlAuswahl
+        ' 
+        PnlAuswahl.Controls.Add(LblBenutzer)
+        PnlAuswahl.Controls.Add(CboBenutzer)
+        PnlAuswahl.Dock = DockStyle.Top
+        PnlAuswahl.Name = "PnlAuswahl"
+        PnlAuswahl.Size = New Size(700, 40)
+        PnlAuswahl.TabIndex = 0
+        ' 
+        ' LblBenutzer
+        ' 
+        LblBenutzer.Location = New Point(7, 12)
+        LblBenutzer.Name = "LblBenutzer"
+        LblBenutzer.Size = New Size(80, 20)
+        LblBenutzer.Text = "Benutzer:"
+        ' 
+        ' CboBenutzer
+        ' 
+        CboBenutzer.DropDownStyle = ComboBoxStyle.DropDownList
+        CboBenutzer.FlatStyle = FlatStyle.Flat
+        CboBenutzer.Location = New Point(90, 8)
+        CboBenutzer.Name = "CboBenutzer"
+        CboBenutzer.Size = New Size(300, 24)
+        CboBenutzer.TabIndex = 1
         ' 
         ' BereichAdministrationBenutzerBrancheRolle1
         ' 
@@ -48,11 +77,16 @@ Partial Class BereichAdministrationBenutzerVerwaltung
         AutoScaleMode = AutoScaleMode.Dpi
         Controls.Add(BereichAdministrationAnmeldung1)
         Controls.Add(BereichAdministrationBenutzerBrancheRolle1)
+        Controls.Add(PnlAuswahl)
         Name = "BereichAdministrationBenutzerVerwaltung"
         Size = New Size(700, 400)
+        PnlAuswahl.ResumeLayout(False)
         ResumeLayout(False)
     End Sub
 
     Friend WithEvents BereichAdministrationBenutzerBrancheRolle1 As BereichAdministrationBenutzerBrancheRolle
     Friend WithEvents BereichAdministrationAnmeldung1 As BereichAdministrationAnmeldung
+    Friend WithEvents PnlAuswahl As Panel
+    Friend WithEvents LblBenutzer As Label
+    Friend WithEvents CboBenutzer As AllevanComboBox
 End Class

@@ -18,6 +18,7 @@ Public Class BereichAdministrationBenutzerVerwaltung
             If IstInitialisiert = False Then
                 Init()
                 BereichAdministrationAnmeldung1.Initialisieren()
+                AddHandler CboBenutzer.SelectionChangeCommitted, Sub() BenutzerAnzeigen()
                 AddHandler Me.VisibleChanged, Sub()
                                                   If Me.Visible = True Then LoginOderInhalteAnzeigen()
                                               End Sub
@@ -34,10 +35,20 @@ Public Class BereichAdministrationBenutzerVerwaltung
         ' Anmeldung und Inhalte füllen beide den Bereich, die Reihenfolge entscheidet über die Sichtbarkeit.
         If Globales.AktuellerBenutzer IsNot Nothing AndAlso Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.SuperUser Then
             BereichAdministrationAnmeldung1.SendToBack()
-            If BereichAdministrationBenutzerBrancheRolle1.IsHandleCreated Then BereichAdministrationBenutzerBrancheRolle1.DatenLaden()
+            ' Auswahl der Benutzer, deren Rollen je Branche bearbeitet werden.
+            Dim gewaehlt As Benutzer = TryCast(CboBenutzer.SelectedItem, Benutzer)
+            CboBenutzer.DisplayMember = "Benutzername"
+            CboBenutzer.DataSource = Benutzer.BenutzerListe.Where(Function(b) Not b.IstGeloescht).ToList
+            If gewaehlt IsNot Nothing Then CboBenutzer.SelectedItem = CType(CboBenutzer.DataSource, List(Of Benutzer)).FirstOrDefault(Function(b) b.Id = gewaehlt.Id)
+            BenutzerAnzeigen()
         Else
             BereichAdministrationAnmeldung1.BringToFront()
         End If
+    End Sub
+
+    Private Sub BenutzerAnzeigen()
+        BereichAdministrationBenutzerBrancheRolle1.AngezeigterBenutzer = TryCast(CboBenutzer.SelectedItem, Benutzer)
+        If BereichAdministrationBenutzerBrancheRolle1.IsHandleCreated Then BereichAdministrationBenutzerBrancheRolle1.DatenLaden()
     End Sub
 
 End Class

@@ -49,8 +49,6 @@ Public Class BereichExtras
             BereichAdministrationProgrammVerwaltung.Initialisieren()
             BereichAdministrationBenutzerVerwaltung.Initialisieren()
 
-            ' Die Rollen je Branche gelten nur für die Kataloge der Redaktion.
-            MiAdministrationBenutzerVerwaltung.Visible = (Globales.AktuellerBetriebsmodus = Globales.Betriebsmodus.Redaktion)
             For Each mi As ToolStripMenuItem In MsMenueExtras.Items
                 mi.Enabled = True
             Next
@@ -78,6 +76,8 @@ Public Class BereichExtras
             End If
             ' Ohne angemeldeten Benutzer meldet man sich in den Benutzereinstellungen an (Login), sonst bearbeitet man dort die eigenen Daten.
             BereichEinstellungenBenutzer.AnzeigeModus = If(Programm.InitialisierungsErgebnis = False, BereichEinstellungenBenutzer.BereichBenutzerAnzeigeModus.Login, BereichEinstellungenBenutzer.BereichBenutzerAnzeigeModus.Bearbeiten)
+            ' Die Rollen je Branche gelten nur für die Kataloge der Redaktion.
+            MiAdministrationBenutzerVerwaltung.Visible = (Globales.AktuellerBetriebsmodus = Globales.Betriebsmodus.Redaktion)
             BereichEinstellungenBenutzer.Initialisieren()
             BereichEinstellungenDatenbank.Initialisieren()
             BereichAdministrationAnmeldungAbmeldung.Initialisieren()

@@ -102,11 +102,8 @@ Public Class ExtrasTests
     <Fact>
     Public Sub AdministratorMeldetSichMitVorgegebenemPasswortAn()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
-        ' X10: ein vorgegebener SuperUser (wie der Administrator, den der Start anlegt) meldet sich auch bei
-        ' Windows-Logins als Benutzernamen nur mit seinem Passwort an.
-        Dim vorgabe As New Benutzer With {.Benutzername = "Administrator", .Passwort = Benutzer.PasswortVerschluesseln("allevan"),
-                                          .Berechtigung = Globales.BenutzerBerechtigung.SuperUser, .IstVorgabe = True}
-        Assert.True(vorgabe.SpeichernInDB().ToBoolean)
+        ' X10: der Administrator, den der Start anlegt, meldet sich auch bei Windows-Logins als Benutzernamen
+        ' nur mit seinem Passwort an.
         Assert.True(ProgrammVerwaltung.WindowsLoginsSindUsernamen)
         Dim admin As New Benutzer
         Assert.True(admin.LadenAusDB("Administrator", Benutzer.PasswortVerschluesseln("allevan"), True).ToBoolean)

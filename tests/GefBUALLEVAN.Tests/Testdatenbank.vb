@@ -27,6 +27,9 @@ Public Module Testdatenbank
     Public Function ProgrammStarten() As ReturnValue
         NeueDatenbank()
         DatabaseConnectionManager.GetCurrentConnection().Open()
+        ' Der Administrator zuerst, wie beim Start des Programms: er bekommt die Id 1.
+        Benutzer.Administrator.Id = 0
+        Assert.True(Benutzer.Administrator.SpeichernInDB().ToBoolean, "Administrator anlegen")
         Dim nutzer As New Benutzer With {.Benutzername = Benutzer.WindowsLoginNameErmitteln(), .Passwort = Benutzer.PasswortVerschluesseln(""),
                                          .Berechtigung = Globales.BenutzerBerechtigung.Schreiben}
         Assert.True(nutzer.SpeichernInDB().ToBoolean, "Benutzer anlegen")
