@@ -66,6 +66,21 @@ Public Class ZeilenTests
         Assert.Equal(Globales.AktuelleBeurteilung.Id, New GefaehrdungsZeile(c.Id).GefaehrdungsbeurteilungId)
     End Sub
 
+    ' Z1-Z4: nach dem Anzeigen der Zeilen reichen die Spalten über die ganze Höhe der Ansicht
+    <Fact>
+    Public Sub SpaltenFuellenNachDemAnzeigenDieHoeheDerAnsicht()
+        Dim inhalte = InhalteOeffnen()
+        inhalte.ParentForm.Show()
+        LeereZeile(inhalte)
+        Application.DoEvents()
+        Dim spalten = CType(Element(inhalte, "ColsContainer"), Control)
+        Assert.True(spalten.Height > 200)
+        For Each name In {"col00_ZeilenAktion", "col04_Gefaehrdung"}
+            Assert.True(spalten.Controls(name).Height >= spalten.Height - 4, name & ": " & spalten.Controls(name).Height)
+        Next
+        inhalte.ParentForm.Close()
+    End Sub
+
     ' Z1
     <Fact>
     Public Sub KatalogzeilenErsetzenDieLeereGeklickteZeile()
