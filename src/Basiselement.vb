@@ -41,6 +41,22 @@ Public Class Basiselement
     End Sub
 
     ''' <summary>
+    ''' Färbt ein Untermenü nach dem Farbschema und hebt den gewählten Eintrag hervor (Nothing: keinen).
+    ''' </summary>
+    Protected Sub UntermenueHervorheben(menue As MenuStrip, menuItem As ToolStripMenuItem)
+        ' Läuft schon im Konstruktor dieser Klasse, bevor abgeleitete Bereiche ihr Menü erzeugt haben.
+        If menue Is Nothing Then Return
+        menue.BackColor = Globales.AngewendetesFarbschema.UntermenueAktivierbar.Hintergrund
+        For Each Menueelement As ToolStripMenuItem In menue.Items
+            Dim farben = If(Menueelement.Enabled, Globales.AngewendetesFarbschema.UntermenueAktivierbar, Globales.AngewendetesFarbschema.UntermenueInaktiv)
+            If Menueelement Is menuItem Then farben = Globales.AngewendetesFarbschema.UntermenueAusgewaehlt
+            Menueelement.Font = New System.Drawing.Font(Menueelement.Font, farben.Schriftformat)
+            Menueelement.BackColor = farben.Hintergrund
+            Menueelement.ForeColor = farben.Vordergrund
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Liefert eine Liste aller Controls bis zur gewünschten Verschachtelungstiefe
     ''' </summary>
     ''' <param name="list">optional. Bereits erstellte Liste</param>

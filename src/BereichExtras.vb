@@ -151,23 +151,13 @@ Public Class BereichExtras
     End Sub
 
     Private Sub HighlightMenuItem(menuItem As ToolStripMenuItem)
-        For Each Menueelement As ToolStripMenuItem In MsMenueExtras.Items
-            Dim farben = If(Menueelement.Enabled, Globales.AngewendetesFarbschema.UntermenueAktivierbar, Globales.AngewendetesFarbschema.UntermenueInaktiv)
-            If Menueelement Is menuItem Then farben = Globales.AngewendetesFarbschema.UntermenueAusgewaehlt
-            Menueelement.Font = New System.Drawing.Font(Menueelement.Font, farben.Schriftformat)
-            Menueelement.BackColor = farben.Hintergrund
-            Menueelement.ForeColor = farben.Vordergrund
-        Next
+        UntermenueHervorheben(MsMenueExtras, menuItem)
         AktivesMenueelement = menuItem
     End Sub
 
     Protected Overrides Sub FarbschemaAnwenden()
         MyBase.FarbschemaAnwenden()
-        ' Läuft schon im Konstruktor von Basiselement, bevor das Menü erzeugt ist.
-        If MsMenueExtras IsNot Nothing Then
-            MsMenueExtras.BackColor = Globales.AngewendetesFarbschema.UntermenueAktivierbar.Hintergrund
-            HighlightMenuItem(AktivesMenueelement)
-        End If
+        UntermenueHervorheben(MsMenueExtras, AktivesMenueelement)
     End Sub
 
 #End Region

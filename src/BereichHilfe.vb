@@ -70,22 +70,13 @@ Public Class BereichHilfe
     End Sub
 
     Private Sub HighlightMenuItem(menuItem As ToolStripMenuItem)
-        For Each Menueelement As ToolStripMenuItem In MsMenueHilfe.Items
-            Dim farben = If(Menueelement Is menuItem, Globales.AngewendetesFarbschema.UntermenueAusgewaehlt, Globales.AngewendetesFarbschema.UntermenueAktivierbar)
-            Menueelement.Font = New System.Drawing.Font(Menueelement.Font, farben.Schriftformat)
-            Menueelement.BackColor = farben.Hintergrund
-            Menueelement.ForeColor = farben.Vordergrund
-        Next
+        UntermenueHervorheben(MsMenueHilfe, menuItem)
         AktivesMenueelement = menuItem
     End Sub
 
     Protected Overrides Sub FarbschemaAnwenden()
         MyBase.FarbschemaAnwenden()
-        ' Läuft schon im Konstruktor von Basiselement, bevor das Menü erzeugt ist.
-        If MsMenueHilfe IsNot Nothing Then
-            MsMenueHilfe.BackColor = Globales.AngewendetesFarbschema.UntermenueAktivierbar.Hintergrund
-            HighlightMenuItem(AktivesMenueelement)
-        End If
+        UntermenueHervorheben(MsMenueHilfe, AktivesMenueelement)
     End Sub
 
 End Class

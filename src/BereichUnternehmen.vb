@@ -232,23 +232,13 @@ Public Class BereichUnternehmen
     End Function
 
     Private Sub HighlightMenuItem(menuItem As ToolStripMenuItem)
-        For Each Menueelement As ToolStripMenuItem In MsMenueUnternehmen.Items
-            Dim farben = If(Menueelement.Enabled, Globales.AngewendetesFarbschema.UntermenueAktivierbar, Globales.AngewendetesFarbschema.UntermenueInaktiv)
-            If Menueelement Is menuItem Then farben = Globales.AngewendetesFarbschema.UntermenueAusgewaehlt
-            Menueelement.Font = New System.Drawing.Font(Menueelement.Font, farben.Schriftformat)
-            Menueelement.BackColor = farben.Hintergrund
-            Menueelement.ForeColor = farben.Vordergrund
-        Next
+        UntermenueHervorheben(MsMenueUnternehmen, menuItem)
         AktivesMenueelement = menuItem
     End Sub
 
     Protected Overrides Sub FarbschemaAnwenden()
         MyBase.FarbschemaAnwenden()
-        ' Läuft schon im Konstruktor von Basiselement, bevor das Menü erzeugt ist.
-        If MsMenueUnternehmen IsNot Nothing Then
-            MsMenueUnternehmen.BackColor = Globales.AngewendetesFarbschema.UntermenueAktivierbar.Hintergrund
-            HighlightMenuItem(AktivesMenueelement)
-        End If
+        UntermenueHervorheben(MsMenueUnternehmen, AktivesMenueelement)
     End Sub
 
 #End Region
