@@ -35,6 +35,9 @@ Public Class AllevanDashboardPaginator
                 ' When the count shrinks, the current page is pulled down to it. For example, page
                 ' 5 with a new count of 3 becomes page 3, and a count of 0 gives "Seite 0 von 0".
                 _AktuelleSeite = _AnzahlSeiten
+            ElseIf _AktuelleSeite = 0 AndAlso _AnzahlSeiten > 0 Then
+                'Nach einer leeren Liste (Seite 0) wieder auf der ersten Seite beginnen
+                _AktuelleSeite = 1
             End If
             'Pfeile steuern
             If AnzahlSeiten > 1 Then

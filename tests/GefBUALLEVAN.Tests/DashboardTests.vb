@@ -110,6 +110,33 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ' Seiten: zehn Einträge je Seite; nach einem leeren Bereich (Seite 0 von 0) beginnt er wieder auf Seite 1.
+    <Fact>
+    Public Sub BereichZeigtZehnEintraegeJeSeiteUndBeginntNachLeeremBereichAufSeiteEins()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Dim u = UnternehmenAnlegen("Seiten GmbH")
+        Globales.AktuellesUnternehmen = u
+
+        Using d As New BereichDashboardDashboard
+            d.Initialisieren()
+            Dim seiten = CType(d.GetType().GetProperty("AllevanDashboardPaginatorMassnahmePlanung", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), AllevanDashboardPaginator)
+            Dim sichtbar = Function() Feld(Of List(Of ALLEVANDashboardElement))(d, "dbeMassnahmePlanung").Where(Function(e) e.Visible).Count()
+            Aufrufen(d, "BGW_DatenLaden")
+            Aufrufen(d, "BGW_DatenAnzeigen")
+            Assert.Equal({0, 0, 0}, {seiten.AktuelleSeite, seiten.AnzahlSeiten, sichtbar()})
+
+            Dim b = BeurteilungAnlegen(u, "Halle")
+            For i = 1 To 11
+                ZeileAnlegen(b, "Gefahr " & i)
+            Next
+            Aufrufen(d, "BGW_DatenLaden")
+            Aufrufen(d, "BGW_DatenAnzeigen")
+            Assert.Equal({1, 2, 10}, {seiten.AktuelleSeite, seiten.AnzahlSeiten, sichtbar()})
+            Aufrufen(seiten, "PFOnBtnSeiteWeiterClick")
+            Assert.Equal({2, 1}, {seiten.AktuelleSeite, sichtbar()})
+        End Using
+    End Sub
+
     ' Termine: nicht durchgeführte Maßnahmen und ungeprüfte Wirksamkeit, überfällig oder in den nächsten 30 Tagen.
     <Fact>
     Public Sub TermineReichenBisDreissigTageUndSchliessenErledigtesAus()
