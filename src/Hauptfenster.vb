@@ -409,6 +409,7 @@ Public Class Hauptfenster
                                             Me.BereichBeurteilungen1.ExpandiereKnotenNachOrgId(orgEinheit.Id)
                                             'Beurteilung laden (wegen BUG#191)
                                             If Me.BereichBeurteilungen1.BeurteilungOeffnen(gefaehrdungsZeile.GefaehrdungsbeurteilungId).Success.GetValueOrDefault() Then
+                                                Me.BereichBeurteilungen1.BeurteilungBearbeiten(Me.BereichBeurteilungen1.BearbeitungsModus)
                                                 ' Must run before the index loop, which reads
                                                 ' AnzeigenAlle to decide whether hidden rows count.
                                                 ' After this the target row is always counted.

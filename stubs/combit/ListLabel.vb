@@ -239,7 +239,14 @@ Namespace combit.Reporting
         Private Shared Function Einzeilig(wert As Object) As String
             If wert Is Nothing OrElse IsDBNull(wert) Then Return ""
             If TypeOf wert Is Byte() Then Return "[" & DirectCast(wert, Byte()).Length & " Bytes]"
-            Return String.Join(" ", wert.ToString().Split({vbCrLf, vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
+            Dim text = wert.ToString()
+            ' Rich-text fields are printed with their text, as the renderer would format them.
+            If text.StartsWith("{\rtf") Then
+                Using rtf As New RichTextBox With {.Rtf = text}
+                    text = rtf.Text
+                End Using
+            End If
+            Return String.Join(" ", text.Split({vbCrLf, vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
         End Function
     End Class
 
