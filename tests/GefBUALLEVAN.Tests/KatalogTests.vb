@@ -27,6 +27,13 @@ Public Class KatalogTests
         Return ver
     End Function
 
+    ''' <summary>Nicht öffentliche Eigenschaft eines Objekts (oder statische eines Typs) lesen.</summary>
+    Private Shared Function Element(obj As Object, name As String) As Object
+        Const flags = Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static
+        Dim typ = If(TypeOf obj Is Type, CType(obj, Type), obj.GetType())
+        Return typ.GetProperty(name, flags).GetValue(If(TypeOf obj Is Type, Nothing, obj))
+    End Function
+
     ' S2: im Redaktionsmodus braucht der Start mindestens einen aktuellen Katalog mit Zeilen.
     <Fact>
     Public Sub RedaktionsmodusLaedtNurAktuelleKatalogeUndScheitertOhneKatalog()
@@ -133,6 +140,26 @@ Public Class KatalogTests
         Dim pruefung = ImExport.KatalogeZumExportPruefen()
         Assert.False(pruefung.ToBoolean)
         Assert.Contains("MEHRERE", pruefung.Message)
+    End Sub
+
+    ' C9: der Filter der Kataloge blendet Zeilen ohne den Suchtext oder ohne Kommentar aus; zurückgesetzt bleiben alle.
+    <Fact>
+    Public Sub ZeilenNachTextUndKommentarFiltern()
+        ' Der Filter liest seine Werte aus dem Filterbereich des Hauptfensters (Standardinstanz des Programms).
+        Dim formulare = Element(GetType(Katalog).Assembly.GetType("GefBU_ALLEVAN.My.MyProject"), "Forms")
+        Dim filter = CType(Element(Element(Element(formulare, "Hauptfenster"), "BereichKataloge1"), "Filter"), BereichKatalogeFilter)
+        Dim zeilen = KatalogZeile.ListeLadenAusDB(Basiskatalog().KatalogVersionAktuell.Id)
+        zeilen(1).Kommentar = "geprüft"
+        filter.Initialisieren()
+        Assert.Equal(zeilen, FilterAuswertung.KatalogFilter.KatalogZeilenFiltern(zeilen))
+
+        CType(Element(filter, "TxtFilterSuche"), AllevanTextbox).Text = "Notfall"
+        filter.FilterSetzen()
+        Assert.Equal({"Erste Hilfe"}, FilterAuswertung.KatalogFilter.KatalogZeilenFiltern(zeilen).Select(Function(z) z.Arbeitsumgebung))
+        filter.FilterZuruecksetzen()
+        CType(Element(filter, "ChkFilterNurMitKommentaren"), AllevanCheckBox).Checked = True
+        Assert.Equal({zeilen(1)}, FilterAuswertung.KatalogFilter.KatalogZeilenFiltern(zeilen))
+        filter.FilterZuruecksetzen()
     End Sub
 
     ' Rollen je Branche (Redaktionsrechte): ohne Eintrag gilt die Standardrolle, gesetzte Rollen überstehen Speichern und Laden.
