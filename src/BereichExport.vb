@@ -148,6 +148,7 @@ Public Class BereichExport
         Me.DgvDatensatzAuswahl_BUs.AutoGenerateColumns = False
         Me.DgvDatensatzAuswahl_BUs.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         Me.DgvDatensatzAuswahl_BUs.EditMode = DataGridViewEditMode.EditProgrammatically
+        Me.ColAuswahl.ReadOnly = True ' Mono schaltet das Häkchen sonst selbst zusätzlich um
         Me.DgvDatensatzAuswahl_BUs.MultiSelect = False
         Me.DgvDatensatzAuswahl_BUs.StandardTab = True
         Me.DgvDatensatzAuswahl_BUs.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.None

@@ -469,6 +469,7 @@ Public Class BereichImport
         ' The check column is never edited by the grid itself. The MouseClick and KeyUp handlers
         ' toggle the value and refresh the import button, which a direct cell edit would not do.
         DgvDatensatzAuswahl.EditMode = DataGridViewEditMode.EditProgrammatically
+        ColAuswahl.ReadOnly = True ' Mono schaltet das Häkchen sonst selbst zusätzlich um
         DgvDatensatzAuswahl.MultiSelect = False
         DgvDatensatzAuswahl.StandardTab = True
 
