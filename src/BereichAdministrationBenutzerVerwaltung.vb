@@ -19,6 +19,9 @@ Public Class BereichAdministrationBenutzerVerwaltung
                 Init()
                 BereichAdministrationAnmeldung1.Initialisieren()
                 AddHandler CboBenutzer.SelectionChangeCommitted, Sub() BenutzerAnzeigen()
+                ' Benutzername ist ein Feld, keine Eigenschaft, deshalb zeigt die Auswahl ihn über Format an.
+                CboBenutzer.FormattingEnabled = True
+                AddHandler CboBenutzer.Format, Sub(s As Object, e As ListControlConvertEventArgs) e.Value = CType(e.ListItem, Benutzer).Benutzername
                 AddHandler Me.VisibleChanged, Sub()
                                                   If Me.Visible = True Then LoginOderInhalteAnzeigen()
                                               End Sub
@@ -37,7 +40,6 @@ Public Class BereichAdministrationBenutzerVerwaltung
             BereichAdministrationAnmeldung1.SendToBack()
             ' Auswahl der Benutzer, deren Rollen je Branche bearbeitet werden.
             Dim gewaehlt As Benutzer = TryCast(CboBenutzer.SelectedItem, Benutzer)
-            CboBenutzer.DisplayMember = "Benutzername"
             CboBenutzer.DataSource = Benutzer.BenutzerListe.Where(Function(b) Not b.IstGeloescht).ToList
             If gewaehlt IsNot Nothing Then CboBenutzer.SelectedItem = CType(CboBenutzer.DataSource, List(Of Benutzer)).FirstOrDefault(Function(b) b.Id = gewaehlt.Id)
             BenutzerAnzeigen()
