@@ -78,6 +78,8 @@ Public Class BereichAdministrationBenutzerBrancheRolle
 
             LblBezeichnung.Text = "Kein Benutzer geladen."
 
+            ' Mono verlässt sonst beim Leeren die aktuelle Zelle einer schon entfernten Zeile und bricht ab.
+            DgvBenutzerBrancheRolle.CurrentCell = Nothing
             DgvBenutzerBrancheRolle.Rows.Clear()
 
             If AngezeigterBenutzer IsNot Nothing Then
