@@ -187,4 +187,31 @@ Public Class ExtrasTests
         Assert.Equal(ProgrammVerwaltung.StandardBenutzerRolle, New BranchenRollen(redakteur.Id + 1).RolleErmitteln(Globales.Branche.Keine))
     End Sub
 
+    <Fact>
+    Public Sub AllgemeineEinstellungenVergessenDasLetzteUnternehmenBeimAbwaehlen()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        ' X6: gespeichert wie mit BtnOK; eine abgewählte Wiederöffnung vergisst das Unternehmen, eine gezeigte Spalte behält ihren Wert.
+        ConfigurationManager.LetztesUnternehmenOeffnen = True
+        ConfigurationManager.LetztesUnternehmenID = 7
+        ConfigurationManager.SpalteAnzeigenAnhaenge = 3
+        Try
+            Using f As New Windows.Forms.Form
+                Dim bereich As New BereichEinstellungenAllgemein
+                f.Controls.Add(bereich)
+                bereich.Initialisieren()
+                CType(bereich.Controls.Find("ChkLetztesUnternehmen", True)(0), Windows.Forms.CheckBox).Checked = False
+                CType(bereich.Controls.Find("ChkSpalteRisiko", True)(0), Windows.Forms.CheckBox).Checked = False
+                Assert.True(bereich.DatenSpeichern().ToBoolean)
+            End Using
+            Assert.False(ConfigurationManager.LetztesUnternehmenOeffnen)
+            Assert.Equal(-1, ConfigurationManager.LetztesUnternehmenID)
+            Assert.Equal(0, ConfigurationManager.SpalteAnzeigenRisiko)
+            Assert.Equal(3, ConfigurationManager.SpalteAnzeigenAnhaenge)
+        Finally
+            ConfigurationManager.LetztesUnternehmenOeffnen = True
+            ConfigurationManager.SpalteAnzeigenRisiko = 1
+            ConfigurationManager.SpalteAnzeigenAnhaenge = 1
+        End Try
+    End Sub
+
 End Class
