@@ -214,4 +214,34 @@ Public Class ExtrasTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ImportVerlangtSchreibrechtUndKeinMuster()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        ' X1: die Berechtigungsprüfung des Importbereichs sperrt Dateiauswahl und Import für Leser und in Mustern.
+        Globales.AktuellesUnternehmen = New Organisationseinheit(NeueOE("Firma Import").Id)
+        Dim berechtigung = Globales.AktuellerBenutzer.Berechtigung
+        Try
+            Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.Schreiben
+            Using f As New Windows.Forms.Form
+                Dim bereich As New BereichImport
+                f.Controls.Add(bereich)
+                bereich.Initialisieren()
+                Dim auswahl = bereich.Controls.Find("ImportDateiAuswahl", True)(0)
+                Assert.True(auswahl.Enabled)
+                Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.Lesen
+                bereich.AnzeigeUmschalten()
+                Assert.False(auswahl.Enabled)
+                Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.Schreiben
+                Globales.AktuellesUnternehmen.IstMuster = True
+                bereich.AnzeigeUmschalten()
+                Assert.False(auswahl.Enabled)
+                Globales.AktuellesUnternehmen.IstMuster = False
+                bereich.AnzeigeUmschalten()
+                Assert.True(auswahl.Enabled)
+            End Using
+        Finally
+            Globales.AktuellerBenutzer.Berechtigung = berechtigung
+        End Try
+    End Sub
+
 End Class
