@@ -1163,7 +1163,10 @@ Public Class BereichImport
                                 End If
                             End If
 
-                            For Each OE In listeMasterOEs
+                            ' Die gewählte Einheit selbst gehört dazu; die Liste eines Unternehmens enthält schon die Dokumente aller seiner Einheiten.
+                            Dim dokumentOEs As New List(Of Organisationseinheit) From {MaskeImportOEZuZielOE}
+                            If Not MaskeImportOEZuZielOE.IstUnternehmen Then dokumentOEs.AddRange(listeMasterOEs)
+                            For Each OE In dokumentOEs
                                 Dim ZieldateiSubOrdner = "_ExterneDateien"
                                 OE.OrganisationsDokumente = Nothing
                                 For Each OrgDokument As OrganisationsDokument In OE.OrganisationsDokumente
