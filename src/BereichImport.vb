@@ -1125,10 +1125,14 @@ Public Class BereichImport
                     Next
                 End If
 
+                ' Die gewählte Einheit selbst gehört dazu; die Liste eines Unternehmens enthält schon die Dokumente aller seiner Einheiten.
+                Dim dokumentOEs As New List(Of Organisationseinheit) From {MaskeImportOEZuZielOE}
+                If Not MaskeImportOEZuZielOE.IstUnternehmen Then dokumentOEs.AddRange(listeMasterOEs)
                 If ImportDateianhangBehandlung = ImportDateiBehandlung.LinksEntfernen Then
-                    'löschen der Anhänge, falls gewünscht
-                    For Each OE In listeMasterOEs
-                        OE.OrganisationsDokumente.Clear()
+                    'löschen der Anhänge, falls gewünscht (sie sind schon gespeichert)
+                    For Each OE In dokumentOEs
+                        OE.OrganisationsDokumente = Nothing
+                        OE.OrganisationsDokumente.ForEach(Sub(d) d.LoeschenInDB())
                     Next
                 End If
 
@@ -1163,9 +1167,6 @@ Public Class BereichImport
                                 End If
                             End If
 
-                            ' Die gewählte Einheit selbst gehört dazu; die Liste eines Unternehmens enthält schon die Dokumente aller seiner Einheiten.
-                            Dim dokumentOEs As New List(Of Organisationseinheit) From {MaskeImportOEZuZielOE}
-                            If Not MaskeImportOEZuZielOE.IstUnternehmen Then dokumentOEs.AddRange(listeMasterOEs)
                             For Each OE In dokumentOEs
                                 Dim ZieldateiSubOrdner = "_ExterneDateien"
                                 OE.OrganisationsDokumente = Nothing
