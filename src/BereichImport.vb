@@ -469,6 +469,7 @@ Public Class BereichImport
         ' The check column is never edited by the grid itself. The MouseClick and KeyUp handlers
         ' toggle the value and refresh the import button, which a direct cell edit would not do.
         DgvDatensatzAuswahl.EditMode = DataGridViewEditMode.EditProgrammatically
+        ColAuswahl.ReadOnly = True ' Mono schaltet das Häkchen sonst selbst zusätzlich um
         DgvDatensatzAuswahl.MultiSelect = False
         DgvDatensatzAuswahl.StandardTab = True
 
@@ -1124,10 +1125,14 @@ Public Class BereichImport
                     Next
                 End If
 
+                ' Die gewählte Einheit selbst gehört dazu; die Liste eines Unternehmens enthält schon die Dokumente aller seiner Einheiten.
+                Dim dokumentOEs As New List(Of Organisationseinheit) From {MaskeImportOEZuZielOE}
+                If Not MaskeImportOEZuZielOE.IstUnternehmen Then dokumentOEs.AddRange(listeMasterOEs)
                 If ImportDateianhangBehandlung = ImportDateiBehandlung.LinksEntfernen Then
-                    'löschen der Anhänge, falls gewünscht
-                    For Each OE In listeMasterOEs
-                        OE.OrganisationsDokumente.Clear()
+                    'löschen der Anhänge, falls gewünscht (sie sind schon gespeichert)
+                    For Each OE In dokumentOEs
+                        OE.OrganisationsDokumente = Nothing
+                        OE.OrganisationsDokumente.ForEach(Sub(d) d.LoeschenInDB())
                     Next
                 End If
 
@@ -1162,7 +1167,7 @@ Public Class BereichImport
                                 End If
                             End If
 
-                            For Each OE In listeMasterOEs
+                            For Each OE In dokumentOEs
                                 Dim ZieldateiSubOrdner = "_ExterneDateien"
                                 OE.OrganisationsDokumente = Nothing
                                 For Each OrgDokument As OrganisationsDokument In OE.OrganisationsDokumente

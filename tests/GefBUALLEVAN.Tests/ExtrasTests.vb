@@ -187,4 +187,61 @@ Public Class ExtrasTests
         Assert.Equal(ProgrammVerwaltung.StandardBenutzerRolle, New BranchenRollen(redakteur.Id + 1).RolleErmitteln(Globales.Branche.Keine))
     End Sub
 
+    <Fact>
+    Public Sub AllgemeineEinstellungenVergessenDasLetzteUnternehmenBeimAbwaehlen()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        ' X6: gespeichert wie mit BtnOK; eine abgewählte Wiederöffnung vergisst das Unternehmen, eine gezeigte Spalte behält ihren Wert.
+        ConfigurationManager.LetztesUnternehmenOeffnen = True
+        ConfigurationManager.LetztesUnternehmenID = 7
+        ConfigurationManager.SpalteAnzeigenAnhaenge = 3
+        Try
+            Using f As New Windows.Forms.Form
+                Dim bereich As New BereichEinstellungenAllgemein
+                f.Controls.Add(bereich)
+                bereich.Initialisieren()
+                CType(bereich.Controls.Find("ChkLetztesUnternehmen", True)(0), Windows.Forms.CheckBox).Checked = False
+                CType(bereich.Controls.Find("ChkSpalteRisiko", True)(0), Windows.Forms.CheckBox).Checked = False
+                Assert.True(bereich.DatenSpeichern().ToBoolean)
+            End Using
+            Assert.False(ConfigurationManager.LetztesUnternehmenOeffnen)
+            Assert.Equal(-1, ConfigurationManager.LetztesUnternehmenID)
+            Assert.Equal(0, ConfigurationManager.SpalteAnzeigenRisiko)
+            Assert.Equal(3, ConfigurationManager.SpalteAnzeigenAnhaenge)
+        Finally
+            ConfigurationManager.LetztesUnternehmenOeffnen = True
+            ConfigurationManager.SpalteAnzeigenRisiko = 1
+            ConfigurationManager.SpalteAnzeigenAnhaenge = 1
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImportVerlangtSchreibrechtUndKeinMuster()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        ' X1: die Berechtigungsprüfung des Importbereichs sperrt Dateiauswahl und Import für Leser und in Mustern.
+        Globales.AktuellesUnternehmen = New Organisationseinheit(NeueOE("Firma Import").Id)
+        Dim berechtigung = Globales.AktuellerBenutzer.Berechtigung
+        Try
+            Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.Schreiben
+            Using f As New Windows.Forms.Form
+                Dim bereich As New BereichImport
+                f.Controls.Add(bereich)
+                bereich.Initialisieren()
+                Dim auswahl = bereich.Controls.Find("ImportDateiAuswahl", True)(0)
+                Assert.True(auswahl.Enabled)
+                Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.Lesen
+                bereich.AnzeigeUmschalten()
+                Assert.False(auswahl.Enabled)
+                Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.Schreiben
+                Globales.AktuellesUnternehmen.IstMuster = True
+                bereich.AnzeigeUmschalten()
+                Assert.False(auswahl.Enabled)
+                Globales.AktuellesUnternehmen.IstMuster = False
+                bereich.AnzeigeUmschalten()
+                Assert.True(auswahl.Enabled)
+            End Using
+        Finally
+            Globales.AktuellerBenutzer.Berechtigung = berechtigung
+        End Try
+    End Sub
+
 End Class
