@@ -717,13 +717,15 @@ Public Class KatalogSucheFormular
 
     Private Sub Katalog_FormClosing(sender As Object, e As CancelEventArgs)
         NLogger.Log.Trace("")
-        ' Closing is always cancelled and the window is only hidden. The shared instance keeps its
-        ' data and filters, and the old search text is left selected for the next showing.
+        ' The window is only hidden; closing is cancelled when it was shown non-modal (a modal
+        ' dialog is hidden, not disposed, anyway, and a cancelled modal close leaves the other
+        ' windows disabled under Mono). The shared instance keeps its data and filters, and the
+        ' old search text is left selected for the next showing.
         KatalogSucheWizardAnzeigen(False)
         TxtSucheText.EditBox.Select()
         TxtSucheText.EditBox.SelectAll()
         Me.Visible = False
-        e.Cancel = True
+        e.Cancel = Not Me.Modal
     End Sub
 
 #Region "Katalogdaten filtern"
