@@ -205,6 +205,25 @@ Public Class ZeilenTests
         Assert.Equal(Drawing.RotateFlipType.Rotate90FlipNone, bilder(0).BildAusrichtung)
     End Sub
 
+    ' E3: Dokument im Editor anhängen, ändern und die Zuordnung wieder aufheben
+    <Fact>
+    Public Sub DokumentWirdMitDerZeileGespeichertGeaendertUndEntfernt()
+        Dim inhalte = InhalteOeffnen()
+        Dim z = LeereZeile(inhalte)
+        Dim editor As New BeurteilungszeileErfassen_RTF(z)
+        Dim doku As New GefaehrdungsDokument With {.Bezeichnung = "Anweisung", .Pfad = "/tmp/Betriebsanweisung.txt", .GefaehrdungszeileId = z.Id}
+        editor.AngezeigterDatensatz.GefaehrdungsDokumente.Add(doku)
+        Aufrufen(editor, "GefaehrdungszeileSpeichern")
+        doku.Bezeichnung = "Prüfprotokoll"
+        Aufrufen(editor, "GefaehrdungszeileSpeichern")
+        Dim dokumente = GefaehrdungsDokument.ListeLadenAusDB(z.Id)
+        Assert.Single(dokumente)
+        Assert.Equal("Prüfprotokoll", dokumente(0).Bezeichnung)
+        doku.LoeschenVorgemerkt = True
+        Aufrufen(editor, "GefaehrdungszeileSpeichern")
+        Assert.Empty(GefaehrdungsDokument.ListeLadenAusDB(z.Id))
+    End Sub
+
     ' E4: Termin als Kalenderdatei; ohne Datum keine Datei
     <Fact>
     Public Sub TerminWirdAlsIcsDateiGeschrieben()
