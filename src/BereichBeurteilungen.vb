@@ -902,6 +902,8 @@ Partial Public Class BereichBeurteilungen
     End Sub
     Private Sub bju(sender As Object, e As BeurteilungBearbeitetEventArgs)
         BeurteilungenLadenUndAnzeigen(True)
+        ' Mit gefüllten Pflichtfeldern wird der Inhalt wählbar (Assistent Schritt 6).
+        Steuerungsmenu.BtnInhalte.Enabled = BeurteilungKopfzeile1.PflichtfelderGefuellt(False)
     End Sub
     Private Sub bjw(sender As Object, e As BeurteilungBearbeitetEventArgs)
         BeurteilungSchliessen()
