@@ -154,9 +154,9 @@ Public Class BereichUnternehmenPersonal
         NLogger.Log.Trace("")
         If HandleEvents Then
             ' A row whose status is still empty after an edit is marked EDIT so the save loop
-            ' writes it.
+            ' writes it; a row without Id is new (Mono drops the NEW set while it was the input row).
             If IstDBNull(DgvPersonalListe.Rows(e.RowIndex).Cells(ColStatus.Index).Value, "").ToString.Trim = "" Then
-                DgvPersonalListe.Rows(e.RowIndex).Cells(ColStatus.Index).Value = "EDIT"
+                DgvPersonalListe.Rows(e.RowIndex).Cells(ColStatus.Index).Value = If(DgvPersonalListe.Rows(e.RowIndex).Cells(ColId.Index).Value Is Nothing, "NEW", "EDIT")
             End If
 
             'Es von Änderung der Daten ausgehen, falls irgendein Wert geändert wurde 
@@ -482,6 +482,10 @@ Public Class BereichUnternehmenPersonal
         Try
             HandleEvents = False
             DgvPersonalListe.AutoGenerateColumns = False
+            ' The edited cell is left first (its rows are cleared anyway): Mono cannot commit an Anrede
+            ' edit and its Rows.Clear keeps the removed cell as current cell, which a later click trips on.
+            DgvPersonalListe.CancelEdit()
+            DgvPersonalListe.CurrentCell = Nothing
             DgvPersonalListe.Rows.Clear()
             'Erste Zeile initialiseren 
             DgvPersonalListe_ErsteZeileInitialisieren()
