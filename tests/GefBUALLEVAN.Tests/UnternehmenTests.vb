@@ -129,6 +129,29 @@ Public Class UnternehmenTests
         Assert.DoesNotContain(Personal.ListeLadenAusDB(), Function(p) p.Id = person.Id AndAlso Not p.IstGeloescht)
     End Sub
 
+    ' U5: die Schnelleingabe legt die Person beim aktuellen Unternehmen an; nie berührte Felder bleiben leer.
+    <Fact>
+    Public Sub PersonSchnellAnlegen()
+        Starten()
+        Dim u = UnternehmenAnlegen("Schnell GmbH")
+        Globales.AktuellesUnternehmen = u
+        Using eingabe As New BereichUnternehmenPersonalEingabe
+            CType(eingabe.Controls.Find("TxtVorname", True)(0), AllevanTextbox).Text = "nicht geändert"
+            CType(eingabe.Controls.Find("TxtNachname", True)(0), AllevanTextbox).Text = "Hof"
+            CType(eingabe.Controls.Find("TxtFunktion", True)(0), AllevanTextbox).Text = "Hausmeisterin"
+            eingabe.NachnameGeaendert = True
+            eingabe.FunktionGeaendert = True
+            Dim rv = CType(eingabe.GetType().GetMethod("DatenSpeichern", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(eingabe, Nothing), ReturnValue)
+            Assert.True(rv.ToBoolean, rv.Message)
+            Dim geladen As New Personal(eingabe.TmpPerson.Id)
+            Assert.Equal(u.Id, geladen.UnternehmensId)
+            Assert.Equal("Hof", geladen.Nachname)
+            Assert.Equal("", geladen.Vorname)
+            Assert.Equal("Hausmeisterin", geladen.Funktion)
+            Assert.Contains(Personal.PersonalListeGefiltert(-1, True), Function(p) p.Id = geladen.Id)
+        End Using
+    End Sub
+
     ' U6: aktive Musterunternehmen werden in eine .muster.vbgx exportiert und in eine andere Datenbank eingelesen.
     <Fact>
     Public Sub MusterExportierenUndImportieren()
