@@ -152,6 +152,18 @@ Public Class UnternehmenTests
         End Using
     End Sub
 
+    ' H2: ohne offene Änderungen und ohne geöffnete Beurteilung lässt das Hauptfenster sich ohne Rückfrage schließen.
+    <Fact>
+    Public Sub SchliessenOhneAenderungen()
+        Starten()
+        Globales.AktuelleBeurteilung = Nothing
+        Using fenster As New Hauptfenster
+            Dim e As New System.ComponentModel.CancelEventArgs
+            GetType(Hauptfenster).GetMethod("EscapeClose", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fenster, {fenster, e})
+            Assert.False(e.Cancel)
+        End Using
+    End Sub
+
     ' U6: aktive Musterunternehmen werden in eine .muster.vbgx exportiert und in eine andere Datenbank eingelesen.
     <Fact>
     Public Sub MusterExportierenUndImportieren()
