@@ -1856,6 +1856,8 @@ Partial Public Class BereichBeurteilungen
 
             BaumLaden(Nothing)
             BaumAusklappen()
+            ' Windows selects the first node when the tree regains focus without a selection; Mono does not, which left the deleted unit's view open.
+            If TvBaum.SelectedNode Is Nothing AndAlso TvBaum.Nodes.Count > 0 Then TvBaum.SelectedNode = TvBaum.Nodes(0)
 
         Catch ex As Exception
             NLogger.Log.Error(ex)
