@@ -784,7 +784,7 @@ Partial Public Class BereichBeurteilungen
         InhalteAnsicht_Click(sender, e)
     End Sub
     Private Sub bgn(sender As Object, e As EventArgs)
-        If Visible Then AnzeigeUmschalten()
+        ToggleBeurteilung()
     End Sub
     Private Sub bgp(sender As Object, e As EventArgs)
         ToggleBaum()

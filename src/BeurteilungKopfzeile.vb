@@ -691,6 +691,7 @@ Public Class BeurteilungKopfzeile
 
                 TxtBezeichnung.Text = AktuelleBeurteilung.Bezeichnung
                 LblGeaendertAmDurch.Text = ""
+                LblGesperrtAmDurch.Text = ""
                 If AktuelleBeurteilung.GeaendertAm IsNot Nothing Then
                     LblGeaendertAmDurch.Text += AktuelleBeurteilung.GeaendertAm.Value.ToString("dd.MM.yyyy  HH:mm")
                 End If
