@@ -151,6 +151,39 @@ Public Class BeurteilungenTests
         Assert.Equal(original.GefaehrdungsZeilen.Count, New GefaehrdungsBeurteilung(original.Id).GefaehrdungsZeilen.Count)
     End Sub
 
+    ' B8: die Kopfzeile lädt und speichert Standardwerte und erweiterte Beteiligte; "geplant" bleibt leer, ein Datum in der Zukunft ist dann erlaubt.
+    <Fact>
+    Public Sub KopfzeileStandardwerteSpeichern()
+        Dim unternehmen = UnternehmenAnlegen()
+        Dim person As New Personal With {.UnternehmensId = unternehmen.Id, .Vorname = "Anna", .Nachname = "Schmidt"}
+        Assert.True(person.SpeichernInDB().ToBoolean)
+        Dim gb As New GefaehrdungsBeurteilung With {.OrgId = unternehmen.Id, .Bezeichnung = "Lager", .ErstelltDurchPersonalId = person.Id,
+                                                    .ErweitertesDeckblatt = True, .ErweitertBetriebsrat = "Herr Klein", .StandardwerteZeilen = True,
+                                                    .StandardMassnahmeWer = person.Id, .StandardMassnahmeWie = True,
+                                                    .StandardWirksamkeitWer = person.Id, .StandardWirksamkeitWann = Today.AddDays(7)}
+        Assert.True(gb.SpeichernInDB(True).ToBoolean)
+        Globales.AktuelleBeurteilung = New GefaehrdungsBeurteilung(gb.Id)
+        Using f As New Windows.Forms.Form
+            Dim kopf As New BeurteilungKopfzeile
+            f.Controls.Add(kopf)
+            kopf.Initialisieren()
+            kopf.Laden(Globales.Bearbeitungsmodus.Bearbeiten)
+            Dim rv = kopf.Speichern()
+            Assert.True(rv.ToBoolean, rv.Message)
+        End Using
+
+        Dim geladen As New GefaehrdungsBeurteilung(gb.Id)
+        Assert.Equal(person.Id, geladen.ErstelltDurchPersonalId)
+        Assert.True(geladen.ErweitertesDeckblatt)
+        Assert.Equal("Herr Klein", geladen.ErweitertBetriebsrat)
+        Assert.True(geladen.StandardwerteZeilen)
+        Assert.Equal(person.Id, geladen.StandardMassnahmeWer)
+        Assert.True(geladen.StandardMassnahmeWie)
+        Assert.Equal(person.Id, geladen.StandardWirksamkeitWer)
+        Assert.Equal(Today.AddDays(7), geladen.StandardWirksamkeitWann.Value.Date)
+        Assert.Null(geladen.StandardWirksamkeitWie)
+    End Sub
+
     ' B9: Dokument (Verweis auf Datei oder URL) einer OE anlegen, kopieren und löschen.
     <Fact>
     Public Sub DokumentAnlegenKopierenLoeschen()
