@@ -1856,8 +1856,8 @@ Partial Public Class BereichBeurteilungen
 
             BaumLaden(Nothing)
             BaumAusklappen()
-            ' Windows selects the first node when the tree regains focus without a selection; Mono does not, which left the deleted unit's view open.
-            If TvBaum.SelectedNode Is Nothing AndAlso TvBaum.Nodes.Count > 0 Then TvBaum.SelectedNode = TvBaum.Nodes(0)
+            ' On Windows the cleared tree has no selection and selects its first node on focus; Mono keeps the deleted node selected, which left its view open.
+            If TvBaum.Nodes.Count > 0 AndAlso (TvBaum.SelectedNode Is Nothing OrElse TvBaum.SelectedNode.Tag Is zuLoeschendeOe) Then TvBaum.SelectedNode = TvBaum.Nodes(0)
 
         Catch ex As Exception
             NLogger.Log.Error(ex)
