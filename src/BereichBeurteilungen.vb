@@ -784,7 +784,7 @@ Partial Public Class BereichBeurteilungen
         InhalteAnsicht_Click(sender, e)
     End Sub
     Private Sub bgn(sender As Object, e As EventArgs)
-        If Visible Then AnzeigeUmschalten()
+        ToggleBeurteilung()
     End Sub
     Private Sub bgp(sender As Object, e As EventArgs)
         ToggleBaum()
@@ -1858,6 +1858,8 @@ Partial Public Class BereichBeurteilungen
 
             BaumLaden(Nothing)
             BaumAusklappen()
+            ' On Windows the cleared tree has no selection and selects its first node on focus; Mono keeps the deleted node selected, which left its view open.
+            If TvBaum.Nodes.Count > 0 AndAlso (TvBaum.SelectedNode Is Nothing OrElse TvBaum.SelectedNode.Tag Is zuLoeschendeOe) Then TvBaum.SelectedNode = TvBaum.Nodes(0)
 
         Catch ex As Exception
             NLogger.Log.Error(ex)
