@@ -195,8 +195,6 @@ Public Class KatalogAktionControl
                 AddHandler AktionsMenu.ZeileEinfuegenKatalog,
                     Sub()
                         ZeileNeuAusKatalog()
-                        ' Mono leaves the menu disabled after the search window cancels its own closing, and a disabled form ignores Close.
-                        AktionsMenu.Enabled = True
                     End Sub
 
                 AktionsMenu.ShowDialog()

@@ -171,8 +171,6 @@ Public Class ZusatzkatalogAuswahl
             ' The parent form is passed as owner, so the preview is modal to it.
             If ParentForm IsNot Nothing Then
                 suchFormular.ShowDialog(ParentForm)
-                ' Mono leaves the owner disabled when a dialog hides itself instead of closing; on Windows it is enabled already.
-                ParentForm.Enabled = True
             Else
                 suchFormular.ShowDialog()
             End If
