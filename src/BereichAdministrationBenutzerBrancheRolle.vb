@@ -102,7 +102,7 @@ Public Class BereichAdministrationBenutzerBrancheRolle
         End Try
     End Sub
 
-    Private Function DatenSpeichern() As ReturnValue
+    Public Function DatenSpeichern() As ReturnValue
         Log.Trace("")
         Dim returnvalue As New ReturnValue(False, "")
         Try

@@ -104,6 +104,7 @@ Public Class BereichExtras
         BereichEinstellungenDatenbank.DatenLaden()
         BereichAdministrationProgrammVerwaltung.DatenLaden()
         BereichAktualisierungen.DatenLaden()
+        BereichAdministrationBenutzerVerwaltung.LoginOderInhalteAnzeigen()
         Return New ReturnValue(True, "")
     End Function
 
@@ -115,6 +116,7 @@ Public Class BereichExtras
         If rv = True AndAlso BereichEinstellungenDatenbank.DatenGeaendert Then rv = BereichEinstellungenDatenbank.DatenSpeichern()
         If rv = True AndAlso BereichAdministrationProgrammVerwaltung.DatenGeaendert Then rv = BereichAdministrationProgrammVerwaltung.DatenSpeichern()
         If rv = True AndAlso BereichAktualisierungen.DatenGeaendert Then rv = BereichAktualisierungen.DatenSpeichern()
+        If rv = True AndAlso BereichAdministrationBenutzerVerwaltung.DatenGeaendert Then rv = BereichAdministrationBenutzerVerwaltung.BereichAdministrationBenutzerBrancheRolle1.DatenSpeichern()
         Return rv
     End Function
 

@@ -169,14 +169,16 @@ Public Class BereichUnternehmen
     Public Function DatenLaden() As ReturnValue
         NLogger.Log.Trace("")
         UnternehmenslisteLaden()
+        BereichUnternehmenPersonal1.PersonalListeAnzeigen()
         Return BereichUnternehmenStammdaten1.DatenLaden()
     End Function
 
     Public Function DatenSpeichern() As ReturnValue
         NLogger.Log.Trace("")
-        If BereichUnternehmenPersonal1.DatenGeaendert Then Return BereichUnternehmenPersonal1.PersonalListeSpeichern()
-        If BereichUnternehmenStammdaten1.DatenGeaendert Then Return BereichUnternehmenStammdaten1.DatenSpeichern()
-        Return New ReturnValue(True, "")
+        Dim rv As New ReturnValue(True, "")
+        If BereichUnternehmenPersonal1.DatenGeaendert Then rv = BereichUnternehmenPersonal1.PersonalListeSpeichern()
+        If rv = True AndAlso BereichUnternehmenStammdaten1.DatenGeaendert Then rv = BereichUnternehmenStammdaten1.DatenSpeichern()
+        Return rv
     End Function
 
     Public Sub AnzeigeUmschalten()

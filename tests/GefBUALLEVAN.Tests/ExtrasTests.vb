@@ -244,4 +244,49 @@ Public Class ExtrasTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub BereichswechselSpeichertOderVerwirftDieRollenJeBranche()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        ' X13: beim Bereichswechsel speichert "Speichern" die Rollen der Benutzerverwaltung, "Verwerfen" lädt sie neu.
+        Dim angemeldet As Benutzer = Globales.AktuellerBenutzer
+        Dim modus = Globales.AktuellerBetriebsmodus
+        Globales.AktuellerBenutzer = Benutzer.Administrator
+        Globales.AktuellerBetriebsmodus = Globales.Betriebsmodus.Redaktion
+        ' Wie mit -REDAKTIONLOKAL: die Benutzer werden im Redaktionsmodus mit ihren Rollen geladen.
+        Benutzer.BenutzerListe = Nothing
+        Try
+            Using f As New Windows.Forms.Form
+                Dim extras As New BereichExtras
+                f.Controls.Add(extras)
+                f.Show()
+                extras.Initialisieren()
+                CType(extras.Controls.Find("MsMenueExtras", True)(0), Windows.Forms.MenuStrip).Items("MiAdministrationBenutzerVerwaltung").PerformClick()
+                Dim rollen = extras.Controls.Find("BereichAdministrationBenutzerBrancheRolle1", True)(0)
+                Dim tabelle = CType(rollen.Controls.Find("DgvBenutzerBrancheRolle", True)(0), Windows.Forms.DataGridView)
+                Dim fuerAlleSetzen = Sub(rolle As Globales.BenutzerRolle)
+                                         CType(rollen.Controls.Find("CboRolleGenerell", True)(0), Windows.Forms.ComboBox).SelectedValue = CInt(rolle)
+                                         CType(rollen.Controls.Find("BtnRolleGenerellUebernehmen", True)(0), Windows.Forms.Button).PerformClick()
+                                     End Sub
+                Dim id As Integer = CType(extras.Controls.Find("CboBenutzer", True)(0), Windows.Forms.ComboBox).SelectedItem.Id
+                Dim gespeichert = Function() BenutzerBrancheRolle.ListeLadenAusDB(id).Select(Function(b) b.BenutzerRolle).Distinct().ToArray()
+
+                fuerAlleSetzen(Globales.BenutzerRolle.Leser)
+                Assert.True(extras.DatenGeaendert)
+                Dim rv = extras.DatenSpeichern()
+                Assert.True(rv.ToBoolean, rv.Message)
+                Assert.False(extras.DatenGeaendert)
+                Assert.Equal({Globales.BenutzerRolle.Leser}, gespeichert())
+
+                fuerAlleSetzen(Globales.BenutzerRolle.Chefredakteur)
+                Assert.True(extras.DatenLaden().ToBoolean)
+                Assert.False(extras.DatenGeaendert)
+                Assert.Equal({Globales.BenutzerRolle.Leser}, gespeichert())
+                Assert.All(tabelle.Rows.Cast(Of Windows.Forms.DataGridViewRow), Sub(z) Assert.Equal(CInt(Globales.BenutzerRolle.Leser), z.Cells("ColRolle").Value))
+            End Using
+        Finally
+            Globales.AktuellerBenutzer = angemeldet
+            Globales.AktuellerBetriebsmodus = modus
+        End Try
+    End Sub
+
 End Class

@@ -198,4 +198,46 @@ Public Class UnternehmenTests
         Assert.Contains(Organisationseinheit.ListeLadenAusDB(0, 1), Function(o) o.Bezeichnung1 = "Muster Bäckerei" AndAlso o.IstMuster)
     End Sub
 
+    ' U7: beim Bereichswechsel speichert "Speichern" Stammdaten und Personal zusammen, "Verwerfen" lädt beide neu.
+    <Fact>
+    Public Sub BereichswechselSpeichertOderVerwirftStammdatenUndPersonal()
+        Starten()
+        Dim u = UnternehmenAnlegen("Wechsel GmbH")
+        Dim person As New Personal With {.UnternehmensId = u.Id, .Vorname = "Ida", .Nachname = "Alt"}
+        Assert.True(person.SpeichernInDB().ToBoolean)
+        Personal.PersonalListeLadenAusDb()
+        Globales.AktuellesUnternehmen = u
+        Using f As New Form
+            Dim bereich As New BereichUnternehmen
+            f.Controls.Add(bereich)
+            f.Show()
+            bereich.Initialisieren()
+            Dim name = CType(bereich.Controls.Find("TxtBezeichnung1", True)(0), AllevanTextbox)
+            Dim liste = CType(bereich.Controls.Find("DgvPersonalListe", True)(0), DataGridView)
+            Dim nachname = Function() liste.Rows.Cast(Of DataGridViewRow).First(Function(r) person.Id.Equals(r.Cells("ColId").Value)).Cells("ColNachname")
+            Dim aendern = Sub(bezeichnung As String, neuerNachname As String)
+                              name.Text = bezeichnung
+                              liste.CurrentCell = nachname()
+                              liste.BeginEdit(False)
+                              liste.EditingControl.Text = neuerNachname
+                              liste.EndEdit()
+                          End Sub
+            aendern("Neu GmbH", "Neu")
+            Dim rv = bereich.DatenSpeichern()
+            Assert.True(rv.ToBoolean, rv.Message)
+            Assert.False(bereich.DatenGeaendert)
+            Assert.Equal("Neu GmbH", New Organisationseinheit(u.Id).Bezeichnung1)
+            Assert.Equal("Neu", New Personal(person.Id).Nachname)
+
+            aendern("Verworfen GmbH", "Verworfen")
+            Assert.True(bereich.DatenGeaendert)
+            Assert.True(bereich.DatenLaden().ToBoolean)
+            Assert.False(bereich.DatenGeaendert)
+            Assert.Equal("Neu GmbH", name.Text)
+            Assert.Equal("Neu", nachname().Value)
+            Assert.Equal("Neu GmbH", New Organisationseinheit(u.Id).Bezeichnung1)
+            Assert.Equal("Neu", New Personal(person.Id).Nachname)
+        End Using
+    End Sub
+
 End Class
