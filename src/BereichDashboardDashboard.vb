@@ -40,10 +40,10 @@ Partial Public Class BereichDashboardDashboard
     Private components As System.ComponentModel.IContainer
 
     ''' <summary>
-    ''' With no As clause, Option Strict infers Integer from the literal. Const values are compiled
-    ''' into each use, so changing one needs a rebuild of this assembly.
+    ''' With no As clause, the constant takes the type of its literal, Integer. Const values are
+    ''' compiled into each use, so changing one needs a rebuild of this assembly.
     ''' </summary>
-    Private Const TerminFilterAnzahlNaechsteTage = 30
+    Friend Const TerminFilterAnzahlNaechsteTage = 30
 
     Private Krumen As List(Of String)
     Private Datum As Date

@@ -120,10 +120,6 @@ Public Class BereichExtras
         Return rv
     End Function
 
-    Public Sub WizardWiederAnzeigen()
-
-    End Sub
-
     Public Sub AnzeigeUmschalten()
         NLogger.Log.Trace("")
         BereichEinstellungenBenutzer.AnzeigeUmschalten()

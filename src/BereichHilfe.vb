@@ -48,14 +48,6 @@ Public Class BereichHilfe
         Return New ReturnValue(True, "")
     End Function
 
-    Public Sub WizardWiederAnzeigen()
-
-    End Sub
-
-    Public Sub AnzeigeUmschalten()
-        NLogger.Log.Trace("")
-    End Sub
-
     Public Sub UnterbereichAnzeigen(sender As Object, e As System.EventArgs)
         NLogger.Log.Trace("")
         UnterbereichAnzeigen(CType(sender, ToolStripMenuItem))

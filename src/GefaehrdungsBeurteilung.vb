@@ -1680,12 +1680,12 @@ Public Class GefaehrdungsBeurteilung
 
     ''' <summary>Termin: Maßnahme nicht durchgeführt, MassnahmeWann überschritten oder in den nächsten 30 Tagen.</summary>
     Public Function FilterZeileTerminLoeschbestimmung(zeile As GefaehrdungsZeile) As Boolean
-        Return Not zeile.IstAusgeblendet AndAlso Not zeile.MassnahmeWie AndAlso zeile.MassnahmeWann.HasValue AndAlso zeile.MassnahmeWann.Value <= Date.Today.AddDays(30)
+        Return Not zeile.IstAusgeblendet AndAlso Not zeile.MassnahmeWie AndAlso zeile.MassnahmeWann.HasValue AndAlso zeile.MassnahmeWann.Value <= Date.Today.AddDays(BereichDashboardDashboard.TerminFilterAnzahlNaechsteTage)
     End Function
 
     ''' <summary>Termin: Wirksamkeit nicht geprüft (geplant), WirksamkeitWann überschritten oder in den nächsten 30 Tagen.</summary>
     Public Function FilterZeileWirksamkeitsterminLoeschbestimmung(zeile As GefaehrdungsZeile) As Boolean
-        Return Not zeile.IstAusgeblendet AndAlso zeile.WirksamkeitWie Is Nothing AndAlso zeile.WirksamkeitWann.HasValue AndAlso zeile.WirksamkeitWann.Value <= Date.Today.AddDays(30)
+        Return Not zeile.IstAusgeblendet AndAlso zeile.WirksamkeitWie Is Nothing AndAlso zeile.WirksamkeitWann.HasValue AndAlso zeile.WirksamkeitWann.Value <= Date.Today.AddDays(BereichDashboardDashboard.TerminFilterAnzahlNaechsteTage)
     End Function
 
     ''' <summary>Noch zu planen: Maßnahme nicht durchgeführt, weder Wer noch Wann festgelegt.</summary>

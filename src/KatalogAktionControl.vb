@@ -299,8 +299,8 @@ Public Class KatalogAktionControl
         NLogger.Log.Trace("")
 
         Try
-            ' User rights set the base first. NurAnzeigen can only lower this to read-only and
-            ' never grants writing.
+            ' User rights set the base first. Bearbeitungsmodus.Anzeigen can only lower this to
+            ' read-only and never grants writing.
             AnzeigeUmschalten()
             If anzeigeModus = Bearbeitungsmodus.Anzeigen Then
                 IstBeschreibbar = False

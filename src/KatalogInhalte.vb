@@ -1229,8 +1229,7 @@ Handles Me.SizeChanged
     ''' <summary>
     ''' Getter and setter pass the list reference through unchanged. Callers share the same list
     ''' object.
-    ''' VerticalScrollen reads Count from this list, so it must be set before scrolling. If it is
-    ''' Nothing, the exception is only logged.
+    ''' VerticalScrollen reads Count from this list, which starts empty.
     ''' </summary>
     Protected Friend Property AnzuzeigendeZeilen As List(Of KatalogZeile)
         Get

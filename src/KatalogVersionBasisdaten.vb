@@ -398,7 +398,7 @@ Public Class KatalogVersionBasisdaten
             ' previous data source in place.
             Dim AuswahlGesperrtDurch As New Dictionary(Of Integer, String)
             ' All SuperUsers are listed, whether IstVorgabe or not. Other users need at least
-            ' Lesen rights and at least the Redaktion role in the catalog's branch.
+            ' Lesen rights and at least the Redakteur role in the catalog's branch.
             For Each Nutzer In Benutzer.BenutzerListe 'nur Bearbeitungsrechte, außer Superuser
                 If Nutzer.Berechtigung = Globales.BenutzerBerechtigung.SuperUser And Not Nutzer.IstVorgabe Then
                     AuswahlGesperrtDurch.Add(Nutzer.Id, Nutzer.Benutzername)
@@ -561,7 +561,7 @@ Public Class KatalogVersionBasisdaten
                     Globales.AktuellerBenutzer.BranchenRollen.RolleErmitteln(ObjKatalog.Branche) >= Globales.BenutzerRolle.Chefredakteur Then
                     'Statuswechsel weiterhin nur bis Aktuell möglich
                     Me.CboAktivStatus.Enabled = Loeschbar
-                    ' With the Releasemanagement role or higher, the status combo follows
+                    ' With the Chefredakteur role, the status combo follows
                     ' Loeschbar and deleting follows Bearbeitbar.
                     Me.BtnLoeschen.Enabled = Bearbeitbar
                 Else
