@@ -1796,12 +1796,13 @@ Partial Public Class BeurteilungszeileErfassen_RTF
             If suchText <> "" Then
                 suche.SuchText = suchText
             End If
-            ' Non-modal; when the form is hosted in a parent, that parent owns the search window,
-            ' otherwise it opens without owner.
+            ' Modal over this modal form: Mono keeps a window shown beside a modal one disabled or
+            ' behind it and gives the keyboard back to the modal one. When the form is hosted in a
+            ' parent, that parent owns the search window, otherwise the active window does.
             If Me.ParentForm IsNot Nothing Then
-                suche.Show(Me.ParentForm)
+                suche.ShowDialog(Me.ParentForm)
             Else
-                suche.Show()
+                suche.ShowDialog()
             End If
         Catch ex As Exception
             Log.Error(ex)
@@ -2292,8 +2293,9 @@ Partial Public Class BeurteilungszeileErfassen_RTF
         ' above. Errors are only logged so they cannot stop the close.
         Try
             Dim Katalog As KatalogSucheFormular = DirectCast(KatalogSucheFormular.CreateInstance(), KatalogSucheFormular)
-            Katalog.Show()
-            Katalog.Close()
+            ' Hidden, not shown and closed: Mono refuses that Close while this modal form is active
+            ' and leaves the shared search window showing behind the main window.
+            Katalog.Hide()
         Catch ex As Exception
             NLogger.Log.Error(ex)
         End Try
