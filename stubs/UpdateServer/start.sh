@@ -29,7 +29,7 @@ stop() {
 certificates() {
   mkdir -p "$DIR"
   if [ ! -f "$DIR/server.pfx" ]; then
-    openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=GefBU update server stand-in local CA" \
+    openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=GefBU update server stand-in local CA $(openssl rand -hex 8)" \
       -keyout "$DIR/ca.key" -out "$DIR/ca.crt" \
       -addext "basicConstraints=critical,CA:TRUE" -addext "keyUsage=critical,keyCertSign,cRLSign" 2>/dev/null
     openssl req -newkey rsa:2048 -nodes -subj "/CN=$HOST" -keyout "$DIR/server.key" -out "$DIR/server.csr" 2>/dev/null
@@ -42,12 +42,14 @@ certificates() {
   fi
   # Mono's TLS (BTLS) trusts only its own store: update-ca-certificates runs cert-sync through the
   # ca-certificates-mono hook; without the hook cert-sync is called directly.
-  if ! cmp -s "$DIR/ca.crt" /usr/local/share/ca-certificates/gefbu-updateserver-ca.crt; then
-    cp "$DIR/ca.crt" /usr/local/share/ca-certificates/gefbu-updateserver-ca.crt
+  # Mono's store names each CA by its subject hash, so every CA has a subject of its own (above) and is added
+  # under a file name of its own: the CAs of other folders stay trusted.
+  local hash; hash=$(openssl x509 -noout -subject_hash -in "$DIR/ca.crt")
+  if [ ! -f "/usr/local/share/ca-certificates/gefbu-updateserver-ca-$hash.crt" ]; then
+    cp "$DIR/ca.crt" "/usr/local/share/ca-certificates/gefbu-updateserver-ca-$hash.crt"
     update-ca-certificates >/dev/null 2>&1
   fi
-  [ -f "/usr/share/.mono/new-certs/Trust/$(openssl x509 -noout -subject_hash -in "$DIR/ca.crt").0" ] ||
-    cert-sync --quiet /etc/ssl/certs/ca-certificates.crt
+  [ -f "/usr/share/.mono/new-certs/Trust/$hash.0" ] || cert-sync --quiet /etc/ssl/certs/ca-certificates.crt
 }
 
 hosts() {
