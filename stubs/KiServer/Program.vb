@@ -1,12 +1,10 @@
 ' Stand-in for the AI service at KiApiUrl (not the real service): token login, catalogue search and chat over HTTP,
-' answered by word matching on the catalogue in the SQL Server stand-in's SQLite file; plus the chat website over https.
+' answered by word matching on the catalogue in the SQL Server stand-in's SQLite file.
 '
-' Usage: mono KiServerStandIn.exe [--port 8580] [--web-port 8581] --data FILE.sqlite --cert server.pfx [--cert-password SECRET]
-'                                 [--user YOUR_API_USER] [--password YOUR_API_PASSWORD]
+' Usage: mono KiServerStandIn.exe [--port 8580] --data FILE.sqlite [--user YOUR_API_USER] [--password YOUR_API_PASSWORD]
 ' Listens on localhost only. Accepts the account it is started with (by default the fixed placeholder account the
 ' program sends, src/KiApi.vb).
 Imports System.Net
-Imports System.Security.Cryptography.X509Certificates
 Imports System.Web.Script.Serialization
 
 Friend Module Program
@@ -16,22 +14,21 @@ Friend Module Program
 
     Function Main(args As String()) As Integer
         Dim opt As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
-            {"port", "8580"}, {"web-port", "8581"}, {"cert-password", ""}, {"user", "YOUR_API_USER"}, {"password", "YOUR_API_PASSWORD"}}
+            {"port", "8580"}, {"user", "YOUR_API_USER"}, {"password", "YOUR_API_PASSWORD"}}
         For i = 0 To args.Length - 2 Step 2
             opt(args(i).TrimStart("-"c)) = args(i + 1)
         Next
-        If Not opt.ContainsKey("data") OrElse Not opt.ContainsKey("cert") Then
-            Console.Error.WriteLine("Usage: KiServerStandIn.exe [--port 8580] [--web-port 8581] --data FILE.sqlite --cert server.pfx [--cert-password SECRET] [--user NAME] [--password SECRET]")
+        If Not opt.ContainsKey("data") Then
+            Console.Error.WriteLine("Usage: KiServerStandIn.exe [--port 8580] --data FILE.sqlite [--user NAME] [--password SECRET]")
             Return 2
         End If
         Benutzer = opt("user") : Passwort = opt("password")
         Katalog.Datei = Path.GetFullPath(opt("data"))
-        ChatSeite.Starten(Integer.Parse(opt("web-port")), New X509Certificate2(opt("cert"), opt("cert-password")))
         Dim listener As New HttpListener()
         listener.Prefixes.Add($"http://localhost:{opt("port")}/")
         listener.Prefixes.Add($"http://127.0.0.1:{opt("port")}/")
         listener.Start()
-        Console.WriteLine($"AI service stand-in on http://localhost:{opt("port")}/, chat website on https://localhost:{opt("web-port")}/, catalogue {Katalog.Datei}")
+        Console.WriteLine($"AI service stand-in on http://localhost:{opt("port")}/, catalogue {Katalog.Datei}")
         Do
             Dim ctx = listener.GetContext()
             Threading.Tasks.Task.Run(Sub() Bearbeiten(ctx))
@@ -143,7 +140,7 @@ Friend Module Program
     End Sub
 
     ''' <summary>The answer lines quoting the rows found for the message, and the catalogues they come from (UUID, name).</summary>
-    Public Function ChatAntwort(frage As String) As Tuple(Of List(Of String), List(Of Tuple(Of String, String)))
+    Private Function ChatAntwort(frage As String) As Tuple(Of List(Of String), List(Of Tuple(Of String, String)))
         Dim treffer = Katalog.Suchen(frage, 0.5, 0.5, 3)
         Dim zeilen As New List(Of String), quellen As New List(Of Tuple(Of String, String))
         If treffer.Count = 0 Then

@@ -1,19 +1,15 @@
 #!/usr/bin/env bash
-# Stand-in for the AI service and chat website (not the real service): builds and starts/stops the stand-in.
+# Stand-in for the AI service (not the real service): builds and starts/stops the stand-in.
 #   start.sh [start|stop|status] [FOLDER]
 # FOLDER (or $GEFBU_KISERVER_DIR, default ~/.gefbu-kiserver) holds server.log and server.pid.
-# Serves KiApiUrl http://localhost:${GEFBU_KI_PORT:-8580} and KiChatWebsiteUrl https://localhost:${GEFBU_KI_WEB_PORT:-8581}/.
-# Reads the catalogue from the SQL Server stand-in's SQLite file ($GEFBU_KI_DATA, default
-# ~/.gefbu-sqlserver/data/gefbu_allevan.sqlite) and uses that stand-in's "localhost" certificate (server.pfx),
-# so stubs/SqlServer/start.sh must have run once before.
+# Serves KiApiUrl http://localhost:${GEFBU_KI_PORT:-8580}. Reads the catalogue from the SQL Server stand-in's SQLite
+# file $GEFBU_KI_DATA (default: the program's database gefbu_allevan.sqlite in that stand-in's data folder).
 set -euo pipefail
 ACTION="${1:-start}"
 DIR="${2:-${GEFBU_KISERVER_DIR:-$HOME/.gefbu-kiserver}}"
 SQLDIR="${GEFBU_SQLSERVER_DIR:-$HOME/.gefbu-sqlserver}"
-DATA="${GEFBU_KI_DATA:-$SQLDIR/data/gefbu_allevan.sqlite}"
+DATA="${GEFBU_KI_DATA:-${GEFBU_SQLSERVER_DATA:-$SQLDIR/data}/gefbu_allevan.sqlite}"
 PORT="${GEFBU_KI_PORT:-8580}"
-WEB_PORT="${GEFBU_KI_WEB_PORT:-8581}"
-CERT_PASSWORD="GefBU-lokal-2026"
 HERE="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 PIDFILE="$DIR/server.pid"
 
@@ -30,17 +26,13 @@ stop() {
 
 start() {
   if running; then echo "AI service stand-in already running (PID $(cat "$PIDFILE"))"; return 0; fi
-  if [ ! -f "$SQLDIR/server.pfx" ]; then
-    echo "No certificate $SQLDIR/server.pfx: run stubs/SqlServer/start.sh first" >&2; exit 1
-  fi
   mkdir -p "$DIR"
   dotnet build "$HERE/KiServer.vbproj" -c Release -nologo -v q >"$DIR/build.log" 2>&1 || { cat "$DIR/build.log"; exit 1; }
-  nohup mono "$HERE/bin/Release/net48/KiServerStandIn.exe" --port "$PORT" --web-port "$WEB_PORT" --data "$DATA" \
-    --cert "$SQLDIR/server.pfx" --cert-password "$CERT_PASSWORD" >>"$DIR/server.log" 2>&1 &
+  nohup mono "$HERE/bin/Release/net48/KiServerStandIn.exe" --port "$PORT" --data "$DATA" >>"$DIR/server.log" 2>&1 &
   echo $! > "$PIDFILE"
   for _ in $(seq 150); do
-    if curl -s -o /dev/null -X POST "http://localhost:$PORT/token" && curl -s -o /dev/null -k "https://localhost:$WEB_PORT/"; then
-      echo "AI service stand-in on http://localhost:$PORT and https://localhost:$WEB_PORT/ (PID $(cat "$PIDFILE"), log $DIR/server.log)"
+    if curl -s -o /dev/null -X POST "http://localhost:$PORT/token"; then
+      echo "AI service stand-in on http://localhost:$PORT (PID $(cat "$PIDFILE"), log $DIR/server.log)"
       return 0
     fi
     running || break

@@ -47,26 +47,10 @@ Namespace Microsoft.Web.WebView2.WinForms
 
         Public ReadOnly Property CoreWebView2 As CoreWebView2
 
-        ''' <summary>Setting the address navigates once the core exists; before that it is kept for initialisation.</summary>
-        Public Property Source As Uri
-            Get
-                Return _source
-            End Get
-            Set(value As Uri)
-                If CoreWebView2 IsNot Nothing AndAlso value IsNot Nothing Then
-                    Navigieren(value.OriginalString)
-                Else
-                    _source = value
-                    Anzeigen()
-                End If
-            End Set
-        End Property
-
         Public Function EnsureCoreWebView2Async(Optional environment As CoreWebView2Environment = Nothing) As Task
             If CoreWebView2 Is Nothing Then
                 _CoreWebView2 = New CoreWebView2(Me)
                 RaiseEvent CoreWebView2InitializationCompleted(Me, New CoreWebView2InitializationCompletedEventArgs())
-                If _source IsNot Nothing Then Navigieren(_source.OriginalString)
             End If
             Return Task.FromResult(True)
         End Function

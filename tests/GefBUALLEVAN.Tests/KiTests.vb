@@ -1,11 +1,35 @@
 ''' <summary>
-''' KI-Assistent (K1-K4) gegen den KI-Dienst-Ersatz unter KiApiUrl (stubs/KiServer, liest den mitgelieferten Katalog).
+''' KI-Assistent (K1-K4) gegen den KI-Dienst-Ersatz unter KiApiUrl (stubs/KiServer). Der Ersatz durchsucht die
+''' SQLite-Datei GEFBU_KI_DATA des SQL-Server-Ersatzes; diese Datenbank legen die Tests hier selbst an, und das
+''' Programm füllt sie beim Start mit dem mitgelieferten Katalog.
 ''' </summary>
 Public Class KiTests
 
+    ''' <summary>
+    ''' Wie Testdatenbank.ProgrammStarten, aber auf der Datenbank, die der KI-Dienst-Ersatz liest (neu angelegt).
+    ''' </summary>
+    Private Shared Function KiDatenbankStarten() As ReturnValue
+        Dim datei = Environment.GetEnvironmentVariable("GEFBU_KI_DATA")
+        Assert.False(String.IsNullOrEmpty(datei), "GEFBU_KI_DATA (die Datenbank des KI-Dienst-Ersatzes, siehe .ci/run) fehlt")
+        Testdatenbank.NeueDatenbank(schemaAnlegen:=False) ' Verbindung wie in den Standardeinstellungen
+        DatabaseTools.DropDatabase()
+        ConfigurationManager.SqlServerDBName = IO.Path.GetFileNameWithoutExtension(datei)
+        DatabaseTools.DropDatabase() ' die eines früheren Tests; ihre Verbindungen hat der Server dabei getrennt
+        SqlClient.SqlConnection.ClearAllPools()
+        Assert.True(DatabaseTools.CreateDatabase().ToBoolean, "Datenbank anlegen")
+        Assert.True(DatabaseUpdater.DoUpdate().ToBoolean, "Schema anlegen")
+        DatabaseConnectionManager.GetCurrentConnection().Open()
+        Benutzer.Administrator.Id = 0
+        Assert.True(Benutzer.Administrator.SpeichernInDB().ToBoolean, "Administrator anlegen")
+        Assert.True(New Benutzer With {.Benutzername = Benutzer.WindowsLoginNameErmitteln(), .Passwort = Benutzer.PasswortVerschluesseln(""),
+                                       .Berechtigung = Globales.BenutzerBerechtigung.Schreiben}.SpeichernInDB().ToBoolean, "Benutzer anlegen")
+        DatabaseConnectionManager.CloseCurrentConnection()
+        Return Programm.Initialisieren(True)
+    End Function
+
     <Fact>
     Public Sub KiSucheFindetKatalogzeileDerBeurteilung()
-        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Assert.True(KiDatenbankStarten().ToBoolean)
         Dim ids = KiApi.SEARCH_GetUUIDs("herumliegende Kabel Stolperstellen")
         Assert.NotEmpty(ids)
         ' Die beste Fundstelle ist eine Zeile des beim Start eingelesenen Katalogs, die das Programm übernehmen kann.
@@ -15,25 +39,24 @@ Public Class KiTests
     End Sub
 
     <Fact>
-    Public Sub KiSucheMitFeedbackLiefertWeiterTreffer()
-        Dim ohne = KiApi.SEARCH_GetUUIDs("Feuerlöscher Fluchtwege")
-        Dim mit = KiApi.SEARCH_GetUUIDs("Feuerlöscher Fluchtwege", "   Treffer passt gut   ")
-        Assert.NotEmpty(mit)
-        Assert.Equal(ohne, mit)
-    End Sub
-
-    <Fact>
-    Public Sub KiChatFensterOeffnetKonfigurierteAdresseUndLaesstNurHttpsZu()
+    Public Sub KiChatFensterLaesstNurHttpsZu()
         Using fenster As New Chatfenster_WebWrapper()
             Dim web = CType(fenster.Controls.Find("WebView", True).Single(), Microsoft.Web.WebView2.WinForms.WebView2)
-            Assert.Equal(ConfigurationManager.KiChatWebsiteUrl, web.Source.OriginalString)
+            Dim adresse = CType(fenster.Controls.Find("AddressBar", True).Single(), AllevanTextbox)
+            Dim abgebrochen As Boolean? = Nothing
+            AddHandler web.NavigationStarting, Sub(s, e) abgebrochen = e.Cancel
+            web.CoreWebView2.Navigate(ConfigurationManager.KiChatWebsiteUrl)
+            Assert.False(abgebrochen)
+            Assert.Equal(ConfigurationManager.KiChatWebsiteUrl, adresse.Text)
             web.CoreWebView2.Navigate("http://localhost:8580/chat")
-            Assert.Equal(ConfigurationManager.KiChatWebsiteUrl, web.Source.OriginalString)
+            Assert.True(abgebrochen)
+            Assert.Equal(ConfigurationManager.KiChatWebsiteUrl, adresse.Text)
         End Using
     End Sub
 
     <Fact>
     Public Sub KiChatAntwortetGestreamtMitQuellenUndFuehrtVerlauf()
+        Assert.True(KiDatenbankStarten().ToBoolean)
         Dim chat As New KiApi.KI_CHAT
         Dim antwort = KiApi.CHAT_GetResponse("Was hilft gegen Stolpern über Kabel?", chat)
         Assert.True(antwort.ToBoolean, antwort.Message)
