@@ -2,7 +2,7 @@
 '
 ' Usage: mono UpdateServerStandIn.exe --root FOLDER --cert server.pfx [--cert-password SECRET] [--port 443]
 ' A request for /a/b returns FOLDER/a/b (for a folder: its index.html), so FOLDER/updates/version and
-' FOLDER/updates/releasenotes answer the addresses in src/Updater.vb (FOLDER/beta/... for the beta version).
+' FOLDER/updates/releasenotes answer the addresses in src/Updater.vb.
 ' Listens on 127.0.0.1 only; the host name gedoku.beispielverlag.example is pointed there by /etc/hosts (start.sh).
 Imports System.Net
 Imports System.Net.Security

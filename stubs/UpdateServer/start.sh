@@ -2,7 +2,7 @@
 # Stand-in for the program's update server (not the real server): makes the certificate, builds and starts/stops it.
 #   start.sh [start|stop|status] [FOLDER]
 # Serves FOLDER (default: the sample folder dateien/ next to this script) as https://gedoku.beispielverlag.example/
-# on 127.0.0.1:443: /updates/version, /updates/releasenotes, /updates/setup (and /beta/...), see src/Updater.vb.
+# on 127.0.0.1:443: /updates/version, /updates/releasenotes, /updates/setup, see src/Updater.vb.
 # $GEFBU_UPDATESERVER_DIR (default ~/.gefbu-updateserver) holds the local CA, the certificate, server.log and server.pid.
 # Needs root: port 443, the /etc/hosts entry and the system certificate store.
 set -euo pipefail
