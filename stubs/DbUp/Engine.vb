@@ -3,7 +3,6 @@ Imports System.Data.SqlClient
 Imports System.IO
 Imports DbUp.Builder
 Imports DbUp.Engine.Output
-Imports DbUp.Support
 
 Namespace DbUp.Engine.Output
     Public Interface IUpgradeLog
@@ -16,8 +15,8 @@ End Namespace
 Namespace DbUp.Engine
     Public Class SqlScript
         Public ReadOnly Property Name As String
-        Public ReadOnly Property Contents As String
-        Public Sub New(name As String, contents As String)
+        Friend ReadOnly Property Contents As String
+        Friend Sub New(name As String, contents As String)
             Me.Name = name
             Me.Contents = contents
         End Sub
@@ -27,7 +26,7 @@ Namespace DbUp.Engine
         Public ReadOnly Property Scripts As IEnumerable(Of SqlScript)
         Public ReadOnly Property Successful As Boolean
         Public ReadOnly Property [Error] As Exception
-        Public Sub New(scripts As IEnumerable(Of SqlScript), successful As Boolean, [error] As Exception)
+        Friend Sub New(scripts As IEnumerable(Of SqlScript), successful As Boolean, [error] As Exception)
             Me.Scripts = scripts
             Me.Successful = successful
             Me.Error = [error]
@@ -93,7 +92,7 @@ Namespace DbUp.Engine
                         Info("Executing Database Server script '{0}'", s.Name)
                         block = -1
                         Using tx = conn.BeginTransaction()
-                            For Each befehl In SqlCommandSplitter.SplitScriptIntoCommands(s.Contents)
+                            For Each befehl In SplitScriptIntoCommands(s.Contents)
                                 block += 1
                                 Using cmd As New SqlCommand(befehl, conn, tx)
                                     cmd.ExecuteNonQuery()
@@ -188,13 +187,9 @@ Namespace DbUp.Engine
         Private Sub Fehler(format As String, ParamArray args() As Object)
             If cfg.Log IsNot Nothing Then cfg.Log.WriteError(format, args)
         End Sub
-    End Class
-End Namespace
 
-Namespace DbUp.Support
-    Public NotInheritable Class SqlCommandSplitter
         ''' <summary>Teilt ein Skript an Zeilen, die nur "GO" enthalten; leere Blöcke entfallen.</summary>
-        Public Shared Function SplitScriptIntoCommands(scriptContents As String) As IEnumerable(Of String)
+        Private Shared Function SplitScriptIntoCommands(scriptContents As String) As IEnumerable(Of String)
             Dim bloecke As New List(Of String)
             Dim aktuell As New Text.StringBuilder()
             For Each zeile In scriptContents.Replace(vbCrLf, vbLf).Split(ChrW(10))

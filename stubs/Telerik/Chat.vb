@@ -8,17 +8,17 @@ Namespace Telerik.WinControls.UI
             Me.Avatar = avatar
             Me.Name = name
         End Sub
-        Public Property Avatar As Image
-        Public Property Name As String
+        Friend Property Avatar As Image
+        Friend Property Name As String
     End Class
 
     Public Class ChatMessage
-        Public Sub New(author As Author, timeStamp As Date)
+        Friend Sub New(author As Author, timeStamp As Date)
             Me.Author = author
             Me.TimeStamp = timeStamp
         End Sub
         Public Property Author As Author
-        Public Property TimeStamp As Date
+        Friend Property TimeStamp As Date
     End Class
 
     Public Class ChatTextMessage
@@ -32,7 +32,7 @@ Namespace Telerik.WinControls.UI
 
     Public Class SendMessageEventArgs
         Inherits EventArgs
-        Public Sub New(message As ChatMessage)
+        Friend Sub New(message As ChatMessage)
             Me.Message = message
         End Sub
         Public ReadOnly Property Message As ChatMessage

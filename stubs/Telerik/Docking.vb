@@ -7,7 +7,6 @@ Namespace Telerik.WinControls.UI.Docking
 
     Public Enum SplitPanelSizeMode
         Auto = 0
-        Absolute = 1
         Relative = 2
         Fill = 3
     End Enum
@@ -25,55 +24,41 @@ Namespace Telerik.WinControls.UI.Docking
         Docked = 0
         TabbedDocument = 1
         Hidden = 2
-        AutoHide = 3
-        Floating = 4
     End Enum
 
     <Flags>
     Public Enum AllowedDockState
-        None = 0
         Docked = 1
         TabbedDocument = 2
         Hidden = 4
-        AutoHide = 8
         Floating = 16
         All = 31
     End Enum
 
     Public Enum DockWindowCloseAction
-        Close = 0
-        CloseAndDispose = 1
         Hide = 2
     End Enum
 
     <Flags>
     Public Enum ToolStripCaptionButtons
-        None = 0
         Close = 1
         SystemMenu = 2
-        AutoHide = 4
         All = 7
     End Enum
 
     Public Enum DragDropMode
         Auto = 0
-        Immediate = 1
         Preview = 2
     End Enum
 
-    ''' <summary>Base of the services a RadDock offers through GetService.</summary>
-    Public MustInherit Class RadDockService
-    End Class
-
     ''' <summary>Keeps the drag mode; the stand-in moves windows only through code and layouts.</summary>
     Public Class DragDropService
-        Inherits RadDockService
         Public Property DragDropMode As DragDropMode = DragDropMode.Auto
     End Class
 
     Public Class DockWindowEventArgs
         Inherits EventArgs
-        Public Sub New(window As DockWindow)
+        Friend Sub New(window As DockWindow)
             DockWindow = window
         End Sub
         Public ReadOnly Property DockWindow As DockWindow
@@ -81,46 +66,32 @@ Namespace Telerik.WinControls.UI.Docking
 
     Public Class DockWindowCancelEventArgs
         Inherits CancelEventArgs
-        Public Sub New(window As DockWindow)
-            DockWindow = window
-        End Sub
-        Public ReadOnly Property DockWindow As DockWindow
     End Class
 
     ''' <summary>A change of a window's dock state, offered to TransactionCommitting before it is done.</summary>
     Public Class RadDockTransaction
-        Public Sub New(window As DockWindow, targetState As DockState)
-            Me.Window = window
-            Me.TargetState = targetState
-        End Sub
-        Public ReadOnly Property Window As DockWindow
-        Public ReadOnly Property TargetState As DockState
     End Class
 
+    ''' <summary>Floating a window; the stand-in floats none, so none is offered.</summary>
     Public Class FloatTransaction
         Inherits RadDockTransaction
-        Public Sub New(window As DockWindow)
-            MyBase.New(window, DockState.Floating)
-        End Sub
     End Class
 
     Public Class RadDockTransactionCancelEventArgs
         Inherits CancelEventArgs
-        Public Sub New(transaction As RadDockTransaction)
+        Friend Sub New(transaction As RadDockTransaction)
             Me.Transaction = transaction
         End Sub
         Public ReadOnly Property Transaction As RadDockTransaction
     End Class
 
     ''' <summary>
-    ''' A window of a RadDock. It lives in a DockTabStrip; Hidden keeps it there without a tab, and
-    ''' Floating shows it in a small form of its own until that form is closed.
+    ''' A window of a RadDock. It lives in a DockTabStrip; Hidden keeps it there without a tab.
     ''' </summary>
     Public MustInherit Class DockWindow
         Inherits Panel
 
         Private _dockState As DockState
-        Friend FloatHome As DockTabStrip
 
         Protected Sub New(initialState As DockState)
             _dockState = initialState
@@ -130,11 +101,11 @@ Namespace Telerik.WinControls.UI.Docking
         Public Property PreviousDockState As DockState
         Public Property CloseAction As DockWindowCloseAction = DockWindowCloseAction.Hide
         Public Property AllowedDockState As AllowedDockState = AllowedDockState.All
-        Public Property DefaultFloatingSize As Size = New Size(300, 300)
+        Public Property DefaultFloatingSize As Size
 
         Public ReadOnly Property DockTabStrip As DockTabStrip
             Get
-                Return If(TryCast(Parent, DockTabStrip), FloatHome)
+                Return TryCast(Parent, DockTabStrip)
             End Get
         End Property
 
@@ -167,10 +138,10 @@ Namespace Telerik.WinControls.UI.Docking
             _dockState = value
         End Sub
 
-        ''' <summary>Shown in its strip: neither hidden nor floating.</summary>
+        ''' <summary>Shown in its strip: not hidden.</summary>
         Friend ReadOnly Property IsShown As Boolean
             Get
-                Return _dockState <> DockState.Hidden AndAlso _dockState <> DockState.Floating
+                Return _dockState <> DockState.Hidden
             End Get
         End Property
 
@@ -209,7 +180,6 @@ Namespace Telerik.WinControls.UI.Docking
         Inherits DockWindow
         Public Sub New()
             MyBase.New(DockState.TabbedDocument)
-            CloseAction = DockWindowCloseAction.CloseAndDispose
         End Sub
     End Class
 

@@ -12,7 +12,6 @@ Namespace Telerik.WinControls.UI
 
     Public Enum GridViewClipboardCutMode
         Disabled = 0
-        Enable = 1
     End Enum
 
     ''' <summary>The plain table view (the only view of the stand-in).</summary>
@@ -68,12 +67,6 @@ Namespace Telerik.WinControls.UI
                 Add(neu)
             Next
         End Sub
-
-        Default Public Overloads ReadOnly Property Item(name As String) As GridViewDataColumn
-            Get
-                Return Me.FirstOrDefault(Function(c) String.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase))
-            End Get
-        End Property
 
         Protected Overrides Sub InsertItem(index As Integer, item As GridViewDataColumn)
             MyBase.InsertItem(index, item)
@@ -136,7 +129,7 @@ Namespace Telerik.WinControls.UI
             ColumnInfo = column
         End Sub
 
-        Public ReadOnly Property RowInfo As GridViewRowInfo
+        Friend ReadOnly Property RowInfo As GridViewRowInfo
         Public ReadOnly Property ColumnInfo As GridViewDataColumn
 
         Public ReadOnly Property Style As GridViewCellStyle
@@ -167,8 +160,6 @@ Namespace Telerik.WinControls.UI
     End Class
 
     Public Class GridViewCellCollection
-        Implements IEnumerable(Of GridViewCellInfo)
-
         Private ReadOnly _cells As New List(Of GridViewCellInfo)
 
         Friend Sub New(row As GridViewRowInfo, columns As IEnumerable(Of GridViewDataColumn))
@@ -177,7 +168,7 @@ Namespace Telerik.WinControls.UI
             Next
         End Sub
 
-        Default Public ReadOnly Property Item(index As Integer) As GridViewCellInfo
+        Default Friend ReadOnly Property Item(index As Integer) As GridViewCellInfo
             Get
                 Return _cells(index)
             End Get
@@ -191,17 +182,13 @@ Namespace Telerik.WinControls.UI
             End Get
         End Property
 
-        Public ReadOnly Property Count As Integer
+        Friend ReadOnly Property Count As Integer
             Get
                 Return _cells.Count
             End Get
         End Property
 
-        Public Function GetEnumerator() As IEnumerator(Of GridViewCellInfo) Implements IEnumerable(Of GridViewCellInfo).GetEnumerator
-            Return _cells.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+        Friend Function GetEnumerator() As IEnumerator(Of GridViewCellInfo)
             Return _cells.GetEnumerator()
         End Function
     End Class
@@ -281,17 +268,13 @@ Namespace Telerik.WinControls.UI
         Public Property GradientStyle As GradientStyles
     End Class
 
-    Public Class GridCellElement
-        Inherits LightVisualElement
-    End Class
-
     Public Class CellFormattingEventArgs
         Inherits EventArgs
-        Public Sub New(cellElement As GridCellElement, column As GridViewDataColumn)
+        Friend Sub New(cellElement As LightVisualElement, column As GridViewDataColumn)
             Me.CellElement = cellElement
             Me.Column = column
         End Sub
-        Public ReadOnly Property CellElement As GridCellElement
+        Public ReadOnly Property CellElement As LightVisualElement
         Public ReadOnly Property Column As GridViewDataColumn
     End Class
 
@@ -472,7 +455,7 @@ Namespace Telerik.WinControls.UI
             End If
             e.CellStyle.Alignment = CType(If(bild IsNot Nothing, bild.ImageAlignment, column.TextAlignment), DataGridViewContentAlignment)
 
-            Dim element As New GridCellElement() With {.Name = column.Name, .BackColor = e.CellStyle.BackColor, .Padding = e.CellStyle.Padding}
+            Dim element As New LightVisualElement() With {.Name = column.Name, .BackColor = e.CellStyle.BackColor, .Padding = e.CellStyle.Padding}
             RaiseEvent CellFormatting(Me, New CellFormattingEventArgs(element, column))
             e.CellStyle.Padding = element.Padding
             If element.DrawFill Then e.CellStyle.BackColor = element.BackColor

@@ -27,9 +27,6 @@ Namespace Telerik.WinControls.UI
         Private ReadOnly _items As New RadItemOwnerCollection()
         Private _dropDown As RadDropDownMenu
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(container As IContainer)
             container?.Add(Me)
         End Sub
@@ -81,7 +78,7 @@ Namespace Telerik.WinControls.UI
 
     Public Class ContextMenuOpeningEventArgs
         Inherits CancelEventArgs
-        Public Sub New(contextMenu As RadDropDownMenu)
+        Friend Sub New(contextMenu As RadDropDownMenu)
             Me.ContextMenu = contextMenu
         End Sub
         ''' <summary>The menu to show; Nothing shows none.</summary>

@@ -15,7 +15,7 @@ Namespace Telerik.WinControls.UI.Docking
     Public Class RadDock
         Inherits RadSplitContainer
 
-        Private ReadOnly _services As New List(Of RadDockService) From {New DragDropService()}
+        Private ReadOnly _dragDropService As New DragDropService()
         Private _activeWindow As DockWindow
 
         Public Event DockWindowClosing As EventHandler(Of DockWindowCancelEventArgs)
@@ -36,11 +36,11 @@ Namespace Telerik.WinControls.UI.Docking
             End Set
         End Property
 
-        Public Overloads Function GetService(Of T As RadDockService)() As T
-            Return _services.OfType(Of T)().FirstOrDefault()
+        Public Overloads Function GetService(Of T As DragDropService)() As T
+            Return _dragDropService
         End Function
 
-        ''' <summary>All windows of this dock, hidden and floating ones included.</summary>
+        ''' <summary>All windows of this dock, hidden ones included.</summary>
         Friend Function DockWindows() As List(Of DockWindow)
             Dim result As New List(Of DockWindow)
             Sammeln(Me, result)
@@ -55,12 +55,6 @@ Namespace Telerik.WinControls.UI.Docking
                     Sammeln(child, result)
                 End If
             Next
-            Dim strip = TryCast(c, DockTabStrip)
-            If strip IsNot Nothing Then
-                For Each form In Application.OpenForms.OfType(Of FloatingWindow)().ToList()
-                    If form.Window.FloatHome Is strip Then result.Add(form.Window)
-                Next
-            End If
         End Sub
 
         ''' <summary>Lays out the whole tree again after a window appeared or disappeared.</summary>
@@ -76,36 +70,25 @@ Namespace Telerik.WinControls.UI.Docking
             Next
         End Sub
 
-        ''' <summary>Closes a window: DockWindowClosing (may cancel), then hide or remove by CloseAction, then DockWindowClosed.</summary>
-        Public Sub CloseWindow(window As DockWindow)
-            Dim e As New DockWindowCancelEventArgs(window)
+        ''' <summary>Closes a window: DockWindowClosing (may cancel), then hide it, then DockWindowClosed.</summary>
+        Friend Sub CloseWindow(window As DockWindow)
+            Dim e As New DockWindowCancelEventArgs()
             RaiseEvent DockWindowClosing(Me, e)
             If e.Cancel Then Return
-            If window.CloseAction = DockWindowCloseAction.Hide Then
-                If Not ChangeState(window, DockState.Hidden) Then Return
-            Else
-                If window.DockState = DockState.Floating Then EndFloating(window)
-                window.Parent?.Controls.Remove(window)
-                If _activeWindow Is window Then _activeWindow = Nothing
-                LayoutAll()
-            End If
+            If Not ChangeState(window, DockState.Hidden) Then Return
             RaiseEvent DockWindowClosed(Me, New DockWindowEventArgs(window))
-            If window.CloseAction = DockWindowCloseAction.CloseAndDispose Then window.Dispose()
         End Sub
 
         ''' <summary>Changes a window's dock state through TransactionCommitting; False when refused or cancelled.</summary>
         Friend Function ChangeState(window As DockWindow, state As DockState) As Boolean
             If window.DockState = state Then Return True
             If (window.AllowedDockState And Erlaubt(state)) = 0 Then Return False
-            Dim transaction = If(state = DockState.Floating, New FloatTransaction(window), New RadDockTransaction(window, state))
-            Dim e As New RadDockTransactionCancelEventArgs(transaction)
+            Dim e As New RadDockTransactionCancelEventArgs(New RadDockTransaction())
             RaiseEvent TransactionCommitting(Me, e)
             If e.Cancel Then Return False
 
-            If window.DockState = DockState.Floating Then EndFloating(window)
             window.PreviousDockState = window.DockState
             window.SetState(state)
-            If state = DockState.Floating Then StartFloating(window)
             LayoutAll()
             RaiseEvent DockStateChanged(Me, New DockWindowEventArgs(window))
             Return True
@@ -115,43 +98,9 @@ Namespace Telerik.WinControls.UI.Docking
             Select Case state
                 Case DockState.Docked : Return AllowedDockState.Docked
                 Case DockState.TabbedDocument : Return AllowedDockState.TabbedDocument
-                Case DockState.AutoHide : Return AllowedDockState.AutoHide
-                Case DockState.Floating : Return AllowedDockState.Floating
                 Case Else : Return AllowedDockState.Hidden
             End Select
         End Function
-
-        Private Sub StartFloating(window As DockWindow)
-            Dim strip = window.DockTabStrip
-            Dim form As New FloatingWindow(window) With {
-                .Text = window.Text,
-                .Size = If(window.DefaultFloatingSize.IsEmpty, window.Size, window.DefaultFloatingSize),
-                .Owner = FindForm()}
-            window.FloatHome = strip
-            strip?.Controls.Remove(window)
-            window.Dock = DockStyle.Fill
-            form.Controls.Add(window)
-            window.Visible = True
-            AddHandler form.FormClosing, Sub(sender, e)
-                                             ' Closing the floating form docks the window again.
-                                             If e.CloseReason = CloseReason.UserClosing AndAlso form.Window.Parent Is form Then
-                                                 e.Cancel = True
-                                                 ChangeState(form.Window, window.PreviousDockState)
-                                             End If
-                                         End Sub
-            form.Show()
-        End Sub
-
-        Private Sub EndFloating(window As DockWindow)
-            Dim form = TryCast(window.Parent, FloatingWindow)
-            window.Dock = DockStyle.None
-            If window.FloatHome IsNot Nothing Then window.FloatHome.Controls.Add(window)
-            window.FloatHome = Nothing
-            If form IsNot Nothing Then
-                form.Close()
-                form.Dispose()
-            End If
-        End Sub
 
         ' ----- Layout as XML -----
 
@@ -186,9 +135,7 @@ Namespace Telerik.WinControls.UI.Docking
             Dim strip = TryCast(panel, DockTabStrip)
             If strip IsNot Nothing Then
                 x.Add(New XAttribute("SelectedIndex", strip.SelectedIndex))
-                Dim windows = strip.Windows
-                windows.AddRange(DockWindows().Where(Function(w) w.FloatHome Is strip))
-                For Each w In windows
+                For Each w In strip.Windows
                     x.Add(New XElement("Window",
                         New XAttribute("Name", w.Name),
                         New XAttribute("Type", w.GetType().Name),
@@ -234,10 +181,6 @@ Namespace Telerik.WinControls.UI.Docking
             End If
 
             Dim windows = DockWindows()
-            For Each w In windows.Where(Function(f) f.DockState = DockState.Floating).ToList()
-                EndFloating(w)
-                w.SetState(w.PreviousDockState)
-            Next
             Dim panels As New Dictionary(Of String, SplitPanel)(StringComparer.OrdinalIgnoreCase)
             PanelsSammeln(Me, panels)
             ' Detach every panel the layout names, so moving them cannot nest a panel in itself.
@@ -303,9 +246,7 @@ Namespace Telerik.WinControls.UI.Docking
                     strip.Controls.SetChildIndex(w, index)
                     index += 1
                     w.PreviousDockState = ParseEnum(CStr(wx.Attribute("PreviousDockState")), w.PreviousDockState)
-                    Dim state = ParseEnum(CStr(wx.Attribute("DockState")), w.DockState)
-                    ' A window that floated when saved comes back docked.
-                    w.SetState(If(state = DockState.Floating, strip.ShownState, state))
+                    w.SetState(ParseEnum(CStr(wx.Attribute("DockState")), w.DockState))
                 Next
                 If x.Attribute("SelectedIndex") IsNot Nothing Then strip.SelectedIndex = CInt(x.Attribute("SelectedIndex"))
             End If
@@ -319,20 +260,6 @@ Namespace Telerik.WinControls.UI.Docking
             If type = NameOf(DocumentContainer) Then Return New DocumentContainer()
             Return New RadSplitContainer()
         End Function
-    End Class
-
-    ''' <summary>The form a floating window is shown in.</summary>
-    Friend Class FloatingWindow
-        Inherits Form
-
-        Public Sub New(window As DockWindow)
-            Me.Window = window
-            FormBorderStyle = FormBorderStyle.SizableToolWindow
-            ShowInTaskbar = False
-            StartPosition = FormStartPosition.CenterParent
-        End Sub
-
-        Public ReadOnly Property Window As DockWindow
     End Class
 
 End Namespace

@@ -129,7 +129,7 @@ Namespace Telerik.WinControls.UI
         End Sub
 
         ''' <summary>
-        ''' Absolute panels (and Auto panels with an absolute size) keep their size, Relative panels
+        ''' Auto panels with an absolute size keep it, Relative panels
         ''' share the rest by their ratio and Fill panels take what is left; then each SplitterCorrection
         ''' is added and minimum sizes are kept. Any difference goes to the fill (or else the last) panel.
         ''' </summary>
@@ -147,9 +147,6 @@ Namespace Telerik.WinControls.UI
                 Select Case info.SizeMode
                     Case SplitPanelSizeMode.Fill
                         fills.Add(i)
-                    Case SplitPanelSizeMode.Absolute
-                        lengths(i) = absolute
-                        fixedSum += absolute
                     Case SplitPanelSizeMode.Auto
                         If absolute > 0 Then
                             lengths(i) = absolute

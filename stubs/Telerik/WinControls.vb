@@ -24,14 +24,13 @@ Namespace Telerik.WinControls
         Public Property Font As Font
         Public Event Click As EventHandler
 
-        Public Sub PerformClick()
+        Friend Sub PerformClick()
             RaiseEvent Click(Me, EventArgs.Empty)
         End Sub
     End Class
 
     Public Enum GradientStyles
         Solid
-        Linear
     End Enum
 
     ''' <summary>
@@ -81,43 +80,6 @@ End Namespace
 Namespace Telerik.WinControls.Enumerations
     Public Enum WaitingBarStyles
         Indeterminate = 0
-        Throbber = 1
-        Dash = 2
-        LineRing = 3
         DotsSpinner = 4
     End Enum
-End Namespace
-
-' Namespaces the program imports without using a type from them.
-Namespace Telerik.WinControls.Primitives
-    Public NotInheritable Class NamespaceMarker
-    End Class
-End Namespace
-Namespace Telerik.WinControls.Data
-    Public NotInheritable Class NamespaceMarker
-    End Class
-End Namespace
-Namespace Telerik.WinControls.UI.Data
-    Public NotInheritable Class NamespaceMarker
-    End Class
-End Namespace
-Namespace Telerik.WinControls.Styles
-    Public NotInheritable Class NamespaceMarker
-    End Class
-End Namespace
-Namespace Telerik.WinControls.Styles.Fluent
-    Public NotInheritable Class NamespaceMarker
-    End Class
-End Namespace
-Namespace Telerik.WinControls.Themes
-    Public NotInheritable Class NamespaceMarker
-    End Class
-End Namespace
-Namespace Telerik.WinControls.KeyboardNavigation
-    Public NotInheritable Class NamespaceMarker
-    End Class
-End Namespace
-Namespace Telerik.WinForms.Components.Tree
-    Public NotInheritable Class NamespaceMarker
-    End Class
 End Namespace
