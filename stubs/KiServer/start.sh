@@ -3,14 +3,14 @@
 #   start.sh [start|stop|status] [FOLDER]
 # FOLDER (or $GEFBU_KISERVER_DIR, default ~/.gefbu-kiserver) holds server.log and server.pid.
 # Serves KiApiUrl http://localhost:${GEFBU_KI_PORT:-8580} and KiChatWebsiteUrl https://localhost:${GEFBU_KI_WEB_PORT:-8581}/.
-# Reads the catalogue from the SQL Server stand-in's SQLite file ($GEFBU_KI_DATA, default
-# ~/.gefbu-sqlserver/data/gefbu_allevan.sqlite) and uses that stand-in's "localhost" certificate (server.pfx),
+# Reads the catalogue from the SQL Server stand-in's SQLite file ($GEFBU_KI_DATA, default gefbu_allevan.sqlite in
+# its data folder $GEFBU_SQLSERVER_DATA or ~/.local/share/GefBUALLEVAN) and uses its "localhost" certificate (server.pfx),
 # so stubs/SqlServer/start.sh must have run once before.
 set -euo pipefail
 ACTION="${1:-start}"
 DIR="${2:-${GEFBU_KISERVER_DIR:-$HOME/.gefbu-kiserver}}"
 SQLDIR="${GEFBU_SQLSERVER_DIR:-$HOME/.gefbu-sqlserver}"
-DATA="${GEFBU_KI_DATA:-$SQLDIR/data/gefbu_allevan.sqlite}"
+DATA="${GEFBU_KI_DATA:-${GEFBU_SQLSERVER_DATA:-$HOME/.local/share/GefBUALLEVAN}/gefbu_allevan.sqlite}"
 PORT="${GEFBU_KI_PORT:-8580}"
 WEB_PORT="${GEFBU_KI_WEB_PORT:-8581}"
 CERT_PASSWORD="GefBU-lokal-2026"

@@ -87,7 +87,7 @@ Friend Class Session
     Private loginDb As String, user As String
     Private db As SqliteDb
     Private tranCount As Integer, tranId As Byte() = New Byte(7) {}
-    Private noCount As Boolean
+    Private noCount As Boolean, shutDown As Boolean
     Private resp As MemoryStream, w As BinaryWriter, lastDone As Long = -1
 
     Public Sub New(client As TcpClient)
@@ -108,6 +108,7 @@ Friend Class Session
 
     Public Sub Kill()
         Try
+            client.LingerState = New LingerOption(True, 0) ' a reset, which the client's pool sees as a dead connection
             client.Close()
         Catch
         End Try
@@ -143,7 +144,7 @@ Friend Class Session
                         Done(&HFD, DONE_ERROR, 0, 0)
                 End Select
                 SendResponse()
-            Loop
+            Loop Until shutDown
         Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is SocketException OrElse TypeOf ex Is AuthenticationException OrElse TypeOf ex Is AggregateException
             Console.WriteLine($"[{Spid}] connection ended: {ex.Message}")
         Catch ex As Exception
@@ -591,6 +592,9 @@ Friend Class Session
                 If s1.Kind = TK.Param Then Throw New SqlError(50000, "Variables are not supported by the SQL Server stand-in.")
                 If s1.IsWord("NOCOUNT") Then noCount = stmt.Count > 2 AndAlso stmt(2).IsWord("ON")
                 Done(doneTok, DONE_MORE, 0, 0) : Return ' other SET options change nothing here
+            Case "SHUTDOWN" ' LocalDB's "stop" (stubs/SqlLocalDB): every session ends and every file closes; the listener stays
+                KillOthers(Nothing) : db.Dispose() : shutDown = True
+                Done(doneTok, DONE_MORE, 0, 0) : Return
             Case "PRINT", "GO"
                 Done(doneTok, DONE_MORE, 0, 0) : Return
             Case "DECLARE", "EXEC", "EXECUTE", "IF", "WHILE", "MERGE"
@@ -695,9 +699,9 @@ Friend Class Session
         Return Left(n, 128)
     End Function
 
-    ''' <summary>SET SINGLE_USER WITH ROLLBACK IMMEDIATE: other sessions on that database are cut off.</summary>
+    ''' <summary>SET SINGLE_USER WITH ROLLBACK IMMEDIATE: other sessions on that database (Nothing: on any) are cut off.</summary>
     Private Sub KillOthers(name As String)
-        Dim others = All.Values.Where(Function(s) s IsNot Me AndAlso name.Equals(s.CurrentDb, StringComparison.OrdinalIgnoreCase)).ToList()
+        Dim others = All.Values.Where(Function(s) s IsNot Me AndAlso (name Is Nothing OrElse name.Equals(s.CurrentDb, StringComparison.OrdinalIgnoreCase))).ToList()
         others.ForEach(Sub(s) s.Kill())
         For i = 1 To 40
             If Not others.Any(Function(s) All.ContainsKey(s.Spid)) Then Exit For

@@ -2,12 +2,14 @@
 # Stand-in for SQL Server (not the real server): makes the certificates, builds and starts/stops the stand-in.
 #   start.sh [start|stop|status] [FOLDER]
 # FOLDER (or $GEFBU_SQLSERVER_DIR, default ~/.gefbu-sqlserver) holds the local CA, the "localhost" certificate,
-# the data folder (one SQLite file per database), server.log and server.pid.
+# server.log and server.pid. $GEFBU_SQLSERVER_DATA is the data folder (one SQLite file per database), by default
+# the program's data folder ~/.local/share/GefBUALLEVAN, where LocalDB keeps its files: backups hold them.
 # GEFBU_SQLSERVER_DATABASES (default GefBU_ALLEVAN) names the empty databases made on start when missing.
 # The stand-in listens on 127.0.0.1:${GEFBU_SQLSERVER_PORT:-1433} with SQL login gefbu / GefBU-lokal-2026.
 set -euo pipefail
 ACTION="${1:-start}"
 DIR="${2:-${GEFBU_SQLSERVER_DIR:-$HOME/.gefbu-sqlserver}}"
+DATA="${GEFBU_SQLSERVER_DATA:-$HOME/.local/share/GefBUALLEVAN}"
 PORT="${GEFBU_SQLSERVER_PORT:-1433}"
 USER_NAME="gefbu"
 PASSWORD="GefBU-lokal-2026"
@@ -54,17 +56,17 @@ certificates() {
 }
 
 start() {
-  mkdir -p "$DIR/data"
+  mkdir -p "$DIR" "$DATA"
   # The empty databases a DBA would have created on the server (default: the program's database).
   for db in ${GEFBU_SQLSERVER_DATABASES-GefBU_ALLEVAN}; do
-    f="$DIR/data/$(tr '[:upper:]' '[:lower:]' <<<"$db").sqlite"
+    f="$DATA/$(tr '[:upper:]' '[:lower:]' <<<"$db").sqlite"
     [ -f "$f" ] || : > "$f"
   done
   if running; then echo "SQL Server stand-in already running (PID $(cat "$PIDFILE"))"; return 0; fi
   certificates
   dotnet build "$HERE/SqlServer.vbproj" -c Release -nologo -v q >"$DIR/build.log" 2>&1 || { cat "$DIR/build.log"; exit 1; }
   nohup mono "$HERE/bin/Release/net48/SqlServerStandIn.exe" --port "$PORT" --user "$USER_NAME" --password "$PASSWORD" \
-    --data "$DIR/data" --cert "$DIR/server.pfx" --cert-password "$PASSWORD" >>"$DIR/server.log" 2>&1 &
+    --data "$DATA" --cert "$DIR/server.pfx" --cert-password "$PASSWORD" >>"$DIR/server.log" 2>&1 &
   echo $! > "$PIDFILE"
   for _ in $(seq 150); do
     if (exec 3<>"/dev/tcp/127.0.0.1/$PORT") 2>/dev/null; then
