@@ -84,7 +84,7 @@ Friend Class Session
     Private io As Stream
     Private packetSize As Integer = 4096
     Public CurrentDb As String
-    Private loginDb As String, user As String
+    Private user As String
     Private db As SqliteDb
     Private tranCount As Integer, tranId As Byte() = New Byte(7) {}
     Private noCount As Boolean, shutDown As Boolean
@@ -282,7 +282,7 @@ Friend Class Session
             Done(&HFD, DONE_ERROR, 0, 0) : SendResponse()
             Return False
         End If
-        CurrentDb = dbName : loginDb = dbName
+        CurrentDb = dbName
         EnvText(1, dbName, "master")
         ErrorToken(5701, $"Changed database context to '{dbName}'.", 0, &HAB, 2)
         EnvChange(7, TdsType.Collation, {})
@@ -303,9 +303,6 @@ Friend Class Session
     Private Sub ResetSession()
         If db IsNot Nothing AndAlso db.InTransaction Then db.Exec("ROLLBACK")
         tranCount = 0 : noCount = False
-        If Not CurrentDb.Equals(loginDb, StringComparison.OrdinalIgnoreCase) AndAlso Catalog.Exists(loginDb) Then
-            db.Dispose() : db = Catalog.Open(loginDb) : CurrentDb = loginDb
-        End If
     End Sub
 
     ' ---------- requests ----------
@@ -326,17 +323,12 @@ Friend Class Session
                     Dim flags = If(p < b.Length, b(p), CByte(0))
                     If req = 7 Then
                         tranCount = Math.Min(tranCount, 1) : CommitTran()
-                    ElseIf name <> "" Then
-                        RollbackTran(name)
                     Else
-                        RollbackTran(Nothing)
+                        RollbackTran()
                     End If
                     If (flags And 1) = 1 Then BeginTran()
-                Case 9
-                    Dim nameLen = b(p)
-                    db.Exec("SAVEPOINT """ & Encoding.Unicode.GetString(b, p + 1, nameLen * 2).Replace("""", """""") & """")
                 Case Else
-                    Throw New SqlError(50000, "Distributed transactions are not supported by the SQL Server stand-in.")
+                    Throw New SqlError(50000, $"Transaction manager request {req} is not supported by the SQL Server stand-in.")
             End Select
             Done(&HFD, 0, 0, 0)
         Catch ex As SqlError
@@ -363,16 +355,8 @@ Friend Class Session
         End If
     End Sub
 
-    Private Sub RollbackTran(savepoint As String)
+    Private Sub RollbackTran()
         If tranCount = 0 Then Throw New SqlError(3903, "The ROLLBACK TRANSACTION request has no corresponding BEGIN TRANSACTION.")
-        If savepoint IsNot Nothing Then
-            Try
-                db.Exec("ROLLBACK TO """ & savepoint.Replace("""", """""") & """")
-                Return
-            Catch ex As SqlError
-                ' not a savepoint: the name is the transaction's, roll it all back
-            End Try
-        End If
         If db.InTransaction Then db.Exec("ROLLBACK")
         tranCount = 0
         EnvChange(10, {}, tranId)
@@ -507,7 +491,7 @@ Friend Class Session
 
     Private Sub RunBatch(text As String, values As Dictionary(Of String, RpcParam), decl As String, isRpc As Boolean)
         Dim doneTok As Byte = If(isRpc, CByte(&HFF), CByte(&HFD))
-        Dim ctx As New TranslateContext With {.Spid = Spid}
+        Dim ctx As New TranslateContext
         Try
             If decl IsNot Nothing Then ' sp_executesql's parameter list: every declared parameter needs a value
                 Dim dt = TSql.Tokenize(decl)
@@ -570,24 +554,6 @@ Friend Class Session
                     Loop While i - 1 < stmt.Count AndAlso stmt(i - 1).IsOp(",")
                 End If
                 Done(doneTok, DONE_MORE, 0, 0) : Return
-            Case "USE"
-                Dim name = NameAt(stmt, 1)
-                If Not Catalog.Exists(name) Then Throw New SqlError(911, $"Database '{name}' does not exist. Make sure that the name is entered correctly.")
-                If tranCount > 0 Then Throw New SqlError(50000, "USE inside a transaction is not supported by the SQL Server stand-in.")
-                Dim old = CurrentDb
-                db.Dispose() : db = Catalog.Open(name) : CurrentDb = name
-                EnvText(1, name, old)
-                ErrorToken(5701, $"Changed database context to '{name}'.", 0, &HAB)
-                Done(doneTok, DONE_MORE, 0, 0) : Return
-            Case "BEGIN"
-                If s1.IsWord("TRAN", "TRANSACTION") Then BeginTran() : Done(doneTok, DONE_MORE, 0, 0) : Return
-            Case "COMMIT"
-                CommitTran() : Done(doneTok, DONE_MORE, 0, 0) : Return
-            Case "ROLLBACK"
-                Dim nm = If(stmt.Count > 2 AndAlso s1.IsWord("TRAN", "TRANSACTION"), stmt(2).Text, Nothing)
-                RollbackTran(nm) : Done(doneTok, DONE_MORE, 0, 0) : Return
-            Case "SAVE"
-                db.Exec("SAVEPOINT """ & NameAt(stmt, 2).Replace("""", """""") & """") : Done(doneTok, DONE_MORE, 0, 0) : Return
             Case "SET"
                 If s1.Kind = TK.Param Then Throw New SqlError(50000, "Variables are not supported by the SQL Server stand-in.")
                 If s1.IsWord("NOCOUNT") Then noCount = stmt.Count > 2 AndAlso stmt(2).IsWord("ON")
@@ -601,29 +567,25 @@ Friend Class Session
                 Throw New SqlError(50000, $"{stmt(0).Text.ToUpperInvariant()} is not supported by the SQL Server stand-in.")
         End Select
         ctx.TextColumns = db.TextColumns()
-        ctx.TranCount = tranCount : ctx.Database = CurrentDb
         Dim tr = TSql.Translate(stmt, ctx)
-        If tr.Toks.Count = 0 Then Done(doneTok, DONE_MORE, 0, 0) : Return
-        For Each sqlText In {tr.Sql}.Concat(tr.Extra)
-            Dim sts As List(Of IntPtr)
-            Try
-                sts = db.Prepare(sqlText)
-            Catch ex As SqlError When ex.Number = 209 AndAlso TSql.WithoutOrderBy(tr.Toks) IsNot Nothing
-                Dim names As New List(Of String)
-                For Each st In db.Prepare(TSql.WithoutOrderBy(tr.Toks))
-                    For i = 0 To sqlite3_column_count(st) - 1 : names.Add(Runtime.InteropServices.Marshal.PtrToStringUni(sqlite3_column_name16(st, i))) : Next
-                    sqlite3_finalize(st)
-                Next
-                sts = db.Prepare(TSql.OrderByToOrdinals(tr.Toks, names))
-            End Try
-            For k = 0 To sts.Count - 1
-                Try
-                    RunPrepared(sts(k), tr, values, doneTok)
-                Catch
-                    For Each rest In sts.Skip(k + 1) : sqlite3_finalize(rest) : Next
-                    Throw
-                End Try
+        Dim sts As List(Of IntPtr)
+        Try
+            sts = db.Prepare(tr.Sql)
+        Catch ex As SqlError When ex.Number = 209 AndAlso TSql.WithoutOrderBy(tr.Toks) IsNot Nothing
+            Dim names As New List(Of String)
+            For Each st In db.Prepare(TSql.WithoutOrderBy(tr.Toks))
+                For i = 0 To sqlite3_column_count(st) - 1 : names.Add(Runtime.InteropServices.Marshal.PtrToStringUni(sqlite3_column_name16(st, i))) : Next
+                sqlite3_finalize(st)
             Next
+            sts = db.Prepare(TSql.OrderByToOrdinals(tr.Toks, names))
+        End Try
+        For k = 0 To sts.Count - 1
+            Try
+                RunPrepared(sts(k), tr, values, doneTok)
+            Catch
+                For Each rest In sts.Skip(k + 1) : sqlite3_finalize(rest) : Next
+                Throw
+            End Try
         Next
     End Sub
 

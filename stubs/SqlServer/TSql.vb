@@ -40,14 +40,12 @@ End Class
 Friend Class Translated
     Public Sql As String, Kind As String, Target As String
     Public Toks As List(Of Tok)
-    Public Extra As New List(Of String) ' further SQLite statements (ALTER TABLE ... ADD a, b)
 End Class
 
 ''' <summary>Per-batch facts the translation needs.</summary>
 Friend Class TranslateContext
     Public TextColumns As HashSet(Of String)
     Public StringParams As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
-    Public TranCount As Integer, Spid As Integer, Database As String
 End Class
 
 Friend Module TSql
@@ -58,8 +56,6 @@ Friend Module TSql
         "OUTER", "CROSS", "RETURNING", "LIMIT", "DISTINCT", "INTO", "ASC", "DESC", "COLLATE", "ESCAPE", "EXISTS", "OUTPUT"}
     Private ReadOnly NumFns As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
         "COUNT", "COUNT_BIG", "SUM", "AVG", "LENGTH", "LEN", "ABS", "ROUND", "CHARINDEX", "INSTR", "DATEDIFF", "YEAR", "MONTH", "DAY", "UNICODE", "ASCII"}
-    Private ReadOnly Hints As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
-        "NOLOCK", "READUNCOMMITTED", "ROWLOCK", "UPDLOCK", "HOLDLOCK", "READPAST", "TABLOCK", "TABLOCKX", "PAGLOCK", "XLOCK"}
 
     Public Function Tokenize(sql As String) As List(Of Tok)
         Dim r As New List(Of Tok), i = 0, n = sql.Length
@@ -109,7 +105,6 @@ Friend Module TSql
                 r.Add(New Tok(TK.Num, m.Value)) : i += m.Length
             ElseIf c = "@"c Then
                 Dim j = i + 1
-                If j < n AndAlso sql(j) = "@"c Then j += 1
                 While j < n AndAlso (Char.IsLetterOrDigit(sql(j)) OrElse "_$#@".Contains(sql(j))) : j += 1 : End While
                 r.Add(New Tok(TK.Param, sql.Substring(i, j - i))) : i = j
             ElseIf Char.IsLetter(c) OrElse c = "_"c OrElse c = "#"c Then
@@ -167,11 +162,9 @@ Friend Module TSql
         If t.Kind <> TK.Word Then Return False
         Dim first = cur(0).Text.ToUpperInvariant(), prev = cur(cur.Count - 1)
         Select Case t.Text.ToUpperInvariant()
-            Case "INSERT", "CREATE", "USE", "PRINT", "DECLARE", "EXEC", "EXECUTE", "TRUNCATE", "SAVE", "BEGIN", "ALTER", "GO"
+            Case "INSERT", "CREATE", "PRINT", "DECLARE", "EXEC", "EXECUTE", "ALTER", "DROP", "GO"
                 Return True
-            Case "COMMIT", "ROLLBACK" : Return Not prev.IsWord("WITH")
             Case "DELETE", "UPDATE" : Return Not prev.IsWord("ON")
-            Case "DROP" : Return first <> "ALTER"
             Case "SET" : Return first <> "UPDATE" AndAlso first <> "ALTER" AndAlso Not prev.IsWord("DELETE", "UPDATE")
             Case "SELECT"
                 If prev.IsOp("(") OrElse prev.IsWord("UNION", "ALL", "EXCEPT", "INTERSECT") OrElse first = "CREATE" OrElse first = "WITH" Then Return False
@@ -198,62 +191,27 @@ Friend Module TSql
         While i < t.Count
             Dim k = t(i), nx = If(i + 1 < t.Count, t(i + 1), Nothing), pv = If(i > 0, t(i - 1), Nothing)
             Dim isCall = nx IsNot Nothing AndAlso nx.IsOp("(") AndAlso i + 2 < t.Count AndAlso t(i + 2).IsOp(")")
-            If k.IsWord("INFORMATION_SCHEMA") AndAlso nx IsNot Nothing AndAlso nx.IsOp(".") AndAlso i + 2 < t.Count Then
-                Dim view = t(i + 2).Text.ToUpperInvariant()
+            If k.IsWord("INFORMATION_SCHEMA") AndAlso nx IsNot Nothing AndAlso nx.IsOp(".") AndAlso i + 2 < t.Count AndAlso t(i + 2).IsWord("TABLES") Then
                 t.RemoveRange(i + 1, 2)
-                If view = "TABLES" Then
-                    t(i) = New Tok(TK.Raw, "(SELECT 'master' COLLATE NOCASE AS TABLE_CATALOG, 'dbo' COLLATE NOCASE AS TABLE_SCHEMA, name COLLATE NOCASE AS TABLE_NAME, " &
-                                   "'BASE TABLE' AS TABLE_TYPE FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite%')")
-                Else
-                    t(i) = New Tok(TK.Raw, "(SELECT 'master' COLLATE NOCASE AS TABLE_CATALOG, 'dbo' COLLATE NOCASE AS TABLE_SCHEMA, m.name COLLATE NOCASE AS TABLE_NAME, " &
-                                   "p.name COLLATE NOCASE AS COLUMN_NAME, p.cid + 1 AS ORDINAL_POSITION, replace(lower(trim(substr(p.type, 1, instr(p.type || '(', '(') - 1))), 'integer', 'int') AS DATA_TYPE, " &
-                                   "CASE WHEN p.""notnull"" THEN 'NO' ELSE 'YES' END AS IS_NULLABLE FROM sqlite_master m, pragma_table_info(m.name) p WHERE m.type = 'table')")
-                End If
-            ElseIf k.IsWord("GETDATE", "SYSDATETIME", "GETUTCDATE", "CURRENT_TIMESTAMP", "NEWID", "SCOPE_IDENTITY") AndAlso (isCall OrElse k.IsWord("CURRENT_TIMESTAMP")) Then
-                If isCall Then t.RemoveRange(i + 1, 2)
-                t(i) = New Tok(TK.Raw, If(k.IsWord("NEWID"), "upper(substr(hex(randomblob(16)),1,8)||'-'||substr(hex(randomblob(16)),1,4)||'-4'||substr(hex(randomblob(16)),1,3)||'-A'||substr(hex(randomblob(16)),1,3)||'-'||substr(hex(randomblob(16)),1,12))",
-                                       If(k.IsWord("SCOPE_IDENTITY"), "last_insert_rowid()", If(k.IsWord("GETUTCDATE"), NowSql.Replace(",'localtime'", ""), NowSql))))
-            ElseIf k.IsWord("DB_NAME") AndAlso isCall Then
-                t.RemoveRange(i + 1, 2) : t(i) = New Tok(TK.Str, ctx.Database)
+                t(i) = New Tok(TK.Raw, "(SELECT 'master' COLLATE NOCASE AS TABLE_CATALOG, 'dbo' COLLATE NOCASE AS TABLE_SCHEMA, name COLLATE NOCASE AS TABLE_NAME, " &
+                               "'BASE TABLE' AS TABLE_TYPE FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite%')")
+            ElseIf k.IsWord("GETDATE") AndAlso isCall Then
+                t.RemoveRange(i + 1, 2) : t(i) = New Tok(TK.Raw, NowSql)
             ElseIf k.IsWord("ISNULL") AndAlso nx IsNot Nothing AndAlso nx.IsOp("(") Then
                 t(i) = New Tok(TK.Word, "IFNULL")
-            ElseIf k.IsWord("LEN") AndAlso nx IsNot Nothing AndAlso nx.IsOp("(") Then
-                t(i) = New Tok(TK.Word, "LENGTH")
-            ElseIf k.Kind = TK.Param AndAlso k.Text.StartsWith("@@") Then
-                Select Case k.Text.ToUpperInvariant()
-                    Case "@@IDENTITY" : t(i) = New Tok(TK.Raw, "last_insert_rowid()")
-                    Case "@@ROWCOUNT" : t(i) = New Tok(TK.Raw, "changes()")
-                    Case "@@TRANCOUNT" : t(i) = New Tok(TK.Num, ctx.TranCount.ToString())
-                    Case "@@SPID" : t(i) = New Tok(TK.Num, ctx.Spid.ToString())
-                    Case "@@VERSION" : t(i) = New Tok(TK.Str, "Microsoft SQL Server 2022 (stand-in over SQLite)")
-                End Select
             ElseIf k.Kind = TK.Str AndAlso pv IsNot Nothing AndAlso (pv.IsOp("=") OrElse pv.IsOp("<>") OrElse pv.IsOp("!=")) AndAlso
                    (k.Text.Equals("true", StringComparison.OrdinalIgnoreCase) OrElse k.Text.Equals("false", StringComparison.OrdinalIgnoreCase)) Then
                 t(i) = New Tok(TK.Num, If(k.Text.Equals("true", StringComparison.OrdinalIgnoreCase), "1", "0"))
-            ElseIf k.IsWord("COLLATE") AndAlso nx IsNot Nothing AndAlso nx.IsName Then
-                Dim u = nx.Text.ToUpperInvariant()
-                t(i + 1) = New Tok(TK.Word, If(u.Contains("_CS") OrElse u.Contains("BIN"), "BINARY", "NOCASE"))
             ElseIf k.IsWord("MAX") AndAlso pv IsNot Nothing AndAlso pv.IsOp("(") AndAlso nx IsNot Nothing AndAlso nx.IsOp(")") AndAlso i >= 2 AndAlso t(i - 2).Kind = TK.Word AndAlso
                    Regex.IsMatch(t(i - 2).Text, "char|binary", RegexOptions.IgnoreCase) Then
                 t(i) = New Tok(TK.Num, "2147483647")
-            ElseIf k.IsWord("WITH") AndAlso nx IsNot Nothing AndAlso nx.IsOp("(") AndAlso i + 2 < t.Count AndAlso Hints.Contains(t(i + 2).Text) Then
-                t.RemoveRange(i, MatchParen(t, i + 1) - i + 1)
             End If
             i += 1
         End While
         TopToLimit(t)
         OutputToReturning(t, res)
         FixConcat(t, 0, t.Count, ctx)
-        Select Case res.Kind
-            Case "CREATE" : CreateStatement(t)
-            Case "ALTER" : AlterTable(t, res)
-            Case "TRUNCATE" : t.RemoveRange(0, 2) : t.InsertRange(0, {New Tok(TK.Word, "DELETE"), New Tok(TK.Word, "FROM")})
-            Case "DROP"
-                Dim onAt = t.FindIndex(Function(x) x.IsWord("ON"))
-                If t.Count > 2 AndAlso t(1).IsWord("INDEX") AndAlso onAt > 2 Then
-                    t = New List(Of Tok) From {t(0), t(1), New Tok(TK.QIdent, t(onAt + 1).Text & "$" & t(onAt - 1).Text)}
-                End If
-        End Select
+        If res.Kind = "CREATE" Then CreateStatement(t)
         If res.Kind = "INSERT" OrElse res.Kind = "UPDATE" OrElse res.Kind = "DELETE" Then
             Dim j = 1
             While j < t.Count AndAlso t(j).IsWord("INTO", "FROM", "TOP") : j += 1 : End While
@@ -367,27 +325,10 @@ Friend Module TSql
         Return res
     End Function
 
-    Private Sub DropWords(seg As List(Of Tok), ParamArray words As String())
-        seg.RemoveAll(Function(x) x.IsWord(words))
-        Dim i = seg.FindIndex(Function(x) x.IsWord("FOR"))
-        If i > 0 AndAlso seg(i - 1).IsWord("NOT") Then seg.RemoveRange(i - 1, Math.Min(3, seg.Count - i + 1)) ' NOT FOR REPLICATION
-    End Sub
-
     ''' <summary>A column definition: identity becomes SQLite's rowid alias, text columns compare case-insensitively.</summary>
-    Private Function ColumnDef(seg As List(Of Tok), Optional forAdd As Boolean = False) As List(Of Tok)
-        DropWords(seg, "CLUSTERED", "NONCLUSTERED", "ROWGUIDCOL", "SPARSE", "FILESTREAM", "PERSISTED")
-        If seg.Count > 1 AndAlso seg(1).IsWord("AS") Then ' computed column
-            Dim r As New List(Of Tok) From {seg(0), seg(1), New Tok(TK.Op, "(")}
-            r.AddRange(seg.Skip(2)) : r.Add(New Tok(TK.Op, ")"))
-            Return r
-        End If
-        Dim df = seg.FindIndex(Function(x) x.IsWord("DEFAULT")) ' SQLite wants a call in a DEFAULT in parentheses
-        If df > 0 AndAlso df + 1 < seg.Count AndAlso (seg(df + 1).Kind = TK.Raw OrElse (seg(df + 1).Kind = TK.Word AndAlso df + 2 < seg.Count AndAlso seg(df + 2).IsOp("("))) Then
-            Dim e = If(seg(df + 1).Kind = TK.Raw, df + 1, MatchParen(seg, df + 2))
-            seg.Insert(e + 1, New Tok(TK.Op, ")")) : seg.Insert(df + 1, New Tok(TK.Op, "("))
-        End If
+    Private Function ColumnDef(seg As List(Of Tok)) As List(Of Tok)
         Dim idn = seg.FindIndex(Function(x) x.IsWord("IDENTITY"))
-        If idn > 0 AndAlso Not forAdd Then
+        If idn > 0 Then
             If idn + 1 < seg.Count AndAlso seg(idn + 1).IsOp("(") Then seg.RemoveRange(idn, MatchParen(seg, idn + 1) - idn + 1) Else seg.RemoveAt(idn)
             Dim pk = seg.FindIndex(Function(x) x.IsWord("PRIMARY"))
             If pk > 0 Then
@@ -401,83 +342,21 @@ Friend Module TSql
             seg.InsertRange(1, Tokenize("INTEGER PRIMARY KEY AUTOINCREMENT"))
             Return seg
         End If
-        If seg.Count > 1 AndAlso seg(1).Kind = TK.Word AndAlso TdsType.IsTextType(seg(1).Text) AndAlso Not seg.Any(Function(x) x.IsWord("COLLATE")) Then
-            seg.AddRange(Tokenize("COLLATE NOCASE"))
-        End If
+        If seg.Count > 1 AndAlso seg(1).Kind = TK.Word AndAlso TdsType.IsTextType(seg(1).Text) Then seg.AddRange(Tokenize("COLLATE NOCASE"))
         Return seg
     End Function
 
-    Private Function IsConstraint(seg As List(Of Tok)) As Boolean
-        Return seg.Count > 0 AndAlso seg(0).IsWord("CONSTRAINT", "PRIMARY", "UNIQUE", "FOREIGN", "CHECK", "INDEX")
-    End Function
-
+    ''' <summary>CREATE TABLE: the column definitions are rewritten one by one.</summary>
     Private Sub CreateStatement(t As List(Of Tok))
-        DropWords(t, "CLUSTERED", "NONCLUSTERED")
-        Dim tbl = t.FindIndex(Function(x) x.IsWord("TABLE"))
-        If tbl = 1 Then
-            Dim open = t.FindIndex(Function(x) x.IsOp("(")), close = MatchParen(t, open)
-            Dim segs = Segments(t, open, close)
-            Dim hasIdentity = segs.Any(Function(s) Not IsConstraint(s) AndAlso s.Any(Function(x) x.IsWord("IDENTITY")))
-            Dim outSegs As New List(Of List(Of Tok))
-            For Each s In segs
-                If IsConstraint(s) Then
-                    If s(0).IsWord("INDEX") OrElse (hasIdentity AndAlso s.Any(Function(x) x.IsWord("PRIMARY"))) Then Continue For
-                    StripOptions(s, 0)
-                    outSegs.Add(s)
-                Else
-                    outSegs.Add(ColumnDef(s))
-                End If
-            Next
-            Dim body As New List(Of Tok)
-            For Each s In outSegs
-                If body.Count > 0 Then body.Add(New Tok(TK.Op, ","))
-                body.AddRange(s)
-            Next
-            t.RemoveRange(open + 1, t.Count - open - 1)
-            t.AddRange(body) : t.Add(New Tok(TK.Op, ")"))
-        ElseIf t.Any(Function(x) x.IsWord("INDEX")) Then
-            Dim ix = t.FindIndex(Function(x) x.IsWord("INDEX")), onAt = t.FindIndex(Function(x) x.IsWord("ON"))
-            If onAt < 0 Then Return
-            t(ix + 1) = New Tok(TK.QIdent, t(onAt + 1).Text & "$" & t(ix + 1).Text) ' SQLite index names are per database
-            Dim open = t.FindIndex(onAt, Function(x) x.IsOp("(")), close = MatchParen(t, open)
-            Dim where = t.FindIndex(close, Function(x) x.IsWord("WHERE"))
-            Dim tail As New List(Of Tok)
-            If where > 0 Then
-                Dim e = where
-                While e < t.Count AndAlso Not t(e).IsWord("WITH", "INCLUDE") AndAlso Not (t(e).IsWord("ON") AndAlso e > where) : e += 1 : End While
-                tail = t.GetRange(where, e - where)
-            End If
-            t.RemoveRange(close + 1, t.Count - close - 1)
-            t.AddRange(tail)
-        End If
-    End Sub
-
-    ''' <summary>Drops WITH (...) index options and ON [filegroup] from a constraint.</summary>
-    Private Sub StripOptions(s As List(Of Tok), from As Integer)
-        Dim w = s.FindIndex(from, Function(x) x.IsWord("WITH"))
-        If w >= 0 AndAlso w + 1 < s.Count AndAlso s(w + 1).IsOp("(") Then s.RemoveRange(w, MatchParen(s, w + 1) - w + 1)
-        Dim o = s.FindIndex(from, Function(x) x.IsWord("ON"))
-        If o >= 0 AndAlso o + 1 < s.Count AndAlso Not s(o + 1).IsWord("DELETE", "UPDATE") Then s.RemoveRange(o, 2)
-    End Sub
-
-    Private Sub AlterTable(t As List(Of Tok), res As Translated)
-        If t.Count < 4 OrElse Not t(1).IsWord("TABLE") Then Return
-        Dim head = t.GetRange(0, 3)
-        If t(3).IsWord("ADD") AndAlso Not (t.Count > 4 AndAlso t(4).IsWord("COLUMN")) Then
-            t.Add(New Tok(TK.Op, ")"))
-            Dim stmts As New List(Of String)
-            For Each s In Segments(t, 3, t.Count - 1)
-                If IsConstraint(s) Then Continue For
-                stmts.Add(Render(head) & " ADD COLUMN " & Render(ColumnDef(s, True)))
-            Next
-            t.Clear()
-            If stmts.Count > 0 Then t.AddRange(Tokenize(stmts(0)))
-            res.Extra.AddRange(stmts.Skip(1))
-        ElseIf t(3).IsWord("DROP") AndAlso t.Count > 4 AndAlso t(4).IsWord("CONSTRAINT") OrElse t(3).IsWord("NOCHECK", "CHECK", "WITH") Then
-            t.Clear()
-        ElseIf t(3).IsWord("ALTER") Then
-            Throw New SqlError(50000, "ALTER TABLE ... ALTER COLUMN is not supported by the SQL Server stand-in.")
-        End If
+        If t.FindIndex(Function(x) x.IsWord("TABLE")) <> 1 Then Return
+        Dim open = t.FindIndex(Function(x) x.IsOp("(")), close = MatchParen(t, open)
+        Dim body As New List(Of Tok)
+        For Each s In Segments(t, open, close)
+            If body.Count > 0 Then body.Add(New Tok(TK.Op, ","))
+            body.AddRange(ColumnDef(s))
+        Next
+        t.RemoveRange(open + 1, t.Count - open - 1)
+        t.AddRange(body) : t.Add(New Tok(TK.Op, ")"))
     End Sub
 
     ''' <summary>
