@@ -3,12 +3,12 @@
 #   start.sh [start|stop|status] [FOLDER]
 # FOLDER (or $GEFBU_KISERVER_DIR, default ~/.gefbu-kiserver) holds server.log and server.pid.
 # Serves KiApiUrl http://localhost:${GEFBU_KI_PORT:-8580}. Reads the catalogue from the SQL Server stand-in's SQLite
-# file $GEFBU_KI_DATA (default: the program's database gefbu_allevan.sqlite in that stand-in's data folder).
+# file $GEFBU_KI_DATA (default: the program's database gefbu_allevan.sqlite in that stand-in's data folder
+# $GEFBU_SQLSERVER_DATA or ~/.local/share/GefBUALLEVAN).
 set -euo pipefail
 ACTION="${1:-start}"
 DIR="${2:-${GEFBU_KISERVER_DIR:-$HOME/.gefbu-kiserver}}"
-SQLDIR="${GEFBU_SQLSERVER_DIR:-$HOME/.gefbu-sqlserver}"
-DATA="${GEFBU_KI_DATA:-${GEFBU_SQLSERVER_DATA:-$SQLDIR/data}/gefbu_allevan.sqlite}"
+DATA="${GEFBU_KI_DATA:-${GEFBU_SQLSERVER_DATA:-$HOME/.local/share/GefBUALLEVAN}/gefbu_allevan.sqlite}"
 PORT="${GEFBU_KI_PORT:-8580}"
 HERE="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 PIDFILE="$DIR/server.pid"
