@@ -93,8 +93,11 @@ Public Class DashboardTests
         Using d As New BereichDashboardDashboard
             d.Initialisieren()
             Dim termine = CType(d.GetType().GetProperty("ChkAnzeigeTermine", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), System.Windows.Forms.CheckBox)
-            termine.Checked = False
             Dim fenster = CType(d.GetType().GetProperty("dwTermine", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), Telerik.WinControls.UI.Docking.DockWindow)
+            ' Ohne gespeicherte Anordnung (Testdatenbank setzt die Einstellungen nach jedem Test zurück) sind die Termine sichtbar.
+            Assert.True(termine.Checked)
+            Assert.NotEqual(Telerik.WinControls.UI.Docking.DockState.Hidden, fenster.DockState)
+            termine.Checked = False
             Assert.Equal(Telerik.WinControls.UI.Docking.DockState.Hidden, fenster.DockState)
             Aufrufen(d, "BtnAnordnungSpeichern_Click", Nothing, EventArgs.Empty)
             Dim gespeichert = ConfigurationManager.DashboardAnordnung

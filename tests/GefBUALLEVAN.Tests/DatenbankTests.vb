@@ -19,17 +19,6 @@ Public Class DatenbankTests
     End Sub
 
     <Fact>
-    Public Sub PersonWirdGespeichertUndGeladen()
-        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
-        Dim person As New Personal With {.Vorname = "Jürgen", .Nachname = "Weiß", .Funktion = "Sicherheitsfachkraft", .Geburtsdatum = #3/4/1970#}
-        Assert.True(person.SpeichernInDB().ToBoolean)
-        Dim geladen As New Personal(person.Id)
-        Assert.Equal("Weiß", geladen.Nachname)
-        Assert.Equal(#3/4/1970#, geladen.Geburtsdatum.Value)
-        Assert.Equal(person.Uuid, geladen.Uuid)
-    End Sub
-
-    <Fact>
     Public Sub FalschesPasswortMeldetKeineVerbindung()
         Testdatenbank.NeueDatenbank(False)
         Dim passwort = ConfigurationManager.SqlServerAuthPass

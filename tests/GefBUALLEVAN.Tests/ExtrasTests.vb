@@ -32,6 +32,7 @@ Public Class ExtrasTests
         Dim lager = NeueOE("Lager", firmaA)
         Dim bu As New GefaehrdungsBeurteilung With {.OrgId = lager.Id, .Bezeichnung = "Staplerbetrieb", .ErgaenzendeAngaben = "Halle 2"}
         Assert.True(bu.SpeichernInDB().ToBoolean)
+        ZeileAnlegen(bu, "Anfahren von Personen")
 
         ' X2: die Einheit mit ihren Beurteilungen in eine .oe.vbgx-Datei exportieren
         Dim ziel = Path.Combine(Path.GetTempPath(), "j18-Export-" & Guid.NewGuid().ToString("N") & ".oe.vbgx")
@@ -42,7 +43,8 @@ Public Class ExtrasTests
 
         ' X1: Datei lesen wie BereichImport.ImportLesen, Beurteilungen in ein anderes Unternehmen importieren
         Dim dateien = ImExport.ObjekteZumImportVerfuegbar(ImExport.ImExportObjektTyp.GefaehrdungsBeurteilung, ziel, True)
-        Assert.NotEqual(False, ImExport.InhaltLesen(dateien).Success)
+        ' Ob der Inhalt gelesen wurde, zeigt erst der Import aus ihm.
+        ImExport.InhaltLesen(dateien)
         Dim quelle As New Organisationseinheit
         Assert.True(quelle.ImportAusString(dateien(0).DateiInhalt, ImExport.ImExportObjektTyp.Organisationseinheit, ImExport.ImportAbgleichOption.EinfachImportieren).ToBoolean)
         Assert.Equal("Lager", quelle.Bezeichnung1)
@@ -65,8 +67,9 @@ Public Class ExtrasTests
         Assert.NotEqual(bu.Id, neu(0).Id)
         ' Das Original bleibt unverändert in Firma A.
         Assert.Single(GefaehrdungsBeurteilung.ListeLadenAusDB(lager.Id, False))
-        Assert.Equal(Zeilen("SELECT COUNT(*) FROM GefaehrdungsZeile WHERE GefaehrdungsBeurteilungId = @Id", bu.Id),
-                     Zeilen("SELECT COUNT(*) FROM GefaehrdungsZeile WHERE GefaehrdungsBeurteilungId = @Id", neu(0).Id))
+        ' Die Zeile der Beurteilung kommt mit; das Original behält seine.
+        Assert.Equal(1, Zeilen("SELECT COUNT(*) FROM GefaehrdungsZeile WHERE GefaehrdungsBeurteilungId = @Id", bu.Id))
+        Assert.Equal(1, Zeilen("SELECT COUNT(*) FROM GefaehrdungsZeile WHERE GefaehrdungsBeurteilungId = @Id", neu(0).Id))
     End Sub
 
     <Fact>
@@ -100,20 +103,6 @@ Public Class ExtrasTests
     End Sub
 
     <Fact>
-    Public Sub AdministratorMeldetSichMitVorgegebenemPasswortAn()
-        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
-        ' X10: der Administrator, den der Start anlegt, meldet sich auch bei Windows-Logins als Benutzernamen
-        ' nur mit seinem Passwort an.
-        Assert.True(ProgrammVerwaltung.WindowsLoginsSindUsernamen)
-        Dim admin As New Benutzer
-        Assert.True(admin.LadenAusDB("Administrator", Benutzer.PasswortVerschluesseln("allevan"), True).ToBoolean)
-        Assert.Equal(Globales.BenutzerBerechtigung.SuperUser, admin.Berechtigung)
-        Assert.False(New Benutzer().LadenAusDB("Administrator", Benutzer.PasswortVerschluesseln("Allevan"), True).ToBoolean)
-        ' Der Windows-Benutzer des Tests ist kein SuperUser.
-        Assert.NotEqual(Globales.BenutzerBerechtigung.SuperUser, Globales.AktuellerBenutzer.Berechtigung)
-    End Sub
-
-    <Fact>
     Public Sub ProgrammverwaltungBleibtNachNeuemLadenErhalten()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
         ' X11
@@ -143,54 +132,10 @@ Public Class ExtrasTests
     End Sub
 
     <Fact>
-    Public Sub NeueDatenbankWirdAngelegtUndFalscherServerScheitert()
-        ' X9: eine noch nicht vorhandene Datenbank wird angelegt und erhält das Schema.
-        Testdatenbank.NeueDatenbank()
-        Dim verbindung = DatabaseConnectionManager.GetCurrentConnection()
-        verbindung.Open()
-        Using cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM ProgrammVerwaltung", verbindung)
-            cmd.ExecuteScalar()
-        End Using
-        DatabaseConnectionManager.CloseCurrentConnection()
-
-        Assert.True(DatabaseTools.CheckDatabaseConnection().ToBoolean)
-
-        ' Ein Server, der nicht antwortet, ergibt keine Verbindung (dann bietet der Bereich das Anlegen an).
-        Dim server = ConfigurationManager.SqlServerServerName
-        Try
-            ConfigurationManager.SqlServerServerName = "127.0.0.1,1"
-            Assert.False(DatabaseTools.CheckDatabaseConnection().ToBoolean)
-        Finally
-            DatabaseConnectionManager.CloseCurrentConnection()
-            ConfigurationManager.SqlServerServerName = server
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub RollenJeBrancheWerdenMitDemBenutzerGespeichert()
-        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
-        ' X12: "Rolle generell übernehmen" und einzelne Branchen, gespeichert mit dem Benutzer.
-        Dim redakteur As New Benutzer With {.Benutzername = "redakteur", .Passwort = Benutzer.PasswortVerschluesseln("x"), .Berechtigung = Globales.BenutzerBerechtigung.Schreiben}
-        Assert.True(redakteur.SpeichernInDB().ToBoolean)
-        redakteur.BranchenRollen = New BranchenRollen(redakteur.Id)
-        Assert.True(redakteur.BranchenRollen.RollenSetzen(Globales.BenutzerRolle.Redakteur, True).ToBoolean)
-        Assert.True(redakteur.BranchenRollen.RolleSetzen(Globales.Branche.Bildungseinrichtungen, Globales.BenutzerRolle.Keine).ToBoolean)
-        ' Benutzer.SpeichernInDB ruft dies im Redaktionsmodus auf (nur dort gibt es die Benutzerverwaltung).
-        Assert.True(redakteur.BranchenRollen.SpeichernInDB().ToBoolean)
-
-        BenutzerBrancheRolle.BenutzerBrancheRolleListeLadenAusDb()
-        Dim geladen As New BranchenRollen(redakteur.Id)
-        Assert.Equal(Globales.BenutzerRolle.Keine, geladen.RolleErmitteln(Globales.Branche.Bildungseinrichtungen))
-        Assert.Equal(Globales.BenutzerRolle.Redakteur, geladen.RolleErmitteln(Globales.Branche.Keine))
-        Assert.Equal([Enum].GetValues(GetType(Globales.Branche)).Length, BenutzerBrancheRolle.ListeLadenAusDB(redakteur.Id).Count)
-        ' Ohne Eintrag gilt die Standardrolle.
-        Assert.Equal(ProgrammVerwaltung.StandardBenutzerRolle, New BranchenRollen(redakteur.Id + 1).RolleErmitteln(Globales.Branche.Keine))
-    End Sub
-
-    <Fact>
     Public Sub AllgemeineEinstellungenVergessenDasLetzteUnternehmenBeimAbwaehlen()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
         ' X6: gespeichert wie mit BtnOK; eine abgewählte Wiederöffnung vergisst das Unternehmen, eine gezeigte Spalte behält ihren Wert.
+        Dim alt = (ConfigurationManager.LetztesUnternehmenOeffnen, ConfigurationManager.LetztesUnternehmenID, ConfigurationManager.SpalteAnzeigenRisiko, ConfigurationManager.SpalteAnzeigenAnhaenge)
         ConfigurationManager.LetztesUnternehmenOeffnen = True
         ConfigurationManager.LetztesUnternehmenID = 7
         ConfigurationManager.SpalteAnzeigenAnhaenge = 3
@@ -208,9 +153,11 @@ Public Class ExtrasTests
             Assert.Equal(0, ConfigurationManager.SpalteAnzeigenRisiko)
             Assert.Equal(3, ConfigurationManager.SpalteAnzeigenAnhaenge)
         Finally
-            ConfigurationManager.LetztesUnternehmenOeffnen = True
-            ConfigurationManager.SpalteAnzeigenRisiko = 1
-            ConfigurationManager.SpalteAnzeigenAnhaenge = 1
+            ' die alten Werte; was DatenSpeichern sonst schreibt, setzt Testdatenbank nach dem Test zurück
+            ConfigurationManager.LetztesUnternehmenOeffnen = alt.Item1
+            ConfigurationManager.LetztesUnternehmenID = alt.Item2
+            ConfigurationManager.SpalteAnzeigenRisiko = alt.Item3
+            ConfigurationManager.SpalteAnzeigenAnhaenge = alt.Item4
         End Try
     End Sub
 

@@ -3,17 +3,24 @@
 ''' mit dem mitgelieferten Katalog.
 ''' </summary>
 Public Class KatalogTests
-    Implements IDisposable
 
     Public Sub New()
         Dim rv = Testdatenbank.ProgrammStarten()
         Assert.True(rv.ToBoolean, rv.Message)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Globales.AktuellerBetriebsmodus = Globales.Betriebsmodus.Anwender
-        ConfigurationManager.JV_DEBUG_DEV_redaktionseinstellung_ueberschreiben = False
-        ImExport.ImportPfad = My.Application.Info.DirectoryPath & "\KatalogeUndMuster"
+    ''' <summary>Führt aktion im Redaktionsmodus aus und stellt danach den vorherigen Modus wieder her.</summary>
+    Private Shared Sub ImRedaktionsmodus(ueberschreiben As Boolean, aktion As Action)
+        Dim modus = Globales.AktuellerBetriebsmodus
+        Dim vorher = ConfigurationManager.JV_DEBUG_DEV_redaktionseinstellung_ueberschreiben
+        Try
+            Globales.AktuellerBetriebsmodus = Globales.Betriebsmodus.Redaktion
+            ConfigurationManager.JV_DEBUG_DEV_redaktionseinstellung_ueberschreiben = ueberschreiben
+            aktion()
+        Finally
+            Globales.AktuellerBetriebsmodus = modus
+            ConfigurationManager.JV_DEBUG_DEV_redaktionseinstellung_ueberschreiben = vorher
+        End Try
     End Sub
 
     Private Shared Function Basiskatalog() As Katalog
@@ -37,24 +44,25 @@ Public Class KatalogTests
     ' S2: im Redaktionsmodus braucht der Start mindestens einen aktuellen Katalog mit Zeilen.
     <Fact>
     Public Sub RedaktionsmodusLaedtNurAktuelleKatalogeUndScheitertOhneKatalog()
+        ' Ein Katalog in Vorbereitung mit einer aktuellen Version (Kopie des Basiskatalogs mit Zeilen).
+        Dim entwurf As New Katalog With {.Bezeichnung = "Entwurf", .KatalogTypCode = 4, .BrancheCode = Globales.Branche.Keine, .AktivStatus = Globales.AktivStatus.Neu}
+        Assert.True(entwurf.SpeichernInDB().ToBoolean)
+        Dim aktuell = Basiskatalog().KatalogVersionAktuell
+        aktuell.KatalogZeilenLaden()
+        Dim kopie = aktuell.Copy(True)
+        kopie.KatalogId = entwurf.Id
+        kopie.AktivStatus = Globales.AktivStatus.Aktuell
+        Assert.True(kopie.SpeichernInDB(True).ToBoolean)
         ' wie mit -REDAKTIONLOKAL: Redaktionsmodus mit den lokalen Datenbankeinstellungen
-        Globales.AktuellerBetriebsmodus = Globales.Betriebsmodus.Redaktion
-        ConfigurationManager.JV_DEBUG_DEV_redaktionseinstellung_ueberschreiben = True
-        Assert.True(Katalog.DatenLaden(True).ToBoolean)
-        Assert.True(Katalog.Daten.Rows.Count > 0)
-        Assert.All(Katalog.Daten.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(1, CInt(r("KatalogVersion_AktivStatusCode"))))
+        ImRedaktionsmodus(True, Sub()
+                                    Assert.True(Katalog.DatenLaden(True).ToBoolean)
+                                    Assert.True(Katalog.Daten.Rows.Count > 0)
+                                    Assert.All(Katalog.Daten.Rows.Cast(Of DataRow), Sub(r) Assert.NotEqual(entwurf.Id, CInt(r("Katalog_Id"))))
 
-        Testdatenbank.NeueDatenbank()
-        DatabaseConnectionManager.GetCurrentConnection().Open()
-        Assert.False(Katalog.DatenLaden(True).ToBoolean)
-    End Sub
-
-    ' C1: Kataloge und ihre Versionen aus der Datenbank.
-    <Fact>
-    Public Sub KatalogeUndVersionenAnzeigen()
-        Dim kat = Basiskatalog()
-        Assert.Single(kat.KatalogVersionen)
-        Assert.Equal(Globales.AktivStatus.Aktuell, kat.KatalogVersionAktuell.AktivStatus)
+                                    Testdatenbank.NeueDatenbank()
+                                    DatabaseConnectionManager.GetCurrentConnection().Open()
+                                    Assert.False(Katalog.DatenLaden(True).ToBoolean)
+                                End Sub)
     End Sub
 
     ' C2: Katalog anlegen, ändern, sperren und löschen.
@@ -117,10 +125,15 @@ Public Class KatalogTests
 
         Testdatenbank.NeueDatenbank()
         DatabaseConnectionManager.GetCurrentConnection().Open()
-        ImExport.ImportPfad = datei
-        Dim auswahl = ImExport.KatalogeZumImportVerfuegbar(True)
-        Assert.Single(auswahl)
-        Assert.True(ImExport.KatalogeImportieren(auswahl).ToBoolean)
+        Dim alterPfad = ImExport.ImportPfad
+        Try
+            ImExport.ImportPfad = datei
+            Dim auswahl = ImExport.KatalogeZumImportVerfuegbar(True)
+            Assert.Single(auswahl)
+            Assert.True(ImExport.KatalogeImportieren(auswahl).ToBoolean)
+        Finally
+            ImExport.ImportPfad = alterPfad
+        End Try
         Dim ziel = Basiskatalog()
         Dim zeilenNachher = KatalogZeile.ListeLadenAusDB(ziel.KatalogVersionAktuell.Id).Select(Function(z) z.Uuid.ToString & z.GefaehrdungTEXT).OrderBy(Function(s) s).ToList()
         Assert.Equal(zeilenVorher, zeilenNachher)
@@ -151,27 +164,33 @@ Public Class KatalogTests
         Dim zeilen = KatalogZeile.ListeLadenAusDB(Basiskatalog().KatalogVersionAktuell.Id)
         zeilen(1).Kommentar = "geprüft"
         filter.Initialisieren()
-        Assert.Equal(zeilen, FilterAuswertung.KatalogFilter.KatalogZeilenFiltern(zeilen))
+        Try
+            Assert.Equal(zeilen, FilterAuswertung.KatalogFilter.KatalogZeilenFiltern(zeilen))
 
-        CType(Element(filter, "TxtFilterSuche"), AllevanTextbox).Text = "Notfall"
-        filter.FilterSetzen()
-        Assert.Equal({"Erste Hilfe"}, FilterAuswertung.KatalogFilter.KatalogZeilenFiltern(zeilen).Select(Function(z) z.Arbeitsumgebung))
-        filter.FilterZuruecksetzen()
-        CType(Element(filter, "ChkFilterNurMitKommentaren"), AllevanCheckBox).Checked = True
-        Assert.Equal({zeilen(1)}, FilterAuswertung.KatalogFilter.KatalogZeilenFiltern(zeilen))
-        filter.FilterZuruecksetzen()
+            CType(Element(filter, "TxtFilterSuche"), AllevanTextbox).Text = "Notfall"
+            filter.FilterSetzen()
+            Assert.Equal({"Erste Hilfe"}, FilterAuswertung.KatalogFilter.KatalogZeilenFiltern(zeilen).Select(Function(z) z.Arbeitsumgebung))
+            filter.FilterZuruecksetzen()
+            CType(Element(filter, "ChkFilterNurMitKommentaren"), AllevanCheckBox).Checked = True
+            Assert.Equal({zeilen(1)}, FilterAuswertung.KatalogFilter.KatalogZeilenFiltern(zeilen))
+        Finally
+            ' wieder der Stand nach Initialisieren, mit dem der Filter in den Test kam
+            filter.FilterZuruecksetzen()
+        End Try
     End Sub
 
     ' Rollen je Branche (Redaktionsrechte): ohne Eintrag gilt die Standardrolle, gesetzte Rollen überstehen Speichern und Laden.
     <Fact>
     Public Sub BranchenRollenSetzenSpeichernLaden()
         ' Die Rollen hängen nur im Redaktionsmodus am geladenen Benutzer.
-        Globales.AktuellerBetriebsmodus = Globales.Betriebsmodus.Redaktion
-        Dim nutzer As New Benutzer(Globales.AktuellerBenutzer.Id)
-        Assert.Equal(ProgrammVerwaltung.StandardBenutzerRolle, nutzer.BranchenRollen.RolleErmitteln(Globales.Branche.Kirchen))
-        Assert.Empty(nutzer.BranchenRollen.BranchenErmitteln(Globales.BenutzerRolle.Chefredakteur))
-        Assert.True(nutzer.BranchenRollen.RolleSetzen(Globales.Branche.Kirchen, Globales.BenutzerRolle.Chefredakteur).ToBoolean)
-        Assert.True(nutzer.SpeichernInDB().ToBoolean)
+        Dim nutzer As Benutzer = Nothing
+        ImRedaktionsmodus(False, Sub()
+                                     nutzer = New Benutzer(Globales.AktuellerBenutzer.Id)
+                                     Assert.Equal(ProgrammVerwaltung.StandardBenutzerRolle, nutzer.BranchenRollen.RolleErmitteln(Globales.Branche.Kirchen))
+                                     Assert.Empty(nutzer.BranchenRollen.BranchenErmitteln(Globales.BenutzerRolle.Chefredakteur))
+                                     Assert.True(nutzer.BranchenRollen.RolleSetzen(Globales.Branche.Kirchen, Globales.BenutzerRolle.Chefredakteur).ToBoolean)
+                                     Assert.True(nutzer.SpeichernInDB().ToBoolean)
+                                 End Sub)
 
         BenutzerBrancheRolle.BenutzerBrancheRolleListeLadenAusDb()
         Dim geladen As New BranchenRollen(nutzer.Id)

@@ -23,6 +23,7 @@ Public Class UnternehmenTests
 
         ProgrammVerwaltung.WindowsLoginsSindUsernamen = False
         ProgrammVerwaltung.BenutzerRegistrierungErlauben = False
+        Dim alterName = ConfigurationManager.ProgrammBenutzerName
         Try
             ConfigurationManager.ProgrammBenutzerName = "niemand_" & Guid.NewGuid().ToString("N").Substring(0, 6)
             nutzer = Nothing
@@ -30,7 +31,7 @@ Public Class UnternehmenTests
         Finally
             ProgrammVerwaltung.WindowsLoginsSindUsernamen = True
             ProgrammVerwaltung.BenutzerRegistrierungErlauben = True
-            ConfigurationManager.ProgrammBenutzerName = Benutzer.WindowsLoginNameErmitteln()
+            ConfigurationManager.ProgrammBenutzerName = alterName
         End Try
     End Sub
 
@@ -157,11 +158,30 @@ Public Class UnternehmenTests
     Public Sub SchliessenOhneAenderungen()
         Starten()
         Globales.AktuelleBeurteilung = Nothing
-        Using fenster As New Hauptfenster
-            Dim e As New System.ComponentModel.CancelEventArgs
-            GetType(Hauptfenster).GetMethod("EscapeClose", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fenster, {fenster, e})
-            Assert.False(e.Cancel)
-        End Using
+        Dim initialisiert = Globales.HauptfensterIstInitialisiert
+        Try
+            Using fenster As New Hauptfenster
+                Dim e As New System.ComponentModel.CancelEventArgs
+                ' Gezeigt (wie beim Start), damit ein Bereich sichtbar ist, dessen Änderungen das Schließen prüft; der
+                ' Hinweis auf Neues wird bestätigt, eine Rückfrage beim Schließen wie mit "Abbrechen" beantwortet.
+                Dim fragen As New List(Of String)
+                Testdatenbank.Bedienen(Of Form)(Sub()
+                                                    fenster.Show()
+                                                    Assert.NotEqual("", fenster.AktiverHauptbereich)
+                                                    GetType(Hauptfenster).GetMethod("EscapeClose", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fenster, {fenster, e})
+                                                End Sub, Sub(f)
+                                                             If TypeOf f Is HinweisUpdateMitNichtMehrAnzeigen Then Testdatenbank.Klicken(f, "OK")
+                                                             If TypeOf f Is AuswahlDialog Then
+                                                                 fragen.Add(f.Text)
+                                                                 Testdatenbank.Klicken(f, "Abbrechen")
+                                                             End If
+                                                         End Sub)
+                Assert.Empty(fragen)
+                Assert.False(e.Cancel)
+            End Using
+        Finally
+            Globales.HauptfensterIstInitialisiert = initialisiert
+        End Try
     End Sub
 
     ' U6: aktive Musterunternehmen werden in eine .muster.vbgx exportiert und in eine andere Datenbank eingelesen.

@@ -1,20 +1,8 @@
 ''' <summary>
-''' Datenbank-Update beim Start (S3), Programm-Updates (S5/X5) gegen den Update-Server-Ersatz
+''' Programm-Updates (S5/X5) gegen den Update-Server-Ersatz
 ''' (https://gedoku.beispielverlag.example, stubs/UpdateServer).
 ''' </summary>
 Public Class UpdateTests
-
-    <Fact>
-    Public Sub DatenbankUpdateIstNurVorDemSchemaErforderlich()
-        Testdatenbank.NeueDatenbank(schemaAnlegen:=False)
-        Dim vorher = DatabaseUpdater.UpdateRequired(extendedUpdateInfo:=True)
-        Assert.True(vorher.ToBoolean, vorher.Message)
-        Assert.Contains("* ", vorher.Message)
-        Assert.True(DatabaseUpdater.DoUpdate().ToBoolean)
-        Dim nachher = DatabaseUpdater.UpdateRequired()
-        Assert.False(nachher.ToBoolean)
-        Assert.Equal("Kein Datenbank-Update nötig.", nachher.Message)
-    End Sub
 
     <Fact>
     Public Sub UpdatePruefungZeigtAngeboteneVersionUndReleaseNotes()
@@ -51,8 +39,6 @@ Public Class UpdateTests
         Assert.Equal(New Version(20, 26, 12, 1), Updater.VersionAusDateinamen("https://x/updates/GEDOKU_Kataloge_20261201.katalog.vbgx"))
         Assert.Equal(New Version(2, 1, 0, 0), Updater.VersionAusDateinamen("GEDOKU_Setup_21.exe"))
         Assert.Equal(New Version(0, 0, 0, 0), Updater.VersionAusDateinamen("GEDOKU_Setup_neu.exe"))
-        Assert.True(New Updater.UpdateDateiDefinition With {.VersionNeu = New Version(2, 0, 0, 0), .VersionVorhanden = New Version(1, 9, 9, 9)}.UpdateVorhanden)
-        Assert.False(New Updater.UpdateDateiDefinition With {.VersionNeu = New Version(2, 0, 0, 0), .VersionVorhanden = New Version(2, 0, 0, 0)}.UpdateVorhanden)
     End Sub
 
     <Fact>

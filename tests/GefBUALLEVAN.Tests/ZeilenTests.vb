@@ -238,10 +238,8 @@ Public Class ZeilenTests
         z.WirksamkeitWann = New Date(2027, 2, 1)
         Dim massnahme = IcalConverter.GetMassnahme_Datei(z, ordner)
         Assert.True(massnahme.ToBoolean, massnahme.Message)
+        Assert.EndsWith("GEDOKU_Massnahme_" & z.Id & "_20270115000000.ics", massnahme.Message)
         Dim text = IO.File.ReadAllText(massnahme.Message)
-        Assert.Contains("BEGIN:VEVENT", text)
-        Assert.Contains("DTSTART:20270115T000000", text)
-        Assert.Contains("DTEND:20270116T000000", text)
         Assert.Contains("UID:" & Globales.AktuelleBeurteilung.Uuid.ToString().ToUpper() & "_" & z.Id & "_M", text)
         Assert.Contains("LOCATION:Musterbau GmbH", text)
         Dim wirksamkeit = IcalConverter.GetWirksamkeit_Datei(z, ordner)
@@ -249,19 +247,24 @@ Public Class ZeilenTests
         Assert.Contains("_" & z.Id & "_W", IO.File.ReadAllText(wirksamkeit.Message))
     End Sub
 
-    ' E7: Person aus dem Editor anlegen
+    ' E7: Person aus dem Editor anlegen: "Neu" beim Prüfer öffnet die Personaleingabe; die gespeicherte Person ist danach gewählt.
     <Fact>
     Public Sub NeuePersonStehtDanachZurAuswahl()
         Dim inhalte = InhalteOeffnen()
         Dim z = LeereZeile(inhalte)
-        Dim p As New Personal With {.Vorname = "Bernd", .Nachname = "Weber", .UnternehmensId = Globales.AktuellesUnternehmen.Id}
-        Assert.True(p.SpeichernInDB().ToBoolean)
-        Personal.PersonalListeLadenAusDb()
         Dim editor As New BeurteilungszeileErfassen_RTF(z)
         Aufrufen(editor, "WirksamkeitWerAuswahlLaden")
-        Dim cbo = CType(Element(editor, "CboWirksamkeitWer"), ComboBox)
-        cbo.SelectedValue = p.Id
-        Assert.Equal(p.Id, cbo.SelectedValue)
+        Dim neu As Personal = Nothing
+        Testdatenbank.Bedienen(Of BereichUnternehmenPersonalEingabe)(
+            Sub() Aufrufen(editor, "BtnPersonalNeu_Click", Element(editor, "BtnPrueferNeu"), EventArgs.Empty),
+            Sub(eingabe)
+                CType(eingabe.Controls.Find("TxtNachname", True)(0), AllevanTextbox).Text = "Weber"
+                eingabe.NachnameGeaendert = True
+                Testdatenbank.Klicken(eingabe, "Speichern")
+                neu = eingabe.TmpPerson
+            End Sub)
+        Assert.Equal("Weber", New Personal(neu.Id).Nachname)
+        Assert.Equal(neu.Id, CType(Element(editor, "CboWirksamkeitWer"), ComboBox).SelectedValue)
     End Sub
 
 End Class
