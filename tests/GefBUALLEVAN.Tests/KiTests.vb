@@ -6,25 +6,13 @@
 Public Class KiTests
 
     ''' <summary>
-    ''' Wie Testdatenbank.ProgrammStarten, aber auf der Datenbank, die der KI-Dienst-Ersatz liest (neu angelegt).
+    ''' Testdatenbank.ProgrammStarten auf der Datenbank, die der KI-Dienst-Ersatz liest.
     ''' </summary>
     Private Shared Function KiDatenbankStarten() As ReturnValue
         Dim datei = Environment.GetEnvironmentVariable("GEFBU_KI_DATA")
         Assert.False(String.IsNullOrEmpty(datei), "GEFBU_KI_DATA (die Datenbank des KI-Dienst-Ersatzes, siehe .ci/run) fehlt")
-        Testdatenbank.NeueDatenbank(schemaAnlegen:=False) ' Verbindung wie in den Standardeinstellungen
-        DatabaseTools.DropDatabase()
-        ConfigurationManager.SqlServerDBName = IO.Path.GetFileNameWithoutExtension(datei)
-        DatabaseTools.DropDatabase() ' die eines früheren Tests; ihre Verbindungen hat der Server dabei getrennt
-        SqlClient.SqlConnection.ClearAllPools()
-        Assert.True(DatabaseTools.CreateDatabase().ToBoolean, "Datenbank anlegen")
-        Assert.True(DatabaseUpdater.DoUpdate().ToBoolean, "Schema anlegen")
-        DatabaseConnectionManager.GetCurrentConnection().Open()
-        Benutzer.Administrator.Id = 0
-        Assert.True(Benutzer.Administrator.SpeichernInDB().ToBoolean, "Administrator anlegen")
-        Assert.True(New Benutzer With {.Benutzername = Benutzer.WindowsLoginNameErmitteln(), .Passwort = Benutzer.PasswortVerschluesseln(""),
-                                       .Berechtigung = Globales.BenutzerBerechtigung.Schreiben}.SpeichernInDB().ToBoolean, "Benutzer anlegen")
-        DatabaseConnectionManager.CloseCurrentConnection()
-        Return Programm.Initialisieren(True)
+        SqlClient.SqlConnection.ClearAllPools() ' ein früherer Test hat sie gelöscht und dabei ihre Verbindungen getrennt
+        Return Testdatenbank.ProgrammStarten(IO.Path.GetFileNameWithoutExtension(datei))
     End Function
 
     <Fact>

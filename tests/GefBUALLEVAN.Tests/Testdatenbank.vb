@@ -48,9 +48,9 @@ Public Module Testdatenbank
         End Sub
     End Class
 
-    Public Function NeueDatenbank(Optional schemaAnlegen As Boolean = True) As String
+    Public Function NeueDatenbank(Optional schemaAnlegen As Boolean = True, Optional name As String = Nothing) As String
         EinstellungenMerken()
-        Dim name As String = "GefBU_Test_" & Guid.NewGuid().ToString("N").Substring(0, 12)
+        If name Is Nothing Then name = "GefBU_Test_" & Guid.NewGuid().ToString("N").Substring(0, 12)
         DatabaseConnectionManager.CloseCurrentConnection()
         ' Verbindung wie in den Standardeinstellungen, auch wenn ein früherer Test sie geändert hat.
         ConfigurationManager.DBTyp = Globales.DatenbankTyp.SqlServer
@@ -69,8 +69,8 @@ Public Module Testdatenbank
     ''' Neue Datenbank, Programm initialisiert wie beim ersten Start: das Programm legt den Administrator an
     ''' und, nach seiner Rückfrage (mit "Ja" beantwortet), den Windows-Benutzer.
     ''' </summary>
-    Public Function ProgrammStarten() As ReturnValue
-        NeueDatenbank()
+    Public Function ProgrammStarten(Optional name As String = Nothing) As ReturnValue
+        NeueDatenbank(name:=name)
         Dim rv As ReturnValue = Nothing
         Bedienen(Of AuswahlDialog)(Sub() rv = Programm.Initialisieren(True), Sub(d) Klicken(d, "Ja"))
         Return rv
