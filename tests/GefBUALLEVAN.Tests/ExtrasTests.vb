@@ -135,30 +135,22 @@ Public Class ExtrasTests
     Public Sub AllgemeineEinstellungenVergessenDasLetzteUnternehmenBeimAbwaehlen()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
         ' X6: gespeichert wie mit BtnOK; eine abgewählte Wiederöffnung vergisst das Unternehmen, eine gezeigte Spalte behält ihren Wert.
-        Dim alt = (ConfigurationManager.LetztesUnternehmenOeffnen, ConfigurationManager.LetztesUnternehmenID, ConfigurationManager.SpalteAnzeigenRisiko, ConfigurationManager.SpalteAnzeigenAnhaenge)
+        ' Die geänderten Einstellungen setzt Testdatenbank nach dem Test zurück.
         ConfigurationManager.LetztesUnternehmenOeffnen = True
         ConfigurationManager.LetztesUnternehmenID = 7
         ConfigurationManager.SpalteAnzeigenAnhaenge = 3
-        Try
-            Using f As New Windows.Forms.Form
-                Dim bereich As New BereichEinstellungenAllgemein
-                f.Controls.Add(bereich)
-                bereich.Initialisieren()
-                CType(bereich.Controls.Find("ChkLetztesUnternehmen", True)(0), Windows.Forms.CheckBox).Checked = False
-                CType(bereich.Controls.Find("ChkSpalteRisiko", True)(0), Windows.Forms.CheckBox).Checked = False
-                Assert.True(bereich.DatenSpeichern().ToBoolean)
-            End Using
-            Assert.False(ConfigurationManager.LetztesUnternehmenOeffnen)
-            Assert.Equal(-1, ConfigurationManager.LetztesUnternehmenID)
-            Assert.Equal(0, ConfigurationManager.SpalteAnzeigenRisiko)
-            Assert.Equal(3, ConfigurationManager.SpalteAnzeigenAnhaenge)
-        Finally
-            ' die alten Werte; was DatenSpeichern sonst schreibt, setzt Testdatenbank nach dem Test zurück
-            ConfigurationManager.LetztesUnternehmenOeffnen = alt.Item1
-            ConfigurationManager.LetztesUnternehmenID = alt.Item2
-            ConfigurationManager.SpalteAnzeigenRisiko = alt.Item3
-            ConfigurationManager.SpalteAnzeigenAnhaenge = alt.Item4
-        End Try
+        Using f As New Windows.Forms.Form
+            Dim bereich As New BereichEinstellungenAllgemein
+            f.Controls.Add(bereich)
+            bereich.Initialisieren()
+            CType(bereich.Controls.Find("ChkLetztesUnternehmen", True)(0), Windows.Forms.CheckBox).Checked = False
+            CType(bereich.Controls.Find("ChkSpalteRisiko", True)(0), Windows.Forms.CheckBox).Checked = False
+            Assert.True(bereich.DatenSpeichern().ToBoolean)
+        End Using
+        Assert.False(ConfigurationManager.LetztesUnternehmenOeffnen)
+        Assert.Equal(-1, ConfigurationManager.LetztesUnternehmenID)
+        Assert.Equal(0, ConfigurationManager.SpalteAnzeigenRisiko)
+        Assert.Equal(3, ConfigurationManager.SpalteAnzeigenAnhaenge)
     End Sub
 
     <Fact>

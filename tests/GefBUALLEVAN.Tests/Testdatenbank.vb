@@ -17,6 +17,8 @@ Public Module Testdatenbank
         Return CType(GetType(Programm).Assembly.GetType("GefBU_ALLEVAN.My.MySettings").GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)
     End Function
 
+    ''' <summary>Merkt die Einstellungen einmal je Test: in Before oder schon in NeueDatenbank, wenn ein Klassenkonstruktor
+    ''' (KatalogTests) die Datenbank vor Before anlegt.</summary>
     Private Sub EinstellungenMerken()
         If Einstellungen IsNot Nothing Then Return
         Dim s = Gespeichert()

@@ -23,7 +23,6 @@ Public Class UnternehmenTests
 
         ProgrammVerwaltung.WindowsLoginsSindUsernamen = False
         ProgrammVerwaltung.BenutzerRegistrierungErlauben = False
-        Dim alterName = ConfigurationManager.ProgrammBenutzerName
         Try
             ConfigurationManager.ProgrammBenutzerName = "niemand_" & Guid.NewGuid().ToString("N").Substring(0, 6)
             nutzer = Nothing
@@ -31,7 +30,6 @@ Public Class UnternehmenTests
         Finally
             ProgrammVerwaltung.WindowsLoginsSindUsernamen = True
             ProgrammVerwaltung.BenutzerRegistrierungErlauben = True
-            ConfigurationManager.ProgrammBenutzerName = alterName
         End Try
     End Sub
 
