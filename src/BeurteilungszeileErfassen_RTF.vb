@@ -1817,8 +1817,14 @@ Partial Public Class BeurteilungszeileErfassen_RTF
         Log.Trace("")
         Try
             HinweisC1_Chat.SingleUse()
-            KIChat_WebWrapper.Show()
-            KIChat_WebWrapper.BringToFront()
+            ' Modal over this modal form, as the AI search: Mono keeps a window shown beside a modal
+            ' one behind it. Closing the chat only hides it, which ends the dialog; the hidden shared
+            ' window can be shown modal again.
+            If Me.ParentForm IsNot Nothing Then
+                KIChat_WebWrapper.ShowDialog(Me.ParentForm)
+            Else
+                KIChat_WebWrapper.ShowDialog()
+            End If
         Catch ex As Exception
             Log.Error(ex)
             AuswahlDialog.SingleUse(String.Concat("Fehler: ", vbNewLine, ex.Message), MsgBoxStyle.Exclamation, "Fehler")

@@ -195,10 +195,12 @@ Public Class Chatfenster_WebWrapper
 
     Private Sub Chatfenster_WebWrapper_FormClosing(sender As Object, e As System.ComponentModel.CancelEventArgs)
         ' Closing a visible window only hides it, so the page and its session remain. When the
-        ' window is already hidden, closing goes ahead.
+        ' window is already hidden, closing goes ahead. Shown modal, the close is not cancelled:
+        ' a modal dialog is hidden, not disposed, anyway, and a cancelled modal close leaves the
+        ' other windows disabled under Mono.
         If Visible Then
             Hide()
-            e.Cancel = True
+            e.Cancel = Not Modal
         End If
     End Sub
 
