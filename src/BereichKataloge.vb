@@ -452,14 +452,15 @@ Ende:
 #Region "Bereich anzeigen"
 
     Public Sub AktuelleKatalogversion_LadenUndAnzeigen(sender As Object, e As KatalogListe.KatalogVersionEventArgs)
-        ' An event without a version keeps the current one. The view switches to contents only if
-        ' some version is known.
+        ' An event without a version keeps the current one. The view switches to contents, and
+        ' loads and shows the rows of that version, only if some version is known.
         If e IsNot Nothing AndAlso e.KatalogVersionGewaehlt IsNot Nothing Then
             AktuelleKatalogversion = e.KatalogVersionGewaehlt
         End If
 
         If AktuelleKatalogversion IsNot Nothing Then
             AktiverUnterbereich = KatalogInhalteZeilen1.Name
+            KatalogInhalteZeilen1.ZeilenFuerAktuelleKatalogversionLadenUndAnzeigen()
         End If
     End Sub
 

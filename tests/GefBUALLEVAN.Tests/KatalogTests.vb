@@ -109,6 +109,50 @@ Public Class KatalogTests
         Assert.Empty(KatalogZeile.ListeLadenAusDB(ver.Id))
     End Sub
 
+    ' C3 + C4: in den Inhalten einer kopierten Version (nach denen von 1.0 geöffnet) wird per Doppelklick die Zeile
+    ' dieser Version bearbeitet; die Zeile von 1.0 bleibt, und die Ansicht zeigt die gespeicherte Zeile.
+    <Fact>
+    Public Sub ZeileDerKopiertenVersionImBereichKatalogeBearbeiten()
+        Const flags = Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim kat = Basiskatalog()
+        Dim alt = kat.KatalogVersionAktuell
+        Dim kopie = alt.Copy(True)
+        kopie.KatalogId = kat.Id
+        Assert.True(kopie.SpeichernInDB(True).ToBoolean)
+        Katalog.KatalogeLaden()
+        ImRedaktionsmodus(True, Sub()
+                                    Dim bereich As New BereichKataloge With {.Dock = Windows.Forms.DockStyle.Fill}
+                                    Dim f As New Windows.Forms.Form With {.Size = New Drawing.Size(1200, 800)}
+                                    f.Controls.Add(bereich)
+                                    f.Show()
+                                    bereich.Initialisieren()
+                                    Dim liste = CType(Element(bereich, "KatalogListe1"), KatalogListe)
+                                    ' Übersicht: Version wählen, "Ausgewählte Version Inhalte anzeigen"
+                                    Dim inhalteAnzeigen = Sub(id As Integer)
+                                                              liste.KatalogVersionIdGewaehlt = id
+                                                              GetType(KatalogListe).GetMethod("KatalogVersion_Gewaehlt_ZeilenBearbeiten", flags).Invoke(liste, Nothing)
+                                                              Windows.Forms.Application.DoEvents()
+                                                          End Sub
+                                    inhalteAnzeigen(alt.Id)
+                                    ' das Fenster wird breiter gezogen, die Ansicht zeichnet die Zeilen von 1.0
+                                    f.Width += 20
+                                    Windows.Forms.Application.DoEvents()
+                                    inhalteAnzeigen(kopie.Id)
+                                    Dim zelle = CType(Element(bereich, "KatalogInhalteZeilen1"), KatalogInhalte).Controls.Find("col01_Arbeitsbereich_row1", True).Single()
+                                    Testdatenbank.Bedienen(Of KatalogzeileErfassen)(
+                                        Sub() GetType(Windows.Forms.Control).GetMethod("OnDoubleClick", flags).Invoke(zelle, {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 2, 0, 0, 0)}),
+                                        Sub(editor)
+                                            CType(Element(editor, "TxtArbeitsbereich"), AllevanTextbox).Text &= " X"
+                                            Testdatenbank.Klicken(editor, "Speichern")
+                                            Testdatenbank.Klicken(editor, "Schließen")
+                                        End Sub)
+                                    Assert.Equal("Allgemein X", KatalogZeile.ListeLadenAusDB(kopie.Id)(0).Arbeitsbereich)
+                                    Assert.Equal("Allgemein", KatalogZeile.ListeLadenAusDB(alt.Id)(0).Arbeitsbereich)
+                                    Assert.Equal("Allgemein X", zelle.Text)
+                                    f.Close()
+                                End Sub)
+    End Sub
+
     ' C5 + C7: Export der aktuellen Kataloge in eine Datei und Import in eine neue Datenbank mit denselben Zeilen.
     <Fact>
     Public Sub ExportUndImportInNeueDatenbank()
