@@ -1784,6 +1784,7 @@ Partial Public Class BeurteilungInhalte
                                 ' than the row number, so panels with fewer cells are left alone.
                                 If Zeilennummer < ActTableCol.Controls.Count Then
                                     ActTableCol.GetControlFromPosition(0, Zeilennummer).Visible = False
+                                    ActTableCol.GetControlFromPosition(0, Zeilennummer).Tag = Nothing
                                 End If
                             End If
                         Next

@@ -96,6 +96,26 @@ Public Class ZeilenTests
         Assert.Equal(New KatalogZeile(Katalogzeile(1)).GefaehrdungTEXT, zeilen(1).GefaehrdungTEXT)
     End Sub
 
+    ' Z1: die erste Katalogzeile einer leeren Beurteilung steht sofort in der Ansicht, auch wenn davor
+    ' eine andere Beurteilung nach unten gescrollt war (issue 36)
+    <Fact>
+    Public Sub ErsteZeileNachGescrollterBeurteilungWirdAngezeigt()
+        Dim inhalte = InhalteOeffnen()
+        inhalte.ParentForm.Show()
+        Dim ids = Katalog.Daten.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("KatalogZeile_Id"))).ToList()
+        Aufrufen(inhalte, "ZeileNeuAnlegen", inhalte, New ZeileNeuAngelegtEventArgs(ids))
+        inhalte.ZeilenAnzeigen(1)
+        Dim gb As New GefaehrdungsBeurteilung With {.OrgId = Globales.AktuelleBeurteilung.OrgId, .Bezeichnung = "Werkstatt", .KatalogVersionId = Globales.AktuelleBeurteilung.KatalogVersionId}
+        Assert.True(gb.SpeichernInDB().ToBoolean)
+        Globales.AktuelleBeurteilung = gb
+        inhalte.ZeilenFuerAktuelleBeurteilungLadenUndAnzeigen()
+        Aufrufen(inhalte, "ZeileNeuAnlegen", inhalte, New ZeileNeuAngelegtEventArgs(ids.Take(1).ToList()))
+        Dim aktion = CType(CType(Element(inhalte, "ColsContainer"), Control).Controls("col00_ZeilenAktion").Controls(0), TableLayoutPanel).GetControlFromPosition(0, 1)
+        Assert.True(aktion.Visible)
+        Assert.Same(gb.GefaehrdungsZeilen(0), aktion.Tag)
+        inhalte.ParentForm.Close()
+    End Sub
+
     ' Z4: Verschieben, auch an den Enden der Liste
     <Fact>
     Public Sub VerschiebenAendertDieGespeicherteReihenfolgeNurInnerhalbDerListe()
