@@ -2484,7 +2484,8 @@ Partial Public Class BeurteilungInhalte
         Dim anzahlZeilenGefiltert As Integer = AnzuzeigendeZeilen.Count
         Dim anzahlDarstellbar As Integer = AnzahlDarstellbarerZeilen
 
-        If e.ScrollOrientation = ScrollOrientation.VerticalScroll Then
+        ' Sbar is vertical; Mono's VScrollBar reports its own scrolls as horizontal.
+        If e.ScrollOrientation = ScrollOrientation.VerticalScroll OrElse sender Is Sbar Then
             LastVerticalScrollPostion = e.NewValue
             ' Turns the pixel offset into the first row to show. For example, NewValue 250 with
             ' Zeilenhoehe 100 gives Ceiling(2.5) = 3.
@@ -2505,10 +2506,10 @@ Partial Public Class BeurteilungInhalte
         NLogger.Log.Trace("")
         ' Invokes the scrollbar's non-public OnMouseWheel, so the wheel over the column area
         ' scrolls the rows as if it were over the scrollbar. Marking the event handled keeps the
-        ' container from scrolling itself as well.
+        ' container from scrolling itself as well; Mono passes the wheel without that flag.
         Dim method As MethodInfo = Sbar.[GetType]().GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance)
         method.Invoke(Sbar, New Object() {e})
-        DirectCast(e, HandledMouseEventArgs).Handled = True
+        If TypeOf e Is HandledMouseEventArgs Then DirectCast(e, HandledMouseEventArgs).Handled = True
     End Sub
 
     Private Sub PnlInhaltScrollbarXauto_Scroll(sender As Object, e As ScrollEventArgs) Handles PnlScrollbarX.Scroll

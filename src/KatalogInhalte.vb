@@ -2442,7 +2442,8 @@ Handles Me.SizeChanged
         NLogger.Log.Trace("")
         Dim anzeigeZeilenAnzahl As Integer = AnzuzeigendeZeilen.Count
         Dim zl As Integer = AnzahlDarstellbarerZeilen
-        If e.ScrollOrientation = ScrollOrientation.VerticalScroll Then
+        ' Sbar is vertical; Mono's VScrollBar reports its own scrolls as horizontal.
+        If e.ScrollOrientation = ScrollOrientation.VerticalScroll OrElse sender Is Sbar Then
             ' The vertical offset is stored before the rows are redrawn.
             LastVerticalScrollPostion = e.NewValue
             ' Converts the pixel offset to the first row shown, rounding up. Example: NewValue
@@ -2459,9 +2460,10 @@ Handles Me.SizeChanged
     Private Sub ColsContainer_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ColsContainer.MouseWheel
         NLogger.Log.Trace("")
         ' OnMouseWheel is not public on the scrollbar, so it is called through reflection.
-        ' Setting Handled stops the container from also handling the wheel itself.
+        ' Setting Handled stops the container from also handling the wheel itself; Mono passes
+        ' the wheel without that flag.
         Sbar.GetType.GetMethod("OnMouseWheel", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Sbar, New Object() {e})
-        CType(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
+        If TypeOf e Is System.Windows.Forms.HandledMouseEventArgs Then CType(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
     End Sub
     Private Sub PnlInhaltScrollbarXauto_Scroll(sender As Object, e As ScrollEventArgs) Handles PnlScrollbarX.Scroll
         NLogger.Log.Trace("")

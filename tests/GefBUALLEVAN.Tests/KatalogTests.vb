@@ -243,4 +243,24 @@ Public Class KatalogTests
         Assert.False(New BranchenRollen().RolleSetzen(Globales.Branche.Kirchen, Globales.BenutzerRolle.Redakteur).ToBoolean)
     End Sub
 
+    ' C4: Bildlaufleiste und Mausrad blättern die Zeilen einer Version, auch so, wie Mono sie meldet (den Bildlauf
+    ' der senkrechten Leiste als waagerecht, das Mausrad ohne Handled).
+    <Fact>
+    Public Sub BildlaufleisteUndMausradBlaetternDieKatalogzeilen()
+        Const flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Globales.AktuelleKatalogversion = Basiskatalog().KatalogVersionAktuell
+        ImRedaktionsmodus(False, Sub()
+                                     Dim f As New Windows.Forms.Form With {.Size = New Drawing.Size(1200, 800)}
+                                     Dim inhalte As New KatalogInhalte With {.Dock = Windows.Forms.DockStyle.Fill}
+                                     f.Controls.Add(inhalte)
+                                     f.Show()
+                                     inhalte.Initialisieren()
+                                     f.Width += 20 ' die Zeilen-Controls entstehen mit der ersten Größenänderung
+                                     inhalte.ZeilenFuerAktuelleKatalogversionLadenUndAnzeigen()
+                                     GetType(Windows.Forms.ScrollBar).GetMethod("OnScroll", flags).Invoke(inhalte.Sbar, {New Windows.Forms.ScrollEventArgs(Windows.Forms.ScrollEventType.SmallIncrement, inhalte.Sbar.SmallChange)})
+                                     Assert.Equal(1, inhalte.AktuellObersteZeileIndex)
+                                     GetType(Windows.Forms.Control).GetMethod("OnMouseWheel", flags).Invoke(Element(inhalte, "ColsContainer"), {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.None, 0, 0, 0, -120)})
+                                     f.Close()
+                                 End Sub)
+    End Sub
 End Class

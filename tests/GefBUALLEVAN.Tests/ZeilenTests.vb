@@ -116,6 +116,20 @@ Public Class ZeilenTests
         inhalte.ParentForm.Close()
     End Sub
 
+    ' B5: Bildlaufleiste und Mausrad blättern die Zeilen, auch so, wie Mono sie meldet: den Bildlauf der senkrechten
+    ' Leiste als waagerecht, das Mausrad ohne Handled (HandledMouseEventArgs).
+    <Fact>
+    Public Sub BildlaufleisteUndMausradBlaetternDieZeilen()
+        Dim inhalte = InhalteOeffnen()
+        inhalte.ParentForm.Show()
+        Dim ids = Katalog.Daten.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("KatalogZeile_Id"))).ToList()
+        Aufrufen(inhalte, "ZeileNeuAnlegen", inhalte, New ZeileNeuAngelegtEventArgs(ids))
+        Aufrufen(inhalte.Sbar, "OnScroll", New ScrollEventArgs(ScrollEventType.SmallIncrement, inhalte.Sbar.SmallChange))
+        Assert.Equal(1, inhalte.AktuellObersteZeileIndex)
+        Aufrufen(Element(inhalte, "ColsContainer"), "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120))
+        inhalte.ParentForm.Close()
+    End Sub
+
     ' Z4: Verschieben, auch an den Enden der Liste
     <Fact>
     Public Sub VerschiebenAendertDieGespeicherteReihenfolgeNurInnerhalbDerListe()
