@@ -1528,8 +1528,8 @@ Handles Me.SizeChanged
                         ' ist zeilenindex > anzahl der zeilen:
                         Try
                             ' Display rows beyond the end of the filtered list are hidden in every
-                            ' visible column. This clears leftovers from a longer list shown
-                            ' before.
+                            ' visible column. This clears leftovers, and the rows they held, from
+                            ' a longer list shown before.
                             For index As Integer = 0 To ColsContainer.Panels.Count - 1
                                 If ColsContainer.Panels(index).Visible Then
                                     With CType(ColsContainer.Panels(index).Controls(0), TableLayoutPanel)
@@ -1539,6 +1539,7 @@ Handles Me.SizeChanged
                                         If uiZeilenindex < .Controls.Count Then
                                             With .GetControlFromPosition(0, uiZeilenindex)
                                                 .Visible = False
+                                                .Tag = Nothing
                                             End With
                                         End If
                                     End With

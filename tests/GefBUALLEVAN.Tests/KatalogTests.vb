@@ -244,10 +244,12 @@ Public Class KatalogTests
     End Sub
 
     ' C4: Bildlaufleiste und Mausrad blättern die Zeilen einer Version, auch so, wie Mono sie meldet (den Bildlauf
-    ' der senkrechten Leiste als waagerecht, das Mausrad ohne Handled).
+    ' der senkrechten Leiste als waagerecht, das Mausrad ohne Handled); die erste Zeile einer danach geöffneten leeren
+    ' Version steht oben (wie issue 36 bei den Beurteilungen).
     <Fact>
     Public Sub BildlaufleisteUndMausradBlaetternDieKatalogzeilen()
         Const flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim leer = NeueVersion(Basiskatalog(), "2.0")
         Globales.AktuelleKatalogversion = Basiskatalog().KatalogVersionAktuell
         ImRedaktionsmodus(False, Sub()
                                      Dim f As New Windows.Forms.Form With {.Size = New Drawing.Size(1200, 800)}
@@ -260,6 +262,10 @@ Public Class KatalogTests
                                      GetType(Windows.Forms.ScrollBar).GetMethod("OnScroll", flags).Invoke(inhalte.Sbar, {New Windows.Forms.ScrollEventArgs(Windows.Forms.ScrollEventType.SmallIncrement, inhalte.Sbar.SmallChange)})
                                      Assert.Equal(1, inhalte.AktuellObersteZeileIndex)
                                      GetType(Windows.Forms.Control).GetMethod("OnMouseWheel", flags).Invoke(Element(inhalte, "ColsContainer"), {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.None, 0, 0, 0, -120)})
+                                     Globales.AktuelleKatalogversion = leer
+                                     inhalte.ZeilenFuerAktuelleKatalogversionLadenUndAnzeigen()
+                                     GetType(KatalogInhalte).GetMethod("ZeileNeuAnlegen", flags).Invoke(inhalte, {inhalte, New ZeileNeuAngelegtEventArgs(New List(Of Integer))})
+                                     Assert.Equal(0, inhalte.AktuellObersteZeileIndex)
                                      f.Close()
                                  End Sub)
     End Sub
