@@ -55,6 +55,15 @@ Public Class ZeilenTests
         Return Katalog.Daten.Rows(nr)
     End Function
 
+    ''' <summary>Inhaltsansicht öffnen, zeigen und alle Zeilen des Katalogs einfügen.</summary>
+    Private Shared Function InhalteMitAllenKatalogzeilen() As BeurteilungInhalte
+        Dim inhalte = InhalteOeffnen()
+        inhalte.ParentForm.Show()
+        Dim ids = Katalog.Daten.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("KatalogZeile_Id"))).ToList()
+        Aufrufen(inhalte, "ZeileNeuAnlegen", inhalte, New ZeileNeuAngelegtEventArgs(ids))
+        Return inhalte
+    End Function
+
     ' Z2
     <Fact>
     Public Sub LeereZeileWirdHinterDerGeklicktenZeileGespeichert()
@@ -100,16 +109,13 @@ Public Class ZeilenTests
     ' eine andere Beurteilung nach unten gescrollt war (issue 36)
     <Fact>
     Public Sub ErsteZeileNachGescrollterBeurteilungWirdAngezeigt()
-        Dim inhalte = InhalteOeffnen()
-        inhalte.ParentForm.Show()
-        Dim ids = Katalog.Daten.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("KatalogZeile_Id"))).ToList()
-        Aufrufen(inhalte, "ZeileNeuAnlegen", inhalte, New ZeileNeuAngelegtEventArgs(ids))
+        Dim inhalte = InhalteMitAllenKatalogzeilen()
         inhalte.ZeilenAnzeigen(1)
         Dim gb As New GefaehrdungsBeurteilung With {.OrgId = Globales.AktuelleBeurteilung.OrgId, .Bezeichnung = "Werkstatt", .KatalogVersionId = Globales.AktuelleBeurteilung.KatalogVersionId}
         Assert.True(gb.SpeichernInDB().ToBoolean)
         Globales.AktuelleBeurteilung = gb
         inhalte.ZeilenFuerAktuelleBeurteilungLadenUndAnzeigen()
-        Aufrufen(inhalte, "ZeileNeuAnlegen", inhalte, New ZeileNeuAngelegtEventArgs(ids.Take(1).ToList()))
+        Aufrufen(inhalte, "ZeileNeuAnlegen", inhalte, New ZeileNeuAngelegtEventArgs(New List(Of Integer) From {CInt(Katalogzeile(0)("KatalogZeile_Id"))}))
         Dim aktion = CType(CType(Element(inhalte, "ColsContainer"), Control).Controls("col00_ZeilenAktion").Controls(0), TableLayoutPanel).GetControlFromPosition(0, 1)
         Assert.True(aktion.Visible)
         Assert.Same(gb.GefaehrdungsZeilen(0), aktion.Tag)
@@ -120,10 +126,7 @@ Public Class ZeilenTests
     ' Leiste als waagerecht, das Mausrad ohne Handled (HandledMouseEventArgs).
     <Fact>
     Public Sub BildlaufleisteUndMausradBlaetternDieZeilen()
-        Dim inhalte = InhalteOeffnen()
-        inhalte.ParentForm.Show()
-        Dim ids = Katalog.Daten.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("KatalogZeile_Id"))).ToList()
-        Aufrufen(inhalte, "ZeileNeuAnlegen", inhalte, New ZeileNeuAngelegtEventArgs(ids))
+        Dim inhalte = InhalteMitAllenKatalogzeilen()
         Aufrufen(inhalte.Sbar, "OnScroll", New ScrollEventArgs(ScrollEventType.SmallIncrement, inhalte.Sbar.SmallChange))
         Assert.Equal(1, inhalte.AktuellObersteZeileIndex)
         Aufrufen(Element(inhalte, "ColsContainer"), "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120))
