@@ -113,7 +113,6 @@ Public Class KatalogTests
     ' dieser Version bearbeitet; die Zeile von 1.0 bleibt, und die Ansicht zeigt die gespeicherte Zeile.
     <Fact>
     Public Sub ZeileDerKopiertenVersionImBereichKatalogeBearbeiten()
-        Const flags = Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim kat = Basiskatalog()
         Dim alt = kat.KatalogVersionAktuell
         Dim kopie = alt.Copy(True)
@@ -130,7 +129,7 @@ Public Class KatalogTests
                                     ' Übersicht: Version wählen, "Ausgewählte Version Inhalte anzeigen"
                                     Dim inhalteAnzeigen = Sub(id As Integer)
                                                               liste.KatalogVersionIdGewaehlt = id
-                                                              GetType(KatalogListe).GetMethod("KatalogVersion_Gewaehlt_ZeilenBearbeiten", flags).Invoke(liste, Nothing)
+                                                              Aufrufen(liste, "KatalogVersion_Gewaehlt_ZeilenBearbeiten")
                                                               Windows.Forms.Application.DoEvents()
                                                           End Sub
                                     inhalteAnzeigen(alt.Id)
@@ -140,7 +139,7 @@ Public Class KatalogTests
                                     inhalteAnzeigen(kopie.Id)
                                     Dim zelle = CType(Element(bereich, "KatalogInhalteZeilen1"), KatalogInhalte).Controls.Find("col01_Arbeitsbereich_row1", True).Single()
                                     Testdatenbank.Bedienen(Of KatalogzeileErfassen)(
-                                        Sub() GetType(Windows.Forms.Control).GetMethod("OnDoubleClick", flags).Invoke(zelle, {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 2, 0, 0, 0)}),
+                                        Sub() Aufrufen(zelle, "OnDoubleClick", New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 2, 0, 0, 0)),
                                         Sub(editor)
                                             CType(Element(editor, "TxtArbeitsbereich"), AllevanTextbox).Text &= " X"
                                             Testdatenbank.Klicken(editor, "Speichern")
@@ -248,7 +247,6 @@ Public Class KatalogTests
     ' Version steht oben (wie issue 36 bei den Beurteilungen).
     <Fact>
     Public Sub BildlaufleisteUndMausradBlaetternDieKatalogzeilen()
-        Const flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim leer = NeueVersion(Basiskatalog(), "2.0")
         Globales.AktuelleKatalogversion = Basiskatalog().KatalogVersionAktuell
         ImRedaktionsmodus(False, Sub()
@@ -259,12 +257,12 @@ Public Class KatalogTests
                                      inhalte.Initialisieren()
                                      f.Width += 20 ' die Zeilen-Controls entstehen mit der ersten Größenänderung
                                      inhalte.ZeilenFuerAktuelleKatalogversionLadenUndAnzeigen()
-                                     GetType(Windows.Forms.ScrollBar).GetMethod("OnScroll", flags).Invoke(inhalte.Sbar, {New Windows.Forms.ScrollEventArgs(Windows.Forms.ScrollEventType.SmallIncrement, inhalte.Sbar.SmallChange)})
+                                     Aufrufen(inhalte.Sbar, "OnScroll", New Windows.Forms.ScrollEventArgs(Windows.Forms.ScrollEventType.SmallIncrement, inhalte.Sbar.SmallChange))
                                      Assert.Equal(1, inhalte.AktuellObersteZeileIndex)
-                                     GetType(Windows.Forms.Control).GetMethod("OnMouseWheel", flags).Invoke(Element(inhalte, "ColsContainer"), {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.None, 0, 0, 0, -120)})
+                                     Aufrufen(Element(inhalte, "ColsContainer"), "OnMouseWheel", New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.None, 0, 0, 0, -120))
                                      Globales.AktuelleKatalogversion = leer
                                      inhalte.ZeilenFuerAktuelleKatalogversionLadenUndAnzeigen()
-                                     GetType(KatalogInhalte).GetMethod("ZeileNeuAnlegen", flags).Invoke(inhalte, {inhalte, New ZeileNeuAngelegtEventArgs(New List(Of Integer))})
+                                     Aufrufen(inhalte, "ZeileNeuAnlegen", inhalte, New ZeileNeuAngelegtEventArgs(New List(Of Integer)))
                                      Assert.Equal(0, inhalte.AktuellObersteZeileIndex)
                                      f.Close()
                                  End Sub)
