@@ -196,9 +196,13 @@ Public Class Programm
                         benutzerMitAdminName.IstGeloescht = False
                         benutzerMitAdminName.IstGesperrt = False
                         benutzerMitAdminName.IstVorgabe = True
-                        benutzerMitAdminName.SpeichernInDB()
-                        InitialisierungsErgebnis.SetValues(True)
-                        NLogger.Log.Info("Der Benutzer '" & benutzerMitAdminName.Benutzername & "' (ID " & benutzerMitAdminName.Id & ") wurde zum SuperUser gemacht!")
+                        If benutzerMitAdminName.SpeichernInDB() = True Then
+                            InitialisierungsErgebnis.SetValues(True)
+                            NLogger.Log.Info("Der Benutzer '" & benutzerMitAdminName.Benutzername & "' (ID " & benutzerMitAdminName.Id & ") wurde zum SuperUser gemacht!")
+                        Else
+                            InitialisierungsErgebnis.SetValues(False, "Der Benutzer '" & benutzerMitAdminName.Benutzername & "' konnte nicht zum SuperUser gemacht werden." & vbNewLine & ProgrammEndeMeldung)
+                            Exit Try
+                        End If
                     Else
                         ' Es ist kein weiterer Admin-tauglicher Benutzer vorhanden
                         neuerBenutzerErforderlich = True
@@ -420,6 +424,7 @@ Public Class Programm
         Try
             BenutzerLesezeichenTypen = LesezeichenTyp.ListeLadenAusDB(AktuellerBenutzer.Id)
             BenutzerLesezeichen = GefaehrdungsZeileLesezeichen.ListeLadenAusDB(Nothing)
+            retour.SetValues(True)
         Catch ex As Exception
             NLogger.Log.Error(ex)
             retour.SetValues(False, ex.Message)
