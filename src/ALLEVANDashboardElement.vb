@@ -59,7 +59,7 @@ Public Class ALLEVANDashboardElement
             AddHandler lblLink.Click, AddressOf lblLink_Click
             AddHandler rtfGefaehrdung.MouseWheel, AddressOf Scroll0rn
             AddHandler rtfMassnahme.MouseWheel, AddressOf Scroll0rn
-            AddHandler rtfMassnahme.MouseEnter, AddressOf rtfMassnahme_MouseEnter
+            AddHandler rtfMassnahme.MouseEnter, Sub(s As Object, ev As EventArgs) rtfMassnahme_MouseEnter(s, Nothing)
             ' A size change in any of these three labels recomputes the panel heights and the
             ' total height.
             AddHandler lblUnternehmen.SizeChanged, AddressOf lblUnternehmen_SizeChanged
@@ -111,7 +111,7 @@ Public Class ALLEVANDashboardElement
             If (SetScrollPos(CType(sender, Control).Parent.Parent.Parent.Parent.Handle, SBS_VERT, newpos, True) <> -1) Then
                 ' Ein gültiger Wert wurde zurückgegebenen. Es wird daher 
                 ' eine WM_VSCROLL-Nachricht an die Basiselementansicht gesendet.
-                PostMessageA(CType(sender, Control).Parent.Parent.Parent.Parent.Handle, WM_VSCROLL, SB_THUMBPOSITION - &H10000 * newpos, 0)
+                PostMessageA(CType(sender, Control).Parent.Parent.Parent.Parent.Handle, WM_VSCROLL, SB_THUMBPOSITION + &H10000 * newpos, 0)
             End If
 
         End If
@@ -139,6 +139,9 @@ Public Class ALLEVANDashboardElement
 
         ' Reset to 3 because the bookmark form moves the date to 26.
         lblDatum.Left = 3
+        LzsLesezeichen.Visible = False
+        lblHinweise.Visible = True
+        pnlMassnahme.Visible = True
 
         Try
             If IsNothing(Datum) Then
