@@ -30,6 +30,15 @@ Public Class AllevanButton
         AddHandler Me.MouseMove, AddressOf MeMouseHover
         AddHandler Me.MouseLeave, AddressOf MeMouseLeave
 
+        AddHandler Me.Disposed, AddressOf MeDisposed
+
+    End Sub
+
+    Private Sub MeDisposed(ByVal sender As Object, ByVal e As EventArgs)
+
+        ' FarbschemaAnwenden has the event's parameters; a relaxed AddressOf would remove nothing.
+        RemoveHandler Globales.FarbschemaGewechselt, AddressOf FarbschemaAnwenden
+
     End Sub
 
     <System.Diagnostics.DebuggerStepThrough()> _
@@ -50,7 +59,7 @@ Public Class AllevanButton
     ''' Angesteuert colours as hover, and Normal applies in all remaining cases.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub FarbschemaAnwenden()
+    Private Sub FarbschemaAnwenden(Optional sender As Object = Nothing, Optional e As EventArgs = Nothing)
 
         If Me.Enabled Then
             If Me.Focused Then

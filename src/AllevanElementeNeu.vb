@@ -472,7 +472,7 @@ Public Class AllevanMoshButton
     End Sub
 
     Private Sub AddHandlers()
-        AddHandler Globales.FarbschemaGewechselt, Sub() FarbschemaAnwenden()
+        AddHandler Globales.FarbschemaGewechselt, AddressOf FarbschemaAnwenden
 
         ' MouseEnter reacts at once, while MouseHover and MouseMove set the hover state again if
         ' it was reset in between.
@@ -481,6 +481,8 @@ Public Class AllevanMoshButton
         AddHandler Me.MouseMove, Sub() MeMouseHover()
 
         AddHandler Me.MouseLeave, Sub() MeMouseLeave()
+
+        AddHandler Me.Disposed, Sub() RemoveHandler Globales.FarbschemaGewechselt, AddressOf FarbschemaAnwenden
     End Sub
 
     <System.Diagnostics.DebuggerStepThrough()>
@@ -496,7 +498,7 @@ Public Class AllevanMoshButton
         MyBase.WndProc(m)
     End Sub
 
-    Private Sub FarbschemaAnwenden()
+    Private Sub FarbschemaAnwenden(Optional sender As Object = Nothing, Optional e As EventArgs = Nothing)
 
         If Me.Enabled Then
 
