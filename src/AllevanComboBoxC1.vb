@@ -5,7 +5,7 @@ Public Class AllevanComboBoxC1
 	Private Hintergrundfarbe, Rahmenfarbe, Vordergrundfarbe As Color
 
 	Public Sub New()
-
+		InitializeComponent()
 	End Sub
 
 
