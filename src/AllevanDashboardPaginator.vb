@@ -47,7 +47,7 @@ Public Class AllevanDashboardPaginator
                 BtnSeiteWeiter.Visible = True
             End If
             'Befinden wir uns auf der ersten Seite, ersten Seite-Zurück ausblenden
-            If _AktuelleSeite = 1 Then
+            If _AktuelleSeite <= 1 Then
                 BtnSeiteZurueck.Visible = False
             End If
             'Befinden wir uns auf der letzten Seite, Seite weiter ausblenden
@@ -90,6 +90,7 @@ Public Class AllevanDashboardPaginator
             _AnzahlSeiten = 1
             Me.BtnSeiteZurueck.Visible = False
             Me.BtnSeiteWeiter.Visible = False
+            Me.lblSeitenzahl.Text = "Seite " & _AktuelleSeite & " von " & _AnzahlSeiten
 
             If IstInitialisiert = False Then
                 Me.AddHandlers()
