@@ -26,11 +26,13 @@ Public Class AllevanDataGridView
                     ' header text painted above.
                     sf.Alignment = StringAlignment.Far
                     sf.LineAlignment = StringAlignment.Center
-                    If sortRichtung = SortOrder.Ascending Then
-                        e.Graphics.DrawString("é", New Font("Wingdings", 12, FontStyle.Regular), New SolidBrush(New GefBU_ALLEVAN.Farbschema(Globales.Farbschemas.ALLEVAN).HauptmenueAktivierbar.Hintergrund), CType(e.CellBounds, RectangleF), sf)
-                    Else
-                        e.Graphics.DrawString("ê", New Font("Wingdings", 12, FontStyle.Regular), New SolidBrush(New GefBU_ALLEVAN.Farbschema(Globales.Farbschemas.ALLEVAN).HauptmenueAktivierbar.Hintergrund), CType(e.CellBounds, RectangleF), sf)
-                    End If
+                    Using glyphFont As New Font("Wingdings", 12, FontStyle.Regular), glyphBrush As New SolidBrush(New GefBU_ALLEVAN.Farbschema(Globales.Farbschemas.ALLEVAN).HauptmenueAktivierbar.Hintergrund)
+                        If sortRichtung = SortOrder.Ascending Then
+                            e.Graphics.DrawString("é", glyphFont, glyphBrush, CType(e.CellBounds, RectangleF), sf)
+                        Else
+                            e.Graphics.DrawString("ê", glyphFont, glyphBrush, CType(e.CellBounds, RectangleF), sf)
+                        End If
+                    End Using
                     e.Handled = True
                 End If
             End If
@@ -44,10 +46,11 @@ Public Class AllevanDataGridView
                 e.Paint(e.CellBounds, DataGridViewPaintParts.Background Or DataGridViewPaintParts.Border Or DataGridViewPaintParts.ContentForeground Or DataGridViewPaintParts.Focus)
                 If e.RowIndex > -1 Then
                     If Me.Rows(e.RowIndex).Selected Then
-                        Dim sf As New Drawing.StringFormat
-                        sf.Alignment = StringAlignment.Center
-                        sf.LineAlignment = StringAlignment.Center
-                        e.Graphics.DrawString("è", New Font("Wingdings", 12, FontStyle.Regular), Brushes.DarkBlue, CType(e.CellBounds, RectangleF), sf)
+                        Using sf As New Drawing.StringFormat, markerFont As New Font("Wingdings", 12, FontStyle.Regular)
+                            sf.Alignment = StringAlignment.Center
+                            sf.LineAlignment = StringAlignment.Center
+                            e.Graphics.DrawString("è", markerFont, Brushes.DarkBlue, CType(e.CellBounds, RectangleF), sf)
+                        End Using
                     End If
                 End If
                 ' This is set for every row header cell, including the top-left corner cell, so
