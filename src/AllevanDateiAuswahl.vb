@@ -191,7 +191,7 @@ Public Class AllevanDateiAuswahl
     ''' </summary>
     Public Sub PfadWaehlen()
 
-        Dim myOFD As New OpenFileDialog
+        Using myOFD As New OpenFileDialog
         With myOFD
             .Filter = Me.DateiFilter
             .Multiselect = False
@@ -208,6 +208,7 @@ Public Class AllevanDateiAuswahl
                 RaiseEvent PfadGeaendert(Me, Nothing)
             End If
         End If
+        End Using
 
     End Sub
 
