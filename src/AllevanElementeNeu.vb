@@ -158,12 +158,14 @@ Public Class AllevanBildAuswahl
 
                 d.Owner = Me.ParentForm
                 d.ShowDialog()
+                Dim auswahl = d.SelectedOption
+                d.Dispose()
 
-                If d.SelectedOption = "Abbrechen" Then
+                If auswahl = "Abbrechen" Then
                     Exit Sub
-                ElseIf d.SelectedOption = "Auswählen" Or d.SelectedOption = "" Then
+                ElseIf auswahl = "Auswählen" Or auswahl = "" Then
                     neuWaehlen = True
-                ElseIf d.SelectedOption = "Entfernen" Then
+                ElseIf auswahl = "Entfernen" Then
                     neuWaehlen = False
                 End If
             Else
@@ -171,7 +173,7 @@ Public Class AllevanBildAuswahl
             End If
 
             If neuWaehlen Then
-                Dim o As New OpenFileDialog()
+                Using o As New OpenFileDialog()
                 o.Filter = DateiFilter
                 o.Multiselect = False
                 o.CheckFileExists = True
@@ -184,6 +186,7 @@ Public Class AllevanBildAuswahl
                 Else
                     Exit Sub
                 End If
+                End Using
 
                 If s.ToString = "" Then
                     Exit Sub
@@ -198,6 +201,7 @@ Public Class AllevanBildAuswahl
             BildAngezeigtPfad = s
             BildAngezeigt = BildLaden()
             BildAusrichtungErmitteln()
+            If BildAngezeigt IsNot Nothing Then BildAngezeigt.Dispose()
             BildAusrichtenUndAnzeigen()
             RaiseEvent PfadGeaendert(Me, Nothing)
         Catch ex As Exception
@@ -212,13 +216,16 @@ Public Class AllevanBildAuswahl
         Dim nb As Bitmap
         Try
             Dim b As Bitmap
+            Dim st As IO.Stream = Nothing
             If BildAngezeigtPfad.EndsWith(".heic", StringComparison.OrdinalIgnoreCase) _
                 Or BildAngezeigtPfad.EndsWith(".heif", StringComparison.OrdinalIgnoreCase) Then
-                Dim hi As New HeifImage(BildAngezeigtPfad)
-                Dim ms As New IO.MemoryStream()
-                ' HEIC and HEIF files are converted from their primary image into a stream that
-                ' Bitmap.FromStream can read.
-                b = Bitmap.FromStream(hi.PrimaryImage.ToStream(90))
+                Using hi As New HeifImage(BildAngezeigtPfad), pi = hi.PrimaryImage
+                    Dim ms As New IO.MemoryStream()
+                    ' HEIC and HEIF files are converted from their primary image into a stream that
+                    ' Bitmap.FromStream can read.
+                    st = pi.ToStream(90)
+                End Using
+                b = Bitmap.FromStream(st)
             Else
                 b = Bitmap.FromFile(BildAngezeigtPfad)
             End If
@@ -231,6 +238,10 @@ Public Class AllevanBildAuswahl
                 ' Integer. For example, 4000x3000 gives 3000 / (4000 / 800) = 600, so the result
                 ' is 800x600.
                 Dim h As Integer = b.Height / (b.Width / w)
+                If h > 600 Then
+                    h = 600
+                    w = b.Width / (b.Height / h)
+                End If
                 nb = ResizeImage(b, w, h)
             Else
                 ' Copying into a new Bitmap lets b be disposed below. This releases the file
@@ -238,8 +249,14 @@ Public Class AllevanBildAuswahl
                 ' shown.
                 nb = New Bitmap(b)
             End If
+            ' The copy has no property items, and Mono cannot add one to it, so the orientation
+            ' is passed on in its Tag.
+            If b.PropertyIdList.Contains(OrientationId) Then
+                nb.Tag = b.GetPropertyItem(OrientationId)
+            End If
             b.Dispose()
             b = Nothing
+            If st IsNot Nothing Then st.Dispose()
         Catch ex As Exception
             NLogger.Log.Error(ex)
             nb = Nothing
@@ -256,8 +273,8 @@ Public Class AllevanBildAuswahl
                 Exit Sub
             End If
 
-            If BildAngezeigt.PropertyIdList.Contains(OrientationId) Then
-                Dim propItem As PropertyItem = BildAngezeigt.GetPropertyItem(OrientationId)
+            If TypeOf BildAngezeigt.Tag Is PropertyItem Then
+                Dim propItem As PropertyItem = BildAngezeigt.Tag
                 ' EXIF orientation values 1 to 8 map to the matching RotateFlipType. Any other
                 ' value is displayed unrotated.
                 Select Case propItem.Value(0)
@@ -291,6 +308,7 @@ Public Class AllevanBildAuswahl
     Sub BildAusrichtenUndAnzeigen()
         NLogger.Log.Trace("")
         Try
+            Dim altesBild As Image = PicBild.Image
             ' PicBild and BtnBildInfo cover the same area. The z-order decides which one is
             ' visible.
             If BildAngezeigtPfad.Trim = "" Then
@@ -325,6 +343,7 @@ Public Class AllevanBildAuswahl
                 BtnBildInfo.Text = Text_Label_BildNichtverfuegbar
                 BtnBildInfo.BringToFront()
             End If
+            If altesBild IsNot Nothing AndAlso altesBild IsNot PicBild.Image Then altesBild.Dispose()
 
             'Tooltip anpassen
             Dim tt As String = GetToolTipText()
@@ -386,8 +405,6 @@ Public Class AllevanNumericUpDown
         ' The background is cleared with the normal scheme colour before the border is drawn. The
         ' state-dependent colours are assigned afterwards for the base paint.
         If Not Me.DesignMode Then
-            Me.BackColor = AngewendetesFarbschema.TexteingabeNormal.Hintergrund
-            Me.ForeColor = AngewendetesFarbschema.TexteingabeNormal.Vordergrund
             e.Graphics.Clear(AngewendetesFarbschema.TexteingabeNormal.Hintergrund)
             Me.BorderStyle = BorderStyle.None
 
@@ -400,12 +417,7 @@ Public Class AllevanNumericUpDown
                 e.Graphics.DrawRectangle(p, New Rectangle(If(Me.Focused, 1, 0), If(Me.Focused, 1, 0), Me.ClientSize.Width - If(Me.Focused, 2, 1), Me.ClientSize.Height - If(Me.Focused, 2, 1)))
 
             End Using
-            Me.BackColor = If(Me.Focused, AngewendetesFarbschema.TexteingabeAngesteuert.Hintergrund,
-                              If(Me.Enabled, AngewendetesFarbschema.TexteingabeNormal.Hintergrund,
-                              AngewendetesFarbschema.TexteingabeInaktiv.Hintergrund))
-            Me.ForeColor = If(Me.Focused, AngewendetesFarbschema.TexteingabeAngesteuert.Vordergrund,
-                              If(Me.Enabled, AngewendetesFarbschema.TexteingabeNormal.Vordergrund,
-                              AngewendetesFarbschema.TexteingabeInaktiv.Vordergrund))
+            FarbschemaAnwenden()
 
 
         End If
@@ -529,7 +541,7 @@ Public Class AllevanMoshButton
         If BackgroundImageMouseoverImage IsNot Nothing Then
             ' The original background is stored only on the first hover. Mouse leave always
             ' restores that first image.
-            If BackgroundImageOriginal Is Nothing Then
+            If BackgroundImageOriginal Is Nothing AndAlso BackgroundImage IsNot Nothing Then
                 BackgroundImageOriginal = BackgroundImage.Clone
             End If
             BackgroundImage = BackgroundImageMouseoverImage
@@ -544,7 +556,7 @@ Public Class AllevanMoshButton
     Private Sub MeMouseLeave()
         IsHover = False
 
-        If BackgroundImageOriginal IsNot Nothing Then
+        If BackgroundImageMouseoverImage IsNot Nothing Then
             BackgroundImage = BackgroundImageOriginal
         End If
 

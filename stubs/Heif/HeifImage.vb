@@ -7,16 +7,23 @@ Imports System.Runtime.InteropServices
 Namespace FileOnQ.Imaging.Heif
 
     Public Class HeifImage
+        Implements IDisposable
         Public ReadOnly Property PrimaryImage As HeifPrimaryImage
 
         Public Sub New(file As String)
             If Not IO.File.Exists(file) Then Throw New FileNotFoundException("HEIF-Datei nicht gefunden.", file)
             PrimaryImage = New HeifPrimaryImage(file)
         End Sub
+
+        ''' <summary>No decoder context is held between calls; a primary image stays usable, as with libheif's handles.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Public Class HeifPrimaryImage
+        Implements IDisposable
         Private ReadOnly _datei As String
+        Private _freigegeben As Boolean
 
         Friend Sub New(datei As String)
             _datei = datei
@@ -24,6 +31,7 @@ Namespace FileOnQ.Imaging.Heif
 
         ''' <summary>The decoded picture as a JPEG stream of the given quality (0-100), positioned at its start.</summary>
         Public Function ToStream(quality As Integer) As Stream
+            If _freigegeben Then Throw New ObjectDisposedException(NameOf(HeifPrimaryImage))
             Dim ctx, handle, img As IntPtr
             Try
                 ctx = Native.heif_context_alloc()
@@ -65,6 +73,11 @@ Namespace FileOnQ.Imaging.Heif
                 If ctx <> IntPtr.Zero Then Native.heif_context_free(ctx)
             End Try
         End Function
+
+        ''' <summary>The returned streams stay readable; only this image can no longer be decoded.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _freigegeben = True
+        End Sub
 
         Private Shared Sub Pruefen(e As Native.HeifError)
             If e.Code <> 0 Then Throw New InvalidDataException("HEIF-Bild nicht lesbar: " & If(e.Message = IntPtr.Zero, "Fehler " & e.Code, Marshal.PtrToStringAnsi(e.Message)))
