@@ -27,7 +27,9 @@ Public Class AllevanLesezeichenButton
             Dim FarbeZiffer As Drawing.Color = Color.Yellow
             ' The image is cleared first, so an empty list or Nothing leaves the button without an
             ' image.
+            Dim altesBild As Drawing.Image = Me.BackgroundImage
             Me.BackgroundImage = Nothing
+            If altesBild IsNot Nothing Then altesBild.Dispose()
             If liste IsNot Nothing AndAlso liste.Count > 0 Then
                 Dim start As Integer = 5
                 Dim myBitmap As New Drawing.Bitmap(liste.Count * zwischen + start, 23)
@@ -54,6 +56,10 @@ Public Class AllevanLesezeichenButton
                     End If
                     myBitmap.MakeTransparent()
                     myG.DrawImage(myBitmap, 0, 0)
+                    myG.Dispose()
+                    FarbePath.Dispose()
+                    FarbeEllips.Dispose()
+                    Begrenzung.Dispose()
                     myIndex += 1
                 Next
 
