@@ -128,7 +128,13 @@ Public Class AllevanLesezeichenSymbol
                 draw_flag.FillEllipse(br_p, New Drawing.RectangleF(3, 3, 4, 4))
             End If
             draw_flag.DrawImage(image_flag, 0, 0)
+            draw_flag.Dispose()
+            br_s.Dispose()
+            br_p.Dispose()
+            p.Dispose()
+            Dim altesBild As Image = Me.PictureBox1.Image
             Me.PictureBox1.Image = image_flag
+            If altesBild IsNot Nothing Then altesBild.Dispose()
 
         Catch ex As Exception
             NLogger.Log.Error(ex)
