@@ -35,6 +35,7 @@ Public Class AllevanRichTextGrowLabel
         ' not this control.
         AddHandler RTB.MouseWheel, Sub(sender, e) RaiseEvent MouseWheel(sender, e)
         AddHandler RTB.LinkClicked, Sub(sender, e) LinkÖffnen(e.LinkText)
+        AddHandler RTB.TextChanged, Sub(sender, e) ResizeLabel()
     End Sub
 
     Private Shared Sub LinkÖffnen(linkText As String)
@@ -66,11 +67,11 @@ Public Class AllevanRichTextGrowLabel
     Const OBJID_VSCROLL As Integer = &HFFFFFFFB
 
     <Runtime.InteropServices.DllImport("user32.dll", Entrypoint:="GetScrollRange")>
-    Private Shared Function GetScrollRange(hWnd As IntPtr, nBar As Long, ByRef lpMinPos As Integer, ByRef lpMaxPos As Integer) As Integer
+    Private Shared Function GetScrollRange(hWnd As IntPtr, nBar As Integer, ByRef lpMinPos As Integer, ByRef lpMaxPos As Integer) As Integer
     End Function
 
     <Runtime.InteropServices.DllImport("user32.dll", Entrypoint:="GetScrollBarInfo")>
-    Private Shared Function GetScrollBarInfo(hWnd As IntPtr, idObject As Long, ByRef psbi As SCROLLBARINFO) As Integer
+    Private Shared Function GetScrollBarInfo(hWnd As IntPtr, idObject As Integer, ByRef psbi As SCROLLBARINFO) As Integer
     End Function
 
     Protected Overrides Sub OnTextChanged(e As EventArgs)
@@ -195,7 +196,7 @@ Public Class AllevanRichTextGrowLabel
                     tmpRTB.ScrollBars = RichTextBoxScrollBars.Vertical
                     GetScrollBarInfo(tmpRTB.Handle, OBJID_VSCROLL, sbi)
 
-                    GetScrollRange(tmpRTB.Handle, SB_VERT, tMin, tMax)
+                    GetScrollRange(tmpRTB.Handle, CInt(SB_VERT), tMin, tMax)
                     sh = tMax - tMin
 
                     ' Example: a range of 0 to 120 with top and bottom margins of 3 gives 120 + 3
