@@ -267,8 +267,8 @@ Public Class AllevanRichTextbox
         End If
 
         ' myCtrlValue checks only Ctrl and V, so it is also true for Ctrl+Alt+V and Ctrl+Shift+V.
-        ' The image and file or audio blocks below apply to all three.
-        If myCtrlValue Or myCtrlAltValue Or myCtrlShiftValue Then
+        ' The image and file or audio blocks below apply to all three and to Shift+Insert.
+        If myCtrlValue Or myCtrlAltValue Or myCtrlShiftValue Or myShiftInsertValue Then
             If Clipboard.ContainsImage Then
                 e.Handled = True
             End If
