@@ -129,7 +129,7 @@ Partial Public Class AuswahlDialog
             If entry.GetType() Is GetType(AllevanButton) Then
                 If maxBtnWidth > 0 Then
                     entry.Left = leftPos
-                    entry.Width = maxBtnWidth
+                    entry.Width = CInt(maxBtnWidth * GetDPIScale().Width)
                 End If
                 leftPos += entry.Width + leftOffset
                 horizontalControlPadding += entry.Padding.Horizontal
