@@ -29,11 +29,28 @@ Public Class AuswahlDialogC1
         SingleUse = ""
         Dim messageHtmlText As String = messageText
         Dim optionList As New List(Of String)
-        optionList.Add("OK")
+        Dim cancelValue As String = ""
+        Select Case CInt(style) And 7
+            Case MsgBoxStyle.OkCancel
+                optionList.AddRange({"OK", "Cancel"})
+                cancelValue = "Cancel"
+            Case MsgBoxStyle.AbortRetryIgnore
+                optionList.AddRange({"Abort", "Retry", "Ignore"})
+            Case MsgBoxStyle.YesNoCancel
+                optionList.AddRange({"Yes", "No", "Cancel"})
+                cancelValue = "Cancel"
+            Case MsgBoxStyle.YesNo
+                optionList.AddRange({"Yes", "No"})
+            Case MsgBoxStyle.RetryCancel
+                optionList.AddRange({"Retry", "Cancel"})
+                cancelValue = "Cancel"
+            Case Else
+                optionList.Add("OK")
+        End Select
 
-        ' Always a single "OK" button with focus. Escape returns "" because there is no cancel
-        ' value.
-        Using AuswahlDialogC1 = New AuswahlDialogC1(messageHtmlText, optionList, "OK", "", windowTitle)
+        ' The buttons follow the button part of the style; the first button has focus. Escape
+        ' returns the cancel value, or "" when the style has no cancel button.
+        Using AuswahlDialogC1 = New AuswahlDialogC1(messageHtmlText, optionList, optionList(0), cancelValue, windowTitle)
             AuswahlDialogC1.ShowDialog()
             SingleUse = AuswahlDialogC1.SelectedOption
         End Using
@@ -119,7 +136,7 @@ Public Class AuswahlDialogC1
             If (ctrl.GetType() = GetType(Button)) Then
                 If DialogButtonWidth > 0 Then
                     ctrl.Left = LeftPosition
-                    ctrl.Width = CInt(DialogButtonWidth)
+                    ctrl.Width = CInt(DialogButtonWidth * Globales.GetDPIScale().Width)
                 End If
                 LeftPosition += (ctrl.Width + LeftPositionIncrement)
                 maxPadding += ctrl.Padding.Horizontal
@@ -252,8 +269,8 @@ Public Class AuswahlDialogC1
 #End Region
 
     Private Sub AuswahlDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        If Me.Height < lblMessage.Height + lblMessage.Top + (pnlOptionButtons.Top - pnlOptionButtons.Height) Then
-            Me.Height = lblMessage.Height + lblMessage.Top + (pnlOptionButtons.Top - pnlOptionButtons.Height)
+        If Me.Height < lblMessage.Height + lblMessage.Top + pnlOptionButtons.Height Then
+            Me.Height = lblMessage.Height + lblMessage.Top + pnlOptionButtons.Height
         End If
     End Sub
 
