@@ -669,12 +669,14 @@ Public Class Benutzer
                                     rv.Message = "Benutzer '" & nutzerWindowsName & "' wurde angelegt."
                                 End If
                             End If
-                        Case "Erstmal 'als admin' weiter machen"
+                        Case "Erstmal 'als admin' weiter machen [JV_DEBUG_DEV]"
                             benutzer = Administrator
                             rv.Success = True
                         Case Else
                             rv.Success = "False"
                     End Select
+
+                    dialog.Dispose()
 
                 End If
 
