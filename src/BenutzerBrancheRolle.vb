@@ -151,14 +151,20 @@ Public Class BranchenRollen
 
                 ' Works on a snapshot of this user's entries only. Other users' entries are not
                 ' touched.
+                Dim alleGespeichert As Boolean = True
+                Dim meldungen As String = ""
                 For Each bbr As BenutzerBrancheRolle In BenutzerBrancheRolle.BenutzerBrancheRolleListe.Where(Function(bb) bb.BenutzerId = Me.BenutzerIdWert).ToList()
                     If [Enum].IsDefined(GetType(Branche), bbr.BrancheCode) AndAlso [Enum].IsDefined(GetType(BenutzerRolle), bbr.RolleCode) Then
-                        bbr.SpeichernInDB()
+                        Dim rv As ReturnValue = bbr.SpeichernInDB()
+                        If Not rv.Success Then
+                            alleGespeichert = False
+                            meldungen = meldungen & rv.Message & vbNewLine
+                        End If
                     Else
                         bbr.LoeschenInDB()
                     End If
                 Next
-                rueckgabe.SetValues(True)
+                rueckgabe.SetValues(alleGespeichert, meldungen)
             Else
                 rueckgabe.SetValues(False, "BenutzerID nicht gesetzt")
                 NLogger.Log.Warn("BenutzerID nicht gesetzt")
@@ -180,6 +186,7 @@ Public Class BranchenRollen
             For Each bbr As BenutzerBrancheRolle In BenutzerBrancheRolle.BenutzerBrancheRolleListe.Where(Function(bb) bb.BenutzerId = Me.BenutzerIdWert).ToList()
                 bbr.LoeschenInDB()
             Next
+            rueckgabe.SetValues(True)
         Catch ex As Exception
             NLogger.Log.Error(ex)
             rueckgabe.SetValues(False, ex.Message)
