@@ -45,7 +45,7 @@ Public Class BenutzerLesezeichenTypBearbeiten
         AddHandler Me.FormClosing, AddressOf Form1_FormClosing
         AddHandler BtnSpeichern.Click, AddressOf BtnSpeichern_Click
         AddHandler BtnAbbrechen.MouseClick, AddressOf BtnAbbrechen_Click
-        AddHandler BtnAbbrechen.KeyUp, AddressOf BtnAbbrechen_KeyUp
+        AddHandler BtnAbbrechen.KeyUp, Sub(s As Object, k As KeyEventArgs) If k.KeyCode = Keys.Space OrElse k.KeyCode = Keys.Enter Then BtnAbbrechen_KeyUp()
 
         AddHandler TxtBenutzerLesezeichenTypBezeichnung1.TextChanged, AddressOf TxtBenutzerLesezeichenTyp1_TextChanged
         AddHandler TxtBenutzerLesezeichenTypBezeichnung2.TextChanged, AddressOf TxtBenutzerLesezeichenTyp2_TextChanged
@@ -95,13 +95,12 @@ Public Class BenutzerLesezeichenTypBearbeiten
         Try
 
             meinColorDialog = New ColorDialog
-            meinColorDialog.Color = Globales.BenutzerLesezeichenTypen(0).Farbe
+            meinColorDialog.Color = Me.AllevanLesezeichenSymbol1.Farbe
 
             If meinColorDialog.ShowDialog() = DialogResult.OK Then
                 Me.AllevanLesezeichenSymbol1.Farbe = meinColorDialog.Color
 
-                ' The colour goes into the shared list at once; only the names wait until saving.
-                Globales.BenutzerLesezeichenTypen(0).Farbe = meinColorDialog.Color
+                ' The colour, like the names, goes into the shared list only when saving.
                 Me.DatenAendern(True)
             End If
 
@@ -120,12 +119,11 @@ Public Class BenutzerLesezeichenTypBearbeiten
         Try
 
             meinColorDialog = New ColorDialog
-            meinColorDialog.Color = Globales.BenutzerLesezeichenTypen(1).Farbe
+            meinColorDialog.Color = Me.AllevanLesezeichenSymbol2.Farbe
 
             If meinColorDialog.ShowDialog() = DialogResult.OK Then
                 Me.AllevanLesezeichenSymbol2.Farbe = meinColorDialog.Color
 
-                Globales.BenutzerLesezeichenTypen(1).Farbe = meinColorDialog.Color
                 Me.DatenAendern(True)
             End If
 
@@ -143,12 +141,11 @@ Public Class BenutzerLesezeichenTypBearbeiten
         Try
 
             meinColorDialog = New ColorDialog
-            meinColorDialog.Color = Globales.BenutzerLesezeichenTypen(2).Farbe
+            meinColorDialog.Color = Me.AllevanLesezeichenSymbol3.Farbe
 
             If meinColorDialog.ShowDialog() = DialogResult.OK Then
                 Me.AllevanLesezeichenSymbol3.Farbe = meinColorDialog.Color
 
-                Globales.BenutzerLesezeichenTypen(2).Farbe = meinColorDialog.Color
                 Me.DatenAendern(True)
             End If
 
@@ -165,14 +162,17 @@ Public Class BenutzerLesezeichenTypBearbeiten
             Globales.BenutzerLesezeichenTypen(0).Bezeichnung = Me.TxtBenutzerLesezeichenTypBezeichnung1.Text
             Globales.BenutzerLesezeichenTypen(1).Bezeichnung = Me.TxtBenutzerLesezeichenTypBezeichnung2.Text
             Globales.BenutzerLesezeichenTypen(2).Bezeichnung = Me.TxtBenutzerLesezeichenTypBezeichnung3.Text
+            Globales.BenutzerLesezeichenTypen(0).Farbe = Me.AllevanLesezeichenSymbol1.Farbe
+            Globales.BenutzerLesezeichenTypen(1).Farbe = Me.AllevanLesezeichenSymbol2.Farbe
+            Globales.BenutzerLesezeichenTypen(2).Farbe = Me.AllevanLesezeichenSymbol3.Farbe
 
             ' All three entries are written, changed or not.
             For Each item As LesezeichenTyp In Globales.BenutzerLesezeichenTypen
-                item.SpeichernInDB()
+                If item.SpeichernInDB() = False Then Exit Sub
             Next
 
-            ' Reached only if every write succeeds; after an error the flag stays set, so closing
-            ' asks again.
+            ' Reached only if every write succeeds; after a failed write or an error the flag stays
+            ' set, so closing asks again.
             Me.DatenAendern(False)
         Catch ex As Exception
             NLogger.Log.Error(ex)
@@ -194,13 +194,21 @@ Public Class BenutzerLesezeichenTypBearbeiten
 
             meinDialog.Owner = Me.ParentForm
             meinDialog.ShowDialog()
+            Dim auswahl = meinDialog.SelectedOption
+            meinDialog.Dispose()
 
             rueckgabeWert = New ReturnValue(True, "")
 
             ' "Ja" and "Nein" are accepted as well as the shown option names.
-            Select Case meinDialog.SelectedOption
+            Select Case auswahl
                 Case "Ja", "Speichern"
                     Me.BenutzerLesezeichenTypenSpeichern()
+                    If Me.DatenGeaendert Then
+                        ' Saving did not complete: the form stays open with the edits in place.
+                        AuswahlDialog.SingleUse("Die Änderungen konnten nicht gespeichert werden.", MsgBoxStyle.Exclamation, "Fehler")
+                        e.Cancel = True
+                        Exit Sub
+                    End If
                     Me.DialogResult = DialogResult.OK
                     Exit Sub
                 Case "Nein", "Verwerfen"
