@@ -7,6 +7,7 @@ Public Class BereichAdministrationAnmeldung
 
 #Region "Properties"
     Public Property DatenGeaendert As Boolean = False
+    Private AdminSitzungAktiv As Boolean = False
 #End Region
 
 #Region "Events"
@@ -84,7 +85,10 @@ Public Class BereichAdministrationAnmeldung
     ''' </summary>
     Public Sub DatenLaden()
         NLogger.Log.Trace("")
+        Dim SitzungAktiv As Boolean = AdminSitzungAktiv
         DatenLeeren()
+        AdminSitzungAktiv = SitzungAktiv
+        Me.BtnAbmelden.Visible = SitzungAktiv
     End Sub
 
     Private Sub AdminAnmelden(sender As Object, e As AdminAnmeldeversuchEventArgs)
@@ -133,6 +137,7 @@ Public Class BereichAdministrationAnmeldung
             ' The logout button appears only after a successful SuperUser login and is hidden
             ' again whenever the fields are cleared.
             Me.BtnAbmelden.Visible = False
+            AdminSitzungAktiv = False
         Catch ex As Exception
             NLogger.Log.[Error](ex)
             AuswahlDialog.SingleUse("Fehler beim Laden der Einstellungen: " & vbCrLf & ex.Message, MsgBoxStyle.Critical, "Fehler")
@@ -156,6 +161,7 @@ Public Class BereichAdministrationAnmeldung
                     Globales.AktuellerBenutzer = LoginRoh
                     Hauptfenster.BereichExtras1.BereichEinstellungenBenutzer.DatenLaden()
                     Me.BtnAbmelden.Visible = True
+                    AdminSitzungAktiv = True
 
                     ' Login-Dialog schließen:
                     RaiseEvent AdminAnmeldeversuch(Me, New AdminAnmeldeversuchEventArgs(True))
