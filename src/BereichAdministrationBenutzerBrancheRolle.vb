@@ -21,6 +21,7 @@ Public Class BereichAdministrationBenutzerBrancheRolle
     ''' </summary>
     Public Sub Initialisieren() Handles Me.HandleCreated
         Log.Trace("")
+        If IstInitialisiert Then Return
         Init()
         RollenErstellen()
         DatenLaden()
@@ -121,9 +122,8 @@ Public Class BereichAdministrationBenutzerBrancheRolle
 
             ' BtnOK is disabled only after a successful save, so a failed save can be retried.
             If returnvalue = True Then DatenAendern(False)
-            ' Set whenever no exception occurred, even if returnvalue is False or nothing was
-            ' saved.
-            ParentForm.DialogResult = DialogResult.OK
+            ' Set only when the save succeeded.
+            If returnvalue = True Then ParentForm.DialogResult = DialogResult.OK
         Catch ex As Exception
             Log.Error(ex)
             returnvalue.SetValues(False, ex.Message)
