@@ -72,7 +72,7 @@ Public Class BereichBeurteilungenFilter : Inherits Basiselement
                                                        ' In the BuehnenUndStudios branch, "unwirksam" stays
                                                        ' disabled even under "Nur folgende:". This matches
                                                        ' FilterZuruecksetzen hiding it for that branch.
-                                                       ChkFilterWirksamkeitUnwirksam.Enabled = Not RbFilterWirksamkeitAlle.Checked And Not AktuellesUnternehmen.Branche = Branche.BuehnenUndStudios
+                                                       ChkFilterWirksamkeitUnwirksam.Enabled = Not RbFilterWirksamkeitAlle.Checked And Not (AktuellesUnternehmen IsNot Nothing AndAlso AktuellesUnternehmen.Branche = Branche.BuehnenUndStudios)
                                                        ChkFilterWirksamkeitWirksam.Enabled = Not RbFilterWirksamkeitAlle.Checked
                                                    End Sub
         AddHandler RbFilterRisikoAlle.CheckedChanged, Sub()
