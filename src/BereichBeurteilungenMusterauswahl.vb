@@ -368,7 +368,7 @@ Public Class BereichBeurteilungenMusterauswahl
 
                     Dim musterToCopy = New Organisationseinheit(CInt(CboBranchenMuster.SelectedValue))
 
-                    If musterToCopy Is Nothing Then
+                    If musterToCopy Is Nothing OrElse musterToCopy.Id <= 0 Then
                         If AuswahlDialog.SingleUse("Es ist aktuell kein Musterunternehmen für die gewählte Branche verfügbar. Möchten Sie ein leeres Unternehmen mit Basis-Katalogen?",
                                                    New List(Of String) From {"Ja", "Abbrechen"}, "Ja", "Abbrechen", "Kein Muster gefunden") <> "Ja" Then
                             Exit Sub
@@ -457,7 +457,7 @@ Public Class BereichBeurteilungenMusterauswahl
                 '---------------------------------------------------------
                 'Hinzufügen der Basis-Kataloge
                 fbl = New List(Of Katalog)
-                For Each k In Katalog.Kataloge.Where(Function(kk) kk.KatalogTyp = Globales.KatalogTyp.Basis Or kk.KatalogTyp = Globales.KatalogTyp.Allgemein).ToList
+                For Each k In Katalog.Kataloge.Where(Function(kk) kk.AktivStatus = Globales.AktivStatus.Aktuell And (kk.KatalogTyp = Globales.KatalogTyp.Basis Or kk.KatalogTyp = Globales.KatalogTyp.Allgemein)).ToList
                     fbl.Add(k)
                 Next
 
@@ -580,7 +580,8 @@ Public Class BereichBeurteilungenMusterauswahl
                             End If
                         Catch ex As Exception
                             NLogger.Log.Error(ex)
-                            AuswahlDialog.SingleUse("Fehler beim Anlegen der Basiskataloge!" & vbCrLf + ex.Message, MsgBoxStyle.Exclamation, "Fehler")
+                            result.Success = False
+                            result.Message &= "Fehler beim Eintragen der Gefährdungszeilen in Beurteilung '" & gbur.Bezeichnung & "': " & ex.Message & vbCrLf
                         End Try
                     Else
                         result.Success = False
