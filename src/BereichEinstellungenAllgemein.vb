@@ -228,7 +228,7 @@ Public Class BereichEinstellungenAllgemein
                ChkSpalteAnhaenge.Checked Or ChkSpalteRisiko.Checked Or ChkSpalteSchutzmassnahmen.Checked Or ChkSpalteDurchfuehrung.Checked Or ChkSpalteWirksamkeit.Checked) Then
 
                 AuswahlDialog.SingleUse("Bitte wählen Sie für die benutzerdefinierte Spaltenansicht mindestens eine Spalte zur Anzeige aus." + vbCrLf + vbCrLf +
-                                       "Die Einstellungen wurden nicht gespeichert.", MsgBoxStyle.OkCancel, "Hinweis")
+                                       "Die Einstellungen wurden nicht gespeichert.", MsgBoxStyle.Information, "Hinweis")
                 Return ret
             End If
 
@@ -321,8 +321,9 @@ Public Class BereichEinstellungenAllgemein
     End Sub
 
     Private Sub DefinierterLesezeichenBearbeitenClick()
-        Dim dlg As New BenutzerLesezeichenTypBearbeiten()
-        dlg.ShowDialog()
+        Using dlg As New BenutzerLesezeichenTypBearbeiten()
+            dlg.ShowDialog()
+        End Using
         ' Listeners refresh their bookmarks here without knowing whether anything changed.
         RaiseEvent LesezeichenEinstellungenWurdenGeändert()
     End Sub
