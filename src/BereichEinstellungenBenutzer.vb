@@ -477,7 +477,7 @@ Public Class BereichEinstellungenBenutzer
             CkbIstGesperrt.Visible = False
             CkbIstGesperrt.Enabled = False
             CkbIstGeloescht.Visible = False
-            CkbIstGeloescht.Visible = False
+            CkbIstGeloescht.Enabled = False
             CkbMussPasswortAendern.Visible = False
             CkbMussPasswortAendern.Enabled = False
             If WindowsLoginsSindUsernamen Then
