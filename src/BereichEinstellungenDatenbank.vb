@@ -291,7 +291,7 @@ Public Class BereichEinstellungenDatenbank
                 verbindungsErgebnis.Message = "Fehler beim Verbinden mit der Datenbank: " & vbCrLf & verbindungsErgebnis.Message & vbCrLf & ""
                 If datenbankAnlegen = False Then
 
-                    Dim auswahl As New AuswahlDialog("Die Datenbankverbindung konnte nicht hergestellt werden." & vbCrLf & "Möchten Sie versuchen eine neue Datenbank anzulegen?", New List(Of String) From {"Ja", "Nein", "Programm neu starten"}, "Ja", "Nein", "Neue Datenbank anlegen?")
+                    Using auswahl As New AuswahlDialog("Die Datenbankverbindung konnte nicht hergestellt werden." & vbCrLf & "Möchten Sie versuchen eine neue Datenbank anzulegen?", New List(Of String) From {"Ja", "Nein", "Programm neu starten"}, "Ja", "Nein", "Neue Datenbank anlegen?")
                     auswahl.Owner = ParentForm
                     auswahl.ShowDialog()
                     ' Options are compared upper-cased, so these texts must match the list above.
@@ -306,6 +306,7 @@ Public Class BereichEinstellungenDatenbank
                             ' Returns before the rollback, with the result still successful.
                             Return ergebnis
                     End Select
+                    End Using
                 End If
                 If datenbankAnlegen = True Then
                     Cursor = Cursors.WaitCursor
@@ -469,6 +470,7 @@ Public Class BereichEinstellungenDatenbank
         NLogger.Log.Trace("")
         Dim dbinfo As New DatenbankInfo()
         dbinfo.ShowDialog()
+        dbinfo.Dispose()
     End Sub
 
 
@@ -504,7 +506,7 @@ Public Class BereichEinstellungenDatenbank
         If AktuellerBetriebsmodus = Betriebsmodus.Redaktion Then
             If JV_DEBUG_DEV Or ConfigurationManager.JV_DEBUG_DEV_redaktionseinstellung_ueberschreiben Then
                 If AuswahlDialog.SingleUse("Im Redaktionsmodus kann die Datenbankverbindung nicht geändert werden.",
-                                           New List(Of String) From {"OK", "[JV_DEBUG_DEV] Ignorieren"}, "OK", "Redaktionsmodus", "") <> "OK" Then
+                                           New List(Of String) From {"OK", "[JV_DEBUG_DEV] Ignorieren"}, "OK", "Redaktionsmodus", "") = "[JV_DEBUG_DEV] Ignorieren" Then
                     DatenBearbeiten(True)
                     Exit Sub
                 End If
