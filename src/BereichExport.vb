@@ -210,7 +210,7 @@ Public Class BereichExport
         NLogger.Log.Trace()
         Dim gueltig As Boolean = True
         If Me.DatensaetzeAngezeigt Is Nothing OrElse Me.DatensaetzeAngezeigt.Count = 0 Then gueltig = False
-        If gueltig = False Then Me.BtnAlleAuswaehlen_BUs.Text = "Alle Beurteilungen auswählen"
+        If gueltig = False OrElse Me.DatensaetzeAusgewaehlt.Count = 0 Then Me.BtnAlleAuswaehlen_BUs.Text = "Alle Beurteilungen auswählen"
         Me.BtnAlleAuswaehlen_BUs.Enabled = gueltig
     End Sub
 
@@ -276,7 +276,8 @@ Public Class BereichExport
                             ' attempt.
                             If datensatz.SperrStatus > -1 Then
                                 Dim Result As New ReturnValue(False)
-                                If Me.Beurteilung_Sperren(datensatz).Success = False Then problemfallList.Add(datensatz.Bezeichnung)
+                                Result = Me.Beurteilung_Sperren(datensatz)
+                                If Result.Success Is Nothing OrElse Result.Success = False Then problemfallList.Add(datensatz.Bezeichnung)
                             Else
                                 problemfallList.Add(datensatz.Bezeichnung)
                             End If
@@ -719,6 +720,7 @@ Public Class BereichExport
         If e.Button = MouseButtons.Right Then
             Dim knoten As TreeNode = TvBaum.GetNodeAt(TvBaum.PointToClient(MousePosition))
             TvBaum.SelectedNode = knoten
+            AnzeigeUmschalten()
         End If
     End Sub
 
@@ -813,7 +815,7 @@ Public Class BereichExport
                 If Me.DatensaetzeAusgewaehlt.Count = 0 Then berechtigungGegeben = False
             Else
                 Me.BtnExport.Text = "Gewählte OE (und Untergeordnete) exportieren"
-                If Me._WurzelknotenUnternehmen Is Nothing Then berechtigungGegeben = False
+                If Me._WurzelknotenUnternehmen Is Nothing OrElse Me.TvBaum.SelectedNode Is Nothing Then berechtigungGegeben = False
             End If
             Me.BtnExport.Enabled = berechtigungGegeben
             Me.GrpOptionenBUs.Enabled = berechtigungGegeben
@@ -1045,7 +1047,8 @@ Public Class BereichExport
     ''' path for ticking. Only clicks landing in ColAuswahl toggle.
     ''' </summary>
     Private Sub DgvDatensatzAuswahl_BUs_MouseClick(sender As Object, e As MouseEventArgs)
-        If Me.DgvDatensatzAuswahl_BUs.CurrentCell IsNot Nothing AndAlso Me.DgvDatensatzAuswahl_BUs.CurrentCell.ColumnIndex = Me.ColAuswahl.Index Then
+        Dim treffer As DataGridView.HitTestInfo = Me.DgvDatensatzAuswahl_BUs.HitTest(e.X, e.Y)
+        If Me.DgvDatensatzAuswahl_BUs.CurrentCell IsNot Nothing AndAlso Me.DgvDatensatzAuswahl_BUs.CurrentCell.ColumnIndex = Me.ColAuswahl.Index AndAlso treffer.Type = DataGridViewHitTestType.Cell AndAlso treffer.RowIndex = Me.DgvDatensatzAuswahl_BUs.CurrentCell.RowIndex AndAlso treffer.ColumnIndex = Me.ColAuswahl.Index Then
             Me.DgvDatensatzAuswahl_BUs.Rows(Me.DgvDatensatzAuswahl_BUs.CurrentCell.RowIndex).Cells(Me.ColAuswahl.Name).Value = Not CBool(Me.DgvDatensatzAuswahl_BUs.Rows(Me.DgvDatensatzAuswahl_BUs.CurrentCell.RowIndex).Cells(Me.ColAuswahl.Name).Value)
             AnzeigeUmschalten()
         End If
