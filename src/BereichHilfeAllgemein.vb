@@ -29,30 +29,30 @@ Public Class BereichHilfeAllgemein
     Private Sub AddHandlers()
         NLogger.Log.Trace("")
 
-        ' Video paths are relative, so they resolve against the current working directory; the PDF
-        ' links below are built from the application directory instead. Process.Start hands each
+        ' Video paths, like the PDF links below, are built from the application directory.
+        ' Process.Start hands each
         ' target to the shell's default handler.
         AddHandler LblBedienungVideoIntroLink.Click, Sub()
-                                                         Process.Start("Video\Intro\GEDOKU_Video.html")
+                                                         Process.Start(My.Application.Info.DirectoryPath & "\Video\Intro\GEDOKU_Video.html")
                                                      End Sub
 
         AddHandler LblBedienungVideoUnternehmenLink.Click, Sub()
-                                                               Process.Start("Video\Unternehmen\GEDOKU_Video.html")
+                                                               Process.Start(My.Application.Info.DirectoryPath & "\Video\Unternehmen\GEDOKU_Video.html")
                                                            End Sub
 
         AddHandler LblBedienungVideoOrganisationsstrukturLink.Click, Sub()
-                                                                         Process.Start("Video\Organisationsstruktur\GEDOKU_Video.html")
+                                                                         Process.Start(My.Application.Info.DirectoryPath & "\Video\Organisationsstruktur\GEDOKU_Video.html")
                                                                      End Sub
 
         AddHandler LblBedienungVideoBeurteilungenLink.Click, Sub()
-                                                                 Process.Start("Video\Beurteilungen\GEDOKU_Video.html")
+                                                                 Process.Start(My.Application.Info.DirectoryPath & "\Video\Beurteilungen\GEDOKU_Video.html")
                                                              End Sub
         AddHandler LblBedienungVideoDruckenLink.Click, Sub()
-                                                           Process.Start("Video\Drucken\GEDOKU_Video.html")
+                                                           Process.Start(My.Application.Info.DirectoryPath & "\Video\Drucken\GEDOKU_Video.html")
                                                        End Sub
 
         AddHandler LblBedienungVideoImportExportLink.Click, Sub()
-                                                                Process.Start("Video\ImportExport\GEDOKU_Video.html")
+                                                                Process.Start(My.Application.Info.DirectoryPath & "\Video\ImportExport\GEDOKU_Video.html")
                                                             End Sub
 
         AddHandler LblBedienungHandbuchLink.Click, Sub()
