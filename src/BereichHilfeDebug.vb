@@ -255,7 +255,7 @@ Public Class BereichHilfeDebug
             End If
 
         Catch ex2 As Exception
-
+            NLogger.Log.Error(ex2)
         End Try
 
 
@@ -381,6 +381,10 @@ Public Class BereichHilfeDebug
                 Zeile.SpeichernInDB(False)
             Next
 
+            rtb.Dispose()
+            rtb2.Dispose()
+            rtb3.Dispose()
+            Standard_Schriftart.Dispose()
         Catch ex As Exception
             NLogger.Log.Error(ex)
         End Try
