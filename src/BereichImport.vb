@@ -151,7 +151,7 @@ Public Class BereichImport
         AddHandler MsMenueImport.EnabledChanged, AddressOf FarbschemaAnwenden
 
         'OEs importieren
-        AddHandler MiImportieren_OEs.Click, Sub() OEsImportieren(True, False)
+        AddHandler MiImportieren_OEs.Click, Sub() If BtnImport_OEstruktur.Enabled Then OEsImportieren(True, False)
         AddHandler BtnImport_OEstruktur.Click, Sub() OEsImportieren(True, False)
         AddHandler BtnImport_OEeinzeln.Click, Sub() OEsImportieren(False, False)
         AddHandler BtnImport_OEunternehmen.Click, Sub() OEsImportieren(True, True)
@@ -194,10 +194,11 @@ Public Class BereichImport
                                               End Sub
 
         AddHandler DgvDatensatzAuswahl.MouseClick, Sub(sender As Object, e As MouseEventArgs)
-                                                       If Me.DgvDatensatzAuswahl.CurrentCell IsNot Nothing Then
-                                                           ' Only a click in the check column toggles. Clicks
-                                                           ' on other columns just select the row.
-                                                           If Me.DgvDatensatzAuswahl.CurrentCell.ColumnIndex = ColAuswahl.Index Then
+                                                       Dim treffer As DataGridView.HitTestInfo = Me.DgvDatensatzAuswahl.HitTest(e.X, e.Y)
+                                                       If Me.DgvDatensatzAuswahl.CurrentCell IsNot Nothing AndAlso treffer.RowIndex = Me.DgvDatensatzAuswahl.CurrentCell.RowIndex Then
+                                                           ' Only a click on the current cell in the check column
+                                                           ' toggles. Clicks on other columns just select the row.
+                                                           If Me.DgvDatensatzAuswahl.CurrentCell.ColumnIndex = ColAuswahl.Index AndAlso treffer.ColumnIndex = ColAuswahl.Index Then
                                                                Me.DgvDatensatzAuswahl.Rows(Me.DgvDatensatzAuswahl.CurrentCell.RowIndex).Cells(ColAuswahl.Name).Value = Not CBool(Me.DgvDatensatzAuswahl.Rows(Me.DgvDatensatzAuswahl.CurrentCell.RowIndex).Cells(ColAuswahl.Name).Value)
                                                                Me.BUimportButtonsAktivieren()
                                                            End If
@@ -424,10 +425,10 @@ Public Class BereichImport
                                                      MsgBoxStyle.Critical, "Fehler")
                             Exit Sub
                         End If
-                        OEimportButtonsAktivieren()
                         ' An assessment export has no unit tree, so the source tree is emptied and
                         ' the unit buttons are refreshed with no source.
                         TvBaumImportquelle.Nodes.Clear()
+                        OEimportButtonsAktivieren()
                         TabCollectionImportOptionen.SelectedTab = Me.TabImportBUs
                         Dim NeueBUs As New List(Of GefaehrdungsBeurteilung)
                         Dim nichtGeladen As Integer = 0
