@@ -151,7 +151,7 @@ Public Class BereichKataloge
                     Steuerungsmenu.BtnInhalte.BackgroundImage = Nothing
 
                     Steuerungsmenu.BtnInhalte.Font = New Font(Steuerungsmenu.BtnInhalte.Font, FontStyle.Regular)
-                    Steuerungsmenu.BtnDeckblatt.Font = New Font(Steuerungsmenu.BtnInhalte.Font, FontStyle.Regular)
+                    Steuerungsmenu.BtnDeckblatt.Font = New Font(Steuerungsmenu.BtnDeckblatt.Font, FontStyle.Regular)
                     Steuerungsmenu.BtnSchliessen.Font = New Font(Steuerungsmenu.BtnSchliessen.Font, FontStyle.Regular)
 
                     Steuerungsmenu.BtnAnsicht.Enabled = False
@@ -250,7 +250,7 @@ Public Class BereichKataloge
                                                      If e.IstGefiltert Then
                                                          Hauptfenster.BereichKataloge1.Filter.FilterZuruecksetzen()
                                                      Else
-                                                         If e.IstEingeblendet = False Then
+                                                         If e.IstEingeblendet = True Then
                                                              Hauptfenster.BereichKataloge1.PnlFilter.Collapsed = True
                                                          Else
                                                              Hauptfenster.BereichKataloge1.PnlFilter.Collapsed = False
@@ -662,9 +662,10 @@ Ende:
         Try
             ' Checking and version comments use the same dialog and differ only in the tab
             ' selected on opening.
-            Dim dlg As New KatalogExportVorbereiten
-            dlg.Tabs.SelectedTab = dlg.TabExportPruefen
-            dlg.ShowDialog()
+            Using dlg As New KatalogExportVorbereiten
+                dlg.Tabs.SelectedTab = dlg.TabExportPruefen
+                dlg.ShowDialog()
+            End Using
         Catch tmpEx As Exception
             NLogger.Log.Error(tmpEx)
             AuswahlDialog.SingleUse("Fehler beim Prüfen der Kataloge zum Export: " & tmpEx.Message, MsgBoxStyle.Exclamation, "Fehler")
@@ -675,9 +676,10 @@ Ende:
         NLogger.Log.Trace("")
 
         Try
-            Dim dlg As New KatalogExportVorbereiten
-            dlg.Tabs.SelectedTab = dlg.TabKommentareAusgeben
-            dlg.ShowDialog()
+            Using dlg As New KatalogExportVorbereiten
+                dlg.Tabs.SelectedTab = dlg.TabKommentareAusgeben
+                dlg.ShowDialog()
+            End Using
         Catch tmpEx As Exception
             NLogger.Log.Error(tmpEx)
             AuswahlDialog.SingleUse("Fehler bei der Ausgabe der Versions-Kommentare zum Export: " & tmpEx.Message, MsgBoxStyle.Exclamation, "Fehler")
@@ -749,12 +751,12 @@ Ende:
                 If tmpKatalog.AktivStatus = AktivStatus.Aktuell Then
                     Dim aktuelleVersion As KatalogVersion = tmpKatalog.KatalogVersionAktuell
                     If aktuelleVersion IsNot Nothing Then
-                        ' Clear empties the list object held by the loaded catalogue, so any other
-                        ' holder of that list sees it empty. The catalogue then gets a new
+                        ' A separate catalogue object is built for the export, so the loaded
+                        ' catalogue keeps all its versions. That object gets a new
                         ' one-element list.
-                        tmpKatalog.KatalogVersionen.Clear()
-                        tmpKatalog.KatalogVersionen = New List(Of KatalogVersion) From {aktuelleVersion}
-                        katalogDatei = New ImExportDateiDefinition(tmpKatalog)
+                        Dim exportKatalog As New Katalog(aktuelleVersion.KatalogId)
+                        exportKatalog.KatalogVersionen = New List(Of KatalogVersion) From {aktuelleVersion}
+                        katalogDatei = New ImExportDateiDefinition(exportKatalog)
                         katalogDateien.Add(katalogDatei)
                     End If
                 End If
@@ -784,7 +786,7 @@ Ende:
 #Region "Steuerungsmenu"
 
     Private Sub VisibleFilterChanged()
-        If IstInitialisiert Then ConfigurationManager.InfoAnzeigenAktualisierungen = PnlFilter.Collapsed
+        If IstInitialisiert Then ConfigurationManager.FilterAnzeigen = PnlFilter.Collapsed
     End Sub
 
     Private Sub FilterOeffnen()
@@ -804,7 +806,7 @@ Ende:
             .Location = New Point(x, y)
 
             .IstGefiltert = Filter.IstGefiltert
-            .IstEingeblendet = PnlFilter.Collapsed
+            .IstEingeblendet = Not PnlFilter.Collapsed
             ' Show is modeless. Changes come back through FilterDialog.FilterGeaendert.
             .Show()
         End With
