@@ -18,9 +18,9 @@ Public Class BereichStartIntro
     End Sub
 
     Private Sub FilmStarten(sender As Object, e As EventArgs)
-        ' Relative path, resolved against the current working directory, not the program folder
-        ' used for the PDF.
-        Process.Start("Video\Intro\GEDOKU_Video.html")
+        ' Path resolved against the program folder, as for the PDF.
+        Process.Start(My.Application.Info.DirectoryPath &
+            "\Video\Intro\GEDOKU_Video.html")
     End Sub
 
     Private Sub IntroUeberspringen(sender As Object, e As EventArgs)
