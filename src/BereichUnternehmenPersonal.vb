@@ -126,7 +126,7 @@ Public Class BereichUnternehmenPersonal
     ''' <summary>
     ''' Sets the row status on the first edit of an unchanged row. The input row and an ABORT row
     ''' become NEW, so an aborted row is validated and inserted again. Any other row becomes EDIT.
-    ''' The cell's old text is remembered only here, when the status was still empty or ABORT.
+    ''' The cell's old text is remembered here at the start of every edit.
     ''' </summary>
     Private Sub DgvPersonalListe_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles DgvPersonalListe.CellBeginEdit
         NLogger.Log.Trace("")
@@ -145,8 +145,8 @@ Public Class BereichUnternehmenPersonal
                 Else
                     DgvPersonalListe.Rows(e.RowIndex).Cells(ColStatus.Index).Value = "EDIT"
                 End If
-                LastCellValue = IstDBNull(DgvPersonalListe.Item(e.ColumnIndex, e.RowIndex).Value, "").ToString
             End If
+            LastCellValue = IstDBNull(DgvPersonalListe.Item(e.ColumnIndex, e.RowIndex).Value, "").ToString
         End If
     End Sub
 
@@ -160,9 +160,9 @@ Public Class BereichUnternehmenPersonal
             End If
 
             'Es von Änderung der Daten ausgehen, falls irgendein Wert geändert wurde 
-            If LastCellValue <> "" And LastCellValue <> IstDBNull(DgvPersonalListe.Item(e.ColumnIndex, e.RowIndex).Value, "").ToString Then
-                ' A change is only flagged when the remembered value was non-empty. Typing into a
-                ' cell that started empty does not set DatenGeaendert here.
+            If LastCellValue <> IstDBNull(DgvPersonalListe.Item(e.ColumnIndex, e.RowIndex).Value, "").ToString Then
+                ' A change is flagged whenever the value differs from the remembered one, also for
+                ' a cell that started empty.
                 DatenAendern(True)
             End If
         End If
@@ -246,6 +246,8 @@ Public Class BereichUnternehmenPersonal
         Dim antwort As String = AuswahlDialog.SingleUse(meldung, New List(Of String)({"Ja", "Abbrechen"}), "Ja", "Abbrechen", "Löschen")
         If antwort = "Ja" Then
             DeleteRow(e.Row.Index)
+            ' DeleteRow saves and redisplays the grid itself, so the grid must not remove a row.
+            e.Cancel = True
         Else
             e.Cancel = True 'Benutzer abbrechen lassen
         End If
