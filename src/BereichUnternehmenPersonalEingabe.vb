@@ -107,7 +107,7 @@ Public Class BereichUnternehmenPersonalEingabe
 
         'BtnSpeichern: Klick auf Speichern-Button
         AddHandler BtnSpeichern.MouseClick, Sub()
-                                                If DatenSpeichern().Success Is Nothing Then Exit Sub
+                                                If DatenSpeichern() = False Then Exit Sub
                                                 Me.DialogResult = DialogResult.OK
                                                 Me.Close()
                                             End Sub
@@ -115,7 +115,7 @@ Public Class BereichUnternehmenPersonalEingabe
                                            ' Key value 13 is Enter, so Enter on the focused button
                                            ' acts like a click.
                                            If e.KeyValue = 13 Then
-                                               If DatenSpeichern().Success Is Nothing Then Exit Sub
+                                               If DatenSpeichern() = False Then Exit Sub
                                                Me.DialogResult = DialogResult.OK
                                                Me.Close()
                                            End If
