@@ -108,17 +108,26 @@ Public Class BeurteilungBearbeitsungsstandForm
 	Private Function DatensatzSpeichern(status As Globales.Bearbeitungsstatus) As ReturnValue
 		NLogger.Log.Trace("")
 		Dim retVal As New ReturnValue(False, "")
+		Dim vorherigerStatus As Globales.Bearbeitungsstatus
+		Dim statusGesetzt As Boolean = False
 		Try
+			vorherigerStatus = AngezeigterDatensatz.Bearbeitungsstatus
 			AngezeigterDatensatz.Bearbeitungsstatus = status
+			statusGesetzt = True
 			Dim status1 = AngezeigterDatensatz.BearbeitungsstatusSpeichernInDB()
 			If status1.Success Then
 				DialogResult = DialogResult.OK
 			Else
+				AngezeigterDatensatz.Bearbeitungsstatus = vorherigerStatus
 				AuswahlDialog.SingleUse("Der Bearbeitungsstand konnte nicht gespeichert werden! " & vbCrLf & status1.Message, MsgBoxStyle.Exclamation, "Fehler")
 				DialogResult = DialogResult.Cancel
 			End If
 		Catch ex As Exception
 			NLogger.Log.Error(ex)
+			If statusGesetzt Then
+				AngezeigterDatensatz.Bearbeitungsstatus = vorherigerStatus
+			End If
+			AuswahlDialog.SingleUse("Der Bearbeitungsstand konnte nicht gespeichert werden! " & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Fehler")
 		End Try
 		Return retVal
 	End Function
