@@ -122,8 +122,8 @@ Public Class BeurteilungInhalteZoom
 		AddHandler Me.VisibleChanged, Sub()
 			If Not IstSichtbar Then
 				If IstInitialisiert Then
-					Me.ZoomModus = ConfigurationManager.SpaltenZoommodus
 					Me.ZoomFaktor = ConfigurationManager.SpaltenZoomfaktor
+					Me.ZoomModus = ConfigurationManager.SpaltenZoommodus
 				End If
 				Me.BringToFront()
 				IstSichtbar = True
