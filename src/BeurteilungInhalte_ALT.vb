@@ -183,13 +183,13 @@ Public Class BeurteilungInhalte_ALT
                     If Not ConfigurationManager.SpalteAnzeigenTeilbereich Then Breite += 160
                     If Not ConfigurationManager.SpalteAnzeigenGefaehrdung Then Breite += 368
 
-                    If Not ConfigurationManager.SpalteAnzeigenAnhaenge Then Breite += 40
-                    If Not ConfigurationManager.SpalteAnzeigenRisiko Then Breite += 70
+                    If Not ConfigurationManager.SpalteAnzeigenAnhaenge AndAlso Globales.AktuellerBetriebsmodus <> Globales.Betriebsmodus.Redaktion Then Breite += 40
+                    If Not ConfigurationManager.SpalteAnzeigenRisiko AndAlso Globales.AktuellerBetriebsmodus <> Globales.Betriebsmodus.Redaktion Then Breite += 70
 
                     If Not ConfigurationManager.SpalteAnzeigenSchutzmassnahmen Then Breite += 365
 
-                    If Not ConfigurationManager.SpalteAnzeigenDurchfuehrung Then Breite += 196
-                    If Not ConfigurationManager.SpalteAnzeigenWirksamkeit Then Breite += 196
+                    If Not ConfigurationManager.SpalteAnzeigenDurchfuehrung AndAlso Globales.AktuellerBetriebsmodus <> Globales.Betriebsmodus.Redaktion Then Breite += 196
+                    If Not ConfigurationManager.SpalteAnzeigenWirksamkeit AndAlso Globales.AktuellerBetriebsmodus <> Globales.Betriebsmodus.Redaktion Then Breite += 196
 
                 Case Globales.GefbuInhalteAnsichtmodus.Vollständig
                     ' Nichts abziehen
@@ -1347,6 +1347,7 @@ Public Class BeurteilungInhalte_ALT
     ''' <param name="ersteAnzuzeigendeZeileIndex">optional: Index der ersten anzuzeigenden Zeile (-1 = aktuell oberste Zeile beibehalten, -2 = erste Zeile)</param>
     Public Sub ZeilenAnzeigen(Optional ersteAnzuzeigendeZeileIndex As Integer = -2)
         Call NLogger.Log.Trace("")
+        Dim LayoutAngehalten As Boolean = False
 
         Try
             ' Nothing is drawn while the control has no parent form. The Finally checks ParentForm
@@ -1404,9 +1405,9 @@ Public Class BeurteilungInhalte_ALT
                 End If
             End If
 
-            ' All early returns must stay above this call, since ResumeLayout is only reached at
-            ' the end of the Try.
+            ' Once suspended here, the layout is resumed in the Finally.
             Me.TlpInhalt.SuspendLayout()
+            LayoutAngehalten = True
 
             Me.AnzuzeigendeZeilen.Clear()
 
@@ -1807,11 +1808,12 @@ Public Class BeurteilungInhalte_ALT
 
             Me.TlpInhalt.Select()
 
-            Me.TlpInhalt.ResumeLayout()
-
         Catch ex As Exception
             Call NLogger.Log.Error(ex)
         Finally
+            If LayoutAngehalten Then
+                Me.TlpInhalt.ResumeLayout()
+            End If
             If Me.ParentForm IsNot Nothing Then
                 Me.ParentForm.Cursor = Cursors.Default
             Else
@@ -2004,8 +2006,8 @@ Public Class BeurteilungInhalte_ALT
                             End If
                         End If
 
-                        ' Counts the Percent and Absolute columns among 1..colMAX; countGesamt is
-                        ' always their sum.
+                        ' Counts the Percent and the shown Absolute columns among 1..colMAX;
+                        ' countGesamt counts all of them, hidden columns included.
                         Dim countAbsolut As Integer = 0
                         Dim countProzentual As Integer = 0
                         Dim countGesamt As Integer = 0
@@ -2022,7 +2024,7 @@ Public Class BeurteilungInhalte_ALT
                                 countProzentual += 1
                                 countGesamt += 1
                             Else
-                                countAbsolut += 1
+                                If Ctl.ColumnStyles(i).Width > minBreite Then countAbsolut += 1
                                 countGesamt += 1
                             End If
                         Next
@@ -2156,7 +2158,7 @@ Public Class BeurteilungInhalte_ALT
 
         ' Disposes the cell controls with their children, then empties the table. RowCount 0 makes
         ' the next ZeilenControlsErzeugen start at slot 0.
-        For Each ctl As Control In Me.TlpInhalt.Controls
+        For Each ctl As Control In Me.TlpInhalt.Controls.Cast(Of Control)().ToList()
             Call ControlsDisposen(ctl)
         Next
 
@@ -2513,6 +2515,8 @@ Public Class BeurteilungInhalte_ALT
                 Call Me.VerticalScrollen()
                 Call Me.RTFZoomen()
             Else
+                e.ZeileGeklickt.IstAusgeblendet = var
+                Me.ZeilenAktion.AusblendenEinblendenIstAusgeblendet = var
                 AuswahlDialog.SingleUse("Fehler beim Aktualisieren der ausgeblendeten/eingeblendeten Zeile: " & vbNewLine & RV.Message,
                                         MsgBoxStyle.Exclamation, "Fehler")
             End If
@@ -2809,6 +2813,9 @@ Public Class BeurteilungInhalte_ALT
         End Try
     End Sub
 
+    Private AktuellerKopfFont As Font = Nothing
+    Private AktuellerInhaltFont As Font = Nothing
+
     ''' <summary>
     ''' Applies Zoomfaktor. RichTextBoxes get it as ZoomFactor; every other cell gets a new font of
     ''' 10 pt × factor, bold Arial Narrow in the header and Arial in the content, e.g. 1.5 gives 15
@@ -2834,6 +2841,8 @@ Public Class BeurteilungInhalte_ALT
                     Call NLogger.Log.Error(ex)
                 End Try
             Next
+            If AktuellerKopfFont IsNot Nothing Then AktuellerKopfFont.Dispose()
+            AktuellerKopfFont = NewHeadFont
         Catch ex As Exception
             Call NLogger.Log.Error(ex)
         End Try
@@ -2859,6 +2868,8 @@ Public Class BeurteilungInhalte_ALT
                     Call NLogger.Log.Error(ex)
                 End Try
             Next
+            If AktuellerInhaltFont IsNot Nothing Then AktuellerInhaltFont.Dispose()
+            AktuellerInhaltFont = NewFont
         Catch ex As Exception
             Call NLogger.Log.Error(ex)
         End Try
@@ -2926,7 +2937,7 @@ Public Class BeurteilungInhalte_ALT
 
                 ' The top row is the scroll value divided by the row height, rounded up: 418 / 209
                 ' gives row 2, and 419 gives row 3.
-                Dim neueOberstesZeile As Integer = Math.Ceiling(e.NewValue / Zeilenhoehe)
+                Dim neueOberstesZeile As Integer = Math.Min(CInt(Math.Ceiling(e.NewValue / Zeilenhoehe)), Me.AnzuzeigendeZeilen.Count - 1)
                 Call Me.ZeilenAnzeigen(neueOberstesZeile)
 
                 If neueOberstesZeile < Me.AnzuzeigendeZeilen.Count Then
