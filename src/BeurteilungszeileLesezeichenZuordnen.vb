@@ -202,15 +202,15 @@ Public Class BeurteilungszeileLesezeichenZuordnen
                         .OrgId = Globales.AktuelleOrgEinheit.Id,
                         .OrgIdUnternehmen = Globales.AktuellesUnternehmen.Id}
 
-                    ' The database write comes before the list update. If SpeichernInDB throws,
-                    ' the cached list stays unchanged and the remaining boxes are skipped.
-                    lesezeichen.SpeichernInDB()
+                    ' The database write comes before the list update. If it fails, the cached
+                    ' list stays unchanged and the remaining boxes are skipped.
+                    If Not lesezeichen.SpeichernInDB() Then Throw New Exception("Das Lesezeichen konnte nicht gespeichert werden.")
                     Globales.BenutzerLesezeichen.Add(lesezeichen)
                 End If
 
             Else
                 If lesezeichen IsNot Nothing Then
-                    lesezeichen.LoeschenInDB()
+                    If Not lesezeichen.LoeschenInDB() Then Throw New Exception("Das Lesezeichen konnte nicht gelöscht werden.")
                     Globales.BenutzerLesezeichen.Remove(lesezeichen)
                 End If
             End If
@@ -228,13 +228,13 @@ Public Class BeurteilungszeileLesezeichenZuordnen
                         .OrgId = Globales.AktuelleOrgEinheit.Id,
                         .OrgIdUnternehmen = Globales.AktuellesUnternehmen.Id}
 
-                    lesezeichen.SpeichernInDB()
+                    If Not lesezeichen.SpeichernInDB() Then Throw New Exception("Das Lesezeichen konnte nicht gespeichert werden.")
                     Globales.BenutzerLesezeichen.Add(lesezeichen)
                 End If
 
             Else
                 If lesezeichen IsNot Nothing Then
-                    lesezeichen.LoeschenInDB()
+                    If Not lesezeichen.LoeschenInDB() Then Throw New Exception("Das Lesezeichen konnte nicht gelöscht werden.")
                     Globales.BenutzerLesezeichen.Remove(lesezeichen)
                 End If
             End If
@@ -251,13 +251,13 @@ Public Class BeurteilungszeileLesezeichenZuordnen
                         .OrgId = Globales.AktuelleOrgEinheit.Id,
                         .OrgIdUnternehmen = Globales.AktuellesUnternehmen.Id}
 
-                    lesezeichen.SpeichernInDB()
+                    If Not lesezeichen.SpeichernInDB() Then Throw New Exception("Das Lesezeichen konnte nicht gespeichert werden.")
                     Globales.BenutzerLesezeichen.Add(lesezeichen)
                 End If
 
             Else
                 If lesezeichen IsNot Nothing Then
-                    lesezeichen.LoeschenInDB()
+                    If Not lesezeichen.LoeschenInDB() Then Throw New Exception("Das Lesezeichen konnte nicht gelöscht werden.")
                     Globales.BenutzerLesezeichen.Remove(lesezeichen)
                 End If
             End If
@@ -267,6 +267,7 @@ Public Class BeurteilungszeileLesezeichenZuordnen
             DatenAendern(False)
         Catch ex As Exception
             NLogger.Log.Error(ex)
+            AuswahlDialog.SingleUse("Die Lesezeichen konnten nicht gespeichert werden! " & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Fehler")
         End Try
     End Sub
 
@@ -284,6 +285,9 @@ Public Class BeurteilungszeileLesezeichenZuordnen
                 ' "Verwerfen".
                 Case "Ja", "Speichern"
                     GesetzteLesezeichenSpeichern()
+                    If DatenGeaendert Then
+                        Exit Sub
+                    End If
                 Case "Nein", "Verwerfen"
                     DatenAendern(False)
                 Case "Abbrechen"
@@ -352,7 +356,11 @@ Public Class BeurteilungszeileLesezeichenZuordnen
             Select Case diag.SelectedOption
                 Case "Ja", "Speichern"
                     GesetzteLesezeichenSpeichern()
-                    Me.DialogResult = DialogResult.OK
+                    If DatenGeaendert Then
+                        e.Cancel = True
+                    Else
+                        Me.DialogResult = DialogResult.OK
+                    End If
                 Case "Nein", "Verwerfen"
                     Me.DialogResult = DialogResult.OK
                 Case "Abbrechen"
