@@ -97,6 +97,7 @@ Public Class BeurteilungszeileNotizErfassen
             ' Only the trimmed text is saved, while the box keeps the spaces.
             Me.AngezeigterDatensatz.Notiz = TxtNotiz.Text.Trim
             Dim _retVal As ReturnValue = AngezeigterDatensatz.NotizSpeichernInDB
+            DBAnfragen = _retVal
 
             If _retVal.Success Then
                 ' The changed flag stays set after a failed save, so closing asks again.
@@ -132,14 +133,18 @@ Public Class BeurteilungszeileNotizErfassen
             ' "Ja" and "Nein" are taken as well; "Abbrechen" keeps the window open.
             Select Case saySave.SelectedOption
                 Case "Ja", "Speichern"
-                    Me.DatensatzSpeichern()
-                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
+                    If Me.DatensatzSpeichern().Success Then
+                        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+                    Else
+                        e.Cancel = True
+                    End If
                 Case "Nein", "Verwerfen"
                     Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
                 Case "Abbrechen"
                     e.Cancel = True
 
             End Select
+            saySave.Dispose()
 
         End If
 
