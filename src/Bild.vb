@@ -20,6 +20,7 @@ Public Class Bild
                 Catch ex1 As Exception
 
                 End Try
+                geladenesBild.Dispose()
             End If
         Catch ex2 As Exception
             ex = ex2
@@ -77,6 +78,7 @@ Public Class Bild
                     ' Example: 400 x 300 at ZoomFaktor 0.5 gives a 200 x 150 thumbnail. CInt
                     ' rounds half to even.
                     Image = geladenesBild.GetThumbnailImage(CInt(geladenesBild.Width * ZoomFaktor), CInt(geladenesBild.Height * ZoomFaktor), myCallback, IntPtr.Zero)
+                    geladenesBild.Dispose()
                 Else
                     Image = geladenesBild
                 End If
@@ -141,9 +143,11 @@ Public Class Bild
                         ImageNew = AusResource(DateiName.Trim)
                     Else
                         If (Not My.Computer.FileSystem.FileExists(DateiName.Trim)) Then
-                            ' The missing-file dialog is shown here, whatever MitFehlermeldung
-                            ' says.
-                            AuswahlDialog.SingleUse("Die Datei " & DateiName.Trim & vbNewLine & "kann nicht gefunden werden.", MsgBoxStyle.Exclamation, "Bild anzeigen")
+                            ' The missing-file dialog is shown here only when MitFehlermeldung
+                            ' is set.
+                            If MitFehlermeldung Then
+                                AuswahlDialog.SingleUse("Die Datei " & DateiName.Trim & vbNewLine & "kann nicht gefunden werden.", MsgBoxStyle.Exclamation, "Bild anzeigen")
+                            End If
                             If (FehlendesBildPlatzhalterAnzeigen = True) Then
                                 ' Only the PictureBox overload asks for this placeholder; every
                                 ' other caller gets Nothing for a missing file.
@@ -299,6 +303,7 @@ Public Class Bild
                             pad = CreateNewBitmap(width, paddingPx, paddingColor)
                             CopyBitmap(joinedImg, pad, 0, currentOffset)
                         End If
+                        pad.Dispose()
                         currentOffset += paddingPx
                     End If
                 Else
@@ -314,6 +319,7 @@ Public Class Bild
             Catch
             End Try
             joinedImg.Save(fileName, imageFormat)
+            joinedImg.Dispose()
         Catch ex As Exception
             NLogger.Log.Error(ex)
             Return ""
@@ -350,6 +356,7 @@ Public Class Bild
     Public Shared Function ResizeImage(ByVal img As System.Drawing.Image, ByVal width As Integer, ByVal height As Integer) As System.Drawing.Bitmap
         Try
             Dim b As New Bitmap(width, height)
+            Dim unkomprimiert As Bitmap = b
             b.SetResolution(img.HorizontalResolution, img.VerticalResolution)
             Dim destRect As New Rectangle(0, 0, width, height)
             Using g As Graphics = Graphics.FromImage(b)
@@ -390,6 +397,7 @@ Public Class Bild
                 ' transparency.
                 b = New Bitmap(ms)
             End Using
+            unkomprimiert.Dispose()
             Return b
         Catch ex As Exception
             NLogger.Log.Error(ex)
