@@ -106,9 +106,10 @@ Public Class Chatfenster_RadChat
     End Sub
 
     Private Sub FensterSchließen(sender As Object, e As System.ComponentModel.CancelEventArgs)
-        ' Closing only hides a visible window, so this instance and its chat history survive for
+        ' Closing by the user only hides a visible window, so this instance and its chat history survive for
         ' the next showing.
-        If Me.Visible Then
+        Dim closingArgs As FormClosingEventArgs = TryCast(e, FormClosingEventArgs)
+        If Me.Visible AndAlso (closingArgs Is Nothing OrElse closingArgs.CloseReason = CloseReason.UserClosing) Then
             Me.Hide()
             e.Cancel = True
         End If
