@@ -62,6 +62,7 @@ Public Class Chatfenster_RadGrid
                                                   el.DrawFill = True
                                                   el.BackColor = Color.White
                                                   el.GradientStyle = GradientStyles.Solid
+                                                  el.TextAlignment = If(e.Row.Cells("colUserIcon").Value IsNot Nothing, ContentAlignment.TopRight, ContentAlignment.TopLeft)
                                               End If
                                           End Sub
 
@@ -199,8 +200,7 @@ Public Class Chatfenster_RadGrid
                 row.Cells("colMessageText").Value = "<html>"
                 row.Cells("colMessageText").Value &= message
                 row.Cells("colMessageText").Value &= "</html>"
-                ' ColumnInfo is the shared column, so this alignment applies to every row of
-                ' colMessageText, not only this one.
+                ' ColumnInfo is the shared column; CellFormatting aligns each row by its avatar.
                 row.Cells("colMessageText").ColumnInfo.TextAlignment = ContentAlignment.TopRight
                 row.Cells("colUserIcon").Value = My.Resources.KI_Chat_AvatarUser
             Else
@@ -249,6 +249,7 @@ Public Class Chatfenster_RadGrid
 
     Private Sub btnSendMessage_Click(sender As Object, e As EventArgs)
         Dim message = Trim(txtMessage.Text)
+        If message = "" Then Return
         ChatLog_ByUser(message)
         AnfrageSchicken(message)
 
@@ -300,11 +301,12 @@ Public Class Chatfenster_RadGrid
             ' The cell holds the <html> markup, so the editor is used to strip it down to plain
             ' text for the clipboard.
             Dim msg As String = dgvLog.CurrentRow.Cells("colMessageText").Value
-            Dim txt As New RadRichTextEditor With {
+            Using txt As New RadRichTextEditor With {
                 .Text = msg
             }
-            Dim textwertplain As String = txt.GetPlainText()
-            Clipboard.SetText(textwertplain)
+                Dim textwertplain As String = txt.GetPlainText()
+                Clipboard.SetText(textwertplain)
+            End Using
         End If
     End Sub
 
@@ -318,7 +320,7 @@ Public Class Chatfenster_RadGrid
             x = New System.Web.Script.Serialization.JavaScriptSerializer
             ConfigurationManager.KiChatLog = x.Serialize(AktuelleChats)
             Me.Hide()
-            e.Cancel = True
+            If TypeOf e IsNot FormClosingEventArgs OrElse DirectCast(e, FormClosingEventArgs).CloseReason = CloseReason.UserClosing Then e.Cancel = True
         End If
     End Sub
 End Class

@@ -260,27 +260,30 @@ Namespace Telerik.WinControls.UI
         End Sub
     End Class
 
-    ''' <summary>A visual element whose fill and padding a CellFormatting handler may set.</summary>
+    ''' <summary>A visual element whose fill, padding and text alignment a CellFormatting handler may set.</summary>
     Public Class LightVisualElement
         Inherits RadElement
         Public Property DrawFill As Boolean
         Public Property BackColor As Color
         Public Property GradientStyle As GradientStyles
+        Public Property TextAlignment As ContentAlignment
     End Class
 
     Public Class CellFormattingEventArgs
         Inherits EventArgs
-        Friend Sub New(cellElement As LightVisualElement, column As GridViewDataColumn)
+        Friend Sub New(cellElement As LightVisualElement, column As GridViewDataColumn, row As GridViewRowInfo)
             Me.CellElement = cellElement
             Me.Column = column
+            Me.Row = row
         End Sub
         Public ReadOnly Property CellElement As LightVisualElement
         Public ReadOnly Property Column As GridViewDataColumn
+        Public ReadOnly Property Row As GridViewRowInfo
     End Class
 
     ''' <summary>
     ''' Shows its rows in a read-only DataGridView: images in image columns, text (HTML-like markup
-    ''' without its tags) in text columns. CellFormatting may set padding and fill per cell;
+    ''' without its tags) in text columns. CellFormatting may set padding, fill and alignment per cell;
     ''' a right click selects the row and raises ContextMenuOpening, then shows the menu chosen there.
     ''' </summary>
     Public Class RadGridView
@@ -455,9 +458,10 @@ Namespace Telerik.WinControls.UI
             End If
             e.CellStyle.Alignment = CType(If(bild IsNot Nothing, bild.ImageAlignment, column.TextAlignment), DataGridViewContentAlignment)
 
-            Dim element As New LightVisualElement() With {.Name = column.Name, .BackColor = e.CellStyle.BackColor, .Padding = e.CellStyle.Padding}
-            RaiseEvent CellFormatting(Me, New CellFormattingEventArgs(element, column))
+            Dim element As New LightVisualElement() With {.Name = column.Name, .BackColor = e.CellStyle.BackColor, .Padding = e.CellStyle.Padding, .TextAlignment = column.TextAlignment}
+            RaiseEvent CellFormatting(Me, New CellFormattingEventArgs(element, column, _rows(e.RowIndex)))
             e.CellStyle.Padding = element.Padding
+            If bild Is Nothing Then e.CellStyle.Alignment = CType(element.TextAlignment, DataGridViewContentAlignment)
             If element.DrawFill Then e.CellStyle.BackColor = element.BackColor
         End Sub
 
