@@ -117,7 +117,7 @@ Public Class ControlExtender
         End If
     End Function
     Public Sub SetOriginalAutoScrollMinSize(ByVal control As Control, ByVal value As Drawing.Size)
-        If IsNothing(value) Then
+        If value.IsEmpty Then
             CtlAutoScrollMinSize.Remove(control)
         Else
             CtlAutoScrollMinSize(control) = value
@@ -132,7 +132,7 @@ Public Class ControlExtender
         End If
     End Function
     Public Sub SetOriginalLocation(ByVal control As Control, ByVal value As Drawing.Point)
-        If IsNothing(value) Then
+        If value.IsEmpty Then
             CtlLocation.Remove(control)
         Else
             CtlLocation(control) = value
@@ -147,7 +147,7 @@ Public Class ControlExtender
         End If
     End Function
     Public Sub SetOriginalSize(ByVal control As Control, ByVal value As Drawing.Size)
-        If IsNothing(value) Then
+        If value.IsEmpty Then
             CtlSize.Remove(control)
         Else
             CtlSize(control) = value
