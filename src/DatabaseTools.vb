@@ -69,7 +69,7 @@ Public Class DatabaseTools
         ' Without the file, DropDatabase is tried first; its result is ignored.
         If Not File.Exists(fileName) Then
             NLogger.Log.Debug(fileName & " does Not exist, try to drop from instance.")
-            DatabaseTools.DropDatabase()
+            DatabaseTools.DropDatabase(dbName)
         End If
 
         ' Checked again after the drop. Attaching expects the log file as dbName_log.ldf in the
@@ -184,6 +184,10 @@ Public Class DatabaseTools
     ''' IMMEDIATE rolls back other sessions so open connections do not block the DROP.
     ''' </summary>
     Public Shared Function DropDatabase() As ReturnValue
+        Return DropDatabase(If(ConfigurationManager.DBTyp = Globales.DatenbankTyp.SqlLocalDb, ConfigurationManager.SqlServerLocalDBDBName, ConfigurationManager.SqlServerDBName))
+    End Function
+
+    Private Shared Function DropDatabase(ByVal dbName As String) As ReturnValue
 
         NLogger.Log.Trace()
 
@@ -194,8 +198,8 @@ Public Class DatabaseTools
 
         Try
 
-            sql = "ALTER DATABASE " & QuoteIdentifier(ConfigurationManager.SqlServerDBName) & " SET SINGLE_USER WITH ROLLBACK IMMEDIATE;
-                              DROP DATABASE " & QuoteIdentifier(ConfigurationManager.SqlServerDBName)
+            sql = "ALTER DATABASE " & QuoteIdentifier(dbName) & " SET SINGLE_USER WITH ROLLBACK IMMEDIATE;
+                              DROP DATABASE " & QuoteIdentifier(dbName)
 
             Dim conb As New SqlClient.SqlConnectionStringBuilder
             conb.ConnectionString = ConfigurationManager.DatabaseConnectionString
