@@ -38,7 +38,12 @@ Public Class DatabaseUpdater
 
             If onlyMarkAsUpdated Then
                 'Scripte ohne Ausführung als Ausgeführt markieren
-                aktualisiereDb.MarkAsExecuted()
+                Dim markResult = aktualisiereDb.MarkAsExecuted()
+                If Not markResult.Successful() Then
+                    NLogger.Log.Info("Markieren Fehlgeschlagen: " & markResult.Error.Message)
+                    rv.SetValues(False, markResult.Error.Message)
+                    Return rv
+                End If
                 rv.SetValues(True, "Update-Skripte als ausgeführt markiert.")
                 Return rv
             End If
