@@ -21,23 +21,24 @@ Public Class DatenbankInfo
         processInfo.RedirectStandardError = True
 
         ' Start the sqllocaldb process and point StandardOutput to a StreamReader
-        Dim proc = New Process With {.StartInfo = processInfo}
-        proc.Start()
-        proc.WaitForExit()
+        Using proc = New Process With {.StartInfo = processInfo}
+            proc.Start()
+            proc.WaitForExit()
 
-        Dim outputReader As StreamReader = proc.StandardOutput
-        Dim output = outputReader.ReadToEnd()
-        outputReader.Close()
+            Dim outputReader As StreamReader = proc.StandardOutput
+            Dim output = outputReader.ReadToEnd()
+            outputReader.Close()
 
-        ' If we have an output, then stdout was successfully redirected
-        If output.Length <> 0 Then
-            TxtLocalDB.Text = output
-        Else
-            Dim errorReader As StreamReader = proc.StandardError
-            Dim errormessage = errorReader.ReadToEnd()
-            errorReader.Close()
-            TxtLocalDB.Text = errormessage
-        End If
+            ' If we have an output, then stdout was successfully redirected
+            If output.Length <> 0 Then
+                TxtLocalDB.Text = output
+            Else
+                Dim errorReader As StreamReader = proc.StandardError
+                Dim errormessage = errorReader.ReadToEnd()
+                errorReader.Close()
+                TxtLocalDB.Text = errormessage
+            End If
+        End Using
 
     End Sub
 
@@ -65,25 +66,26 @@ Public Class DatenbankInfo
         processInfo.RedirectStandardError = True
 
         ' Start the sqllocaldb process and point StandardOutput to a StreamReader
-        Dim proc = New Process With {.StartInfo = processInfo}
-        proc.Start()
-        proc.WaitForExit()
+        Using proc = New Process With {.StartInfo = processInfo}
+            proc.Start()
+            proc.WaitForExit()
 
-        Dim outputReader As StreamReader = proc.StandardOutput
-        Dim output = outputReader.ReadToEnd()
-        outputReader.Close()
+            Dim outputReader As StreamReader = proc.StandardOutput
+            Dim output = outputReader.ReadToEnd()
+            outputReader.Close()
 
-        ' If we have an output, then stdout was successfully redirected
-        If output.Length <> 0 Then
-            ' Standard error is shown only when standard output is empty; if both have text, the
-            ' error text is dropped.
-            TxtInstanzInfo.Text = output
-        Else
-            Dim errorReader As StreamReader = proc.StandardError
-            Dim errormessage = errorReader.ReadToEnd()
-            errorReader.Close()
-            TxtInstanzInfo.Text = errormessage
-        End If
+            ' If we have an output, then stdout was successfully redirected
+            If output.Length <> 0 Then
+                ' Standard error is shown only when standard output is empty; if both have text, the
+                ' error text is dropped.
+                TxtInstanzInfo.Text = output
+            Else
+                Dim errorReader As StreamReader = proc.StandardError
+                Dim errormessage = errorReader.ReadToEnd()
+                errorReader.Close()
+                TxtInstanzInfo.Text = errormessage
+            End If
+        End Using
 
     End Sub
 End Class
