@@ -11,17 +11,17 @@ Public Class DbUpNLogger
     Private Shared Logger As NLog.Logger = LogManager.GetCurrentClassLogger
 
     Public Sub WriteError(format As String, ParamArray args() As Object) Implements IUpgradeLog.WriteError
-        ' format is not applied; args are appended comma-separated, so ("Executing {0}", "a.sql")
-        ' logs "Executing {0}: a.sql". With no args the message ends in ": ".
-        Logger.Error(format & ": " & String.Join(",", args.ToList))
+        ' format is passed to NLog with args, so ("Executing {0}", "a.sql")
+        ' logs "Executing a.sql". With no args the message is logged as given.
+        Logger.Error(format, args)
     End Sub
 
     Public Sub WriteInformation(format As String, ParamArray args() As Object) Implements IUpgradeLog.WriteInformation
-        Logger.Info(format & ": " & String.Join(",", args.ToList))
+        Logger.Info(format, args)
     End Sub
 
     Public Sub WriteWarning(format As String, ParamArray args() As Object) Implements IUpgradeLog.WriteWarning
-        Logger.Warn(format & ": " & String.Join(",", args.ToList))
+        Logger.Warn(format, args)
     End Sub
 
 End Class
