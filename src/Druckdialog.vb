@@ -365,13 +365,13 @@ Public Class Druckdialog
 
                     'Ausgabe in separatem Thread starten (damit das Programm nicht als "Nicht reagierend" eingeordnet wird)
                     Me.Cursor = Cursors.WaitCursor
-                    ' The first loop waits until the thread is running, the second until it has
+                    ' The first loop waits until the thread is running or has already ended, the second until it has
                     ' ended. The method therefore returns only after output is finished, and the
                     ' message below follows the actual end. BerichteAusgeben receives the worker
                     ' thread as its current thread.
                     Dim ausgabeThread As New System.Threading.Thread(AddressOf Me.BerichteAusgeben)
                     ausgabeThread.Start()
-                    Do : Loop Until ausgabeThread.IsAlive
+                    Do : Loop Until ausgabeThread.IsAlive OrElse (ausgabeThread.ThreadState And System.Threading.ThreadState.Stopped) <> 0
                     Do : Loop While ausgabeThread.IsAlive
                     Me.Cursor = Cursors.Default
 
@@ -749,6 +749,7 @@ Public Class Druckdialog
                 'z.B. bei Teilbereichen mit Leerzeichen usw. überprüfen
                 Dim BrotkrumenTaetigkeit As String = ""
                 Dim BrotkrumenLeistungseinheitTEXT As String = ""
+                Dim BrotkrumenLeistungsortTEXT As String = ""
 
                 '------------- Zeilen durchlaufen
 
@@ -833,7 +834,7 @@ Public Class Druckdialog
                     Dim ZielZeile As GefaehrdungsZeile = GefaehrdungsZeilen(zeileIndex)
 
                     'Wechsel einer Spalte erkennen und markieren
-                    If ZielZeile.Arbeitsbereich <> BrotkrumenTaetigkeit Then LeistungsortWechsel = True
+                    If ZielZeile.Arbeitsbereich <> BrotkrumenLeistungsortTEXT Then LeistungsortWechsel = True
                     If ZielZeile.Arbeitsumgebung <> BrotkrumenTaetigkeit Then TaetigkeitWechsel = True
                     If ZielZeile.Teilbereich <> BrotkrumenLeistungseinheitTEXT Then TeilbereichWechsel = True
 
@@ -871,7 +872,9 @@ Public Class Druckdialog
                             Dim grafik As Image = zeilenBild.Grafik
                             Dim maxBreite As Integer = 800
                             If grafik.Width > maxBreite Or grafik.Height > 600 Then
-                                Dim maxHoehe As Integer = grafik.Height / (grafik.Width / maxBreite)
+                                Dim faktor As Double = Math.Min(maxBreite / grafik.Width, 600 / grafik.Height)
+                                Dim maxHoehe As Integer = grafik.Height * faktor
+                                maxBreite = grafik.Width * faktor
                                 grafik.Dispose()
                                 grafik = Bild.ResizeImage(zeilenBild.Grafik, maxBreite, maxHoehe)
                                 If grafik Is Nothing Then grafik = zeilenBild.Grafik
@@ -968,6 +971,7 @@ Public Class Druckdialog
 
                     'Wechsel-Vergleichswerte setzen
                     BrotkrumenTaetigkeit = ZielZeile.Arbeitsumgebung
+                    BrotkrumenLeistungsortTEXT = ZielZeile.Arbeitsbereich
                     ' These values feed the change checks of the next row. After the first row,
                     ' each flag turns True again only when the checks above detect a change.
                     BrotkrumenLeistungseinheitTEXT = ZielZeile.Teilbereich
