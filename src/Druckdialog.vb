@@ -408,9 +408,9 @@ Public Class Druckdialog
                     bericht.Vorschau = True
                 Next
 
-            End If
+                BerichteAusgeben()
 
-            BerichteAusgeben()
+            End If
 
             For Each bericht In Berichte
                 bericht.DesignMode = False

@@ -194,7 +194,7 @@ Public Class DruckdialogBeurteilungszeile
                     ausgabeThread.Start()
 
                     'Abwarten, bis der Thread initialisiert wurde
-                    Do Until ausgabeThread.IsAlive = True
+                    Do Until ausgabeThread.IsAlive = True OrElse (ausgabeThread.ThreadState And ThreadState.Stopped) <> 0
                     Loop
 
                     'Abwarten, bis der Thread abgearbeitet wurde
@@ -221,7 +221,7 @@ Public Class DruckdialogBeurteilungszeile
     End Sub
 
     ''' <summary>
-    ''' Output runs even when binding failed, and the modes are reset only after the output call
+    ''' Output runs only when binding succeeded, and the modes are reset only after the output call
     ''' returns.
     ''' </summary>
     Private Sub Design(sender As Object, e As KeyEventArgs)
@@ -238,10 +238,10 @@ Public Class DruckdialogBeurteilungszeile
                     bericht.Vorschau = True
                 Next
 
-            End If
+                'Diesmal immer als Vorschau ausgeben
+                BerichteAusgeben()
 
-            'Diesmal immer als Vorschau ausgeben
-            BerichteAusgeben()
+            End If
 
             'Den Desingmodus zurücksetzen
             For Each bericht As Report In Berichte
@@ -522,14 +522,16 @@ Public Class DruckdialogBeurteilungszeile
                                 Dim maxBreite As Integer = 800
 
                                 ' Pictures wider than 800 or taller than 600 pixels are scaled to
-                                ' width 800 before they are stored in the DataTable.
+                                ' fit within 800 x 600 before they are stored in the DataTable.
                                 If bildGrafik.Width > maxBreite Or bildGrafik.Height > 600 Then
-                                    ' The height keeps the aspect ratio: a 1600 x 1200 picture
-                                    ' gives 1200 / (1600 / 800) = 600; the Double result is
-                                    ' rounded to Integer.
-                                    Dim maxHoehe As Integer = bildGrafik.Height / (bildGrafik.Width / maxBreite)
+                                    ' Both sides use the same factor, so the aspect ratio is kept:
+                                    ' a 1600 x 1200 picture gives 800 x 600; the Double results
+                                    ' are rounded to Integer.
+                                    Dim faktor As Double = Math.Min(maxBreite / bildGrafik.Width, 600 / bildGrafik.Height)
+                                    Dim neueBreite As Integer = bildGrafik.Width * faktor
+                                    Dim maxHoehe As Integer = bildGrafik.Height * faktor
                                     bildGrafik.Dispose()
-                                    bildGrafik = ResizeImage(bild.Grafik, maxBreite, maxHoehe)
+                                    bildGrafik = ResizeImage(bild.Grafik, neueBreite, maxHoehe)
                                     ' If ResizeImage returns Nothing, the unscaled picture from
                                     ' the row is used instead.
                                     If bildGrafik Is Nothing Then

@@ -300,9 +300,9 @@ Public Class DruckdialogKatalog
                     bericht.DesignMode = True
                     bericht.Vorschau = True
                 Next
+                BerichteAusgeben()
             End If
 
-            BerichteAusgeben()
             For Each bericht In Berichte
                 bericht.DesignMode = False
                 bericht.Vorschau = False
