@@ -269,14 +269,9 @@ Public Class DruckdialogKatalog
                         'Ausgabe in neuem Thread
                         Dim s As New Threading.Thread(AddressOf BerichteAusgeben)
                         s.Start()
-                        ' The first loop waits until the thread has actually started. Without it,
-                        ' the second loop could see IsAlive as False before the start and return
-                        ' at once. The second loop blocks until output has finished, so the cursor
-                        ' reset and the completion message come afterwards.
-                        Do Until s.IsAlive = True
-                        Loop
-                        Do Until s.IsAlive = False
-                        Loop
+                        ' Join blocks until output has finished, so the cursor reset and the
+                        ' completion message come afterwards.
+                        s.Join()
                         Cursor = Cursors.Default
                         If _pdfAusgabe = True AndAlso _abbruch = False Then
                             AuswahlDialog.SingleUse("Die Ausgabe des Berichts ist abgeschlossen.", MsgBoxStyle.Information, "Ausgabe")
