@@ -146,6 +146,11 @@ Public Class FilterAuswertung
                                 End If
                             End If
                         Next
+                        If (Not FreitextsucheAktiviert Or KopfdatenGefunden) _
+                            And (Not WirksamkeitAktiviert Or WirksamkeitGefunden) _
+                            And (Not RisikoAktiviert Or RisikoGefunden) Then
+                            AlleFilterErfuellt = True
+                        End If
                     Else
                         ' An assessment without rows passes this stage, even when the text
                         ' search found nothing in its header and effectiveness or risk filters
@@ -690,7 +695,7 @@ Public Class FilterAuswertung
                 End If
                 If Filter.GeaendertDurchSuchen Then
                     Filter.GeaendertDurchVergleichwert = k.GeaendertDurchBenutzerId
-                    If Filter.GeaendertDurchGefunden Then Grund = True
+                    If Not Filter.GeaendertDurchGefunden Then Grund = True
                 End If
 
 
