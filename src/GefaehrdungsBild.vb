@@ -36,12 +36,12 @@ Public Class GefaehrdungsBild
     ''' <returns></returns>
     Property LoeschenVorgemerkt As Boolean = False
     ''' <summary>
-    ''' Built from Pfad on first access and cached after that.
+    ''' Built from Pfad on first access and cached until Pfad changes.
     ''' </summary>
     Private Property _PathInfo As PathInfo = Nothing
     Public Property PathInf As PathInfo
         Get
-            If _PathInfo Is Nothing Then
+            If _PathInfo Is Nothing OrElse _PathInfo.FullPath <> Pfad Then
                 _PathInfo = New PathInfo(Pfad)
             End If
             Return _PathInfo
@@ -79,18 +79,22 @@ Public Class GefaehrdungsBild
                 ' GDI+ cannot read HEIC or HEIF, so these files are decoded through the HEIF
                 ' library into a stream first. The extension check ignores case.
                 If Pfad.EndsWith(".heic", StringComparison.OrdinalIgnoreCase) Or Pfad.EndsWith(".heif", StringComparison.OrdinalIgnoreCase) Then
-                    Dim heifBild = New FileOnQ.Imaging.Heif.HeifImage(Pfad)
-                    Dim ms = New System.IO.MemoryStream
-                    Tmp = Image.FromStream(heifBild.PrimaryImage.ToStream(90))
+                    Using heifBild = New FileOnQ.Imaging.Heif.HeifImage(Pfad)
+                        Dim ms = New System.IO.MemoryStream
+                        Using heifPrimaer = heifBild.PrimaryImage, heifStream = heifPrimaer.ToStream(90), heifGrafik = Image.FromStream(heifStream)
+                            Tmp = New Bitmap(heifGrafik)
+                        End Using
+                    End Using
                 Else
                     Tmp = Image.FromFile(Pfad)
                 End If
                 Dim size = 800
                 If Tmp.Width > size Or Tmp.Height > 600 Then
-                    ' The height keeps the aspect ratio relative to a width of 800. For example,
+                    ' Both sides keep the aspect ratio and fit within 800x600. For example,
                     ' 1600x1200 becomes 800 x CInt(1200 / (1600 / 800)) = 800x600.
-                    Dim newHeigth = CInt(Tmp.Height / (Tmp.Width / size))
-                    Grafik = ResizeImage(Tmp, size, newHeigth)
+                    Dim faktor = Math.Max(Tmp.Width / size, Tmp.Height / 600)
+                    Dim newHeigth = CInt(Tmp.Height / faktor)
+                    Grafik = ResizeImage(Tmp, CInt(Tmp.Width / faktor), newHeigth)
                 Else
                     Grafik = New Bitmap(Tmp)
                 End If
