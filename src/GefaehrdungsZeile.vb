@@ -257,11 +257,10 @@ Public Class GefaehrdungsZeile
 #Region "Personen"
     Public Property MassnahmeWerPersonal As Personal
         Get
-            ' Every read replaces the backing field with the lookup for MassnahmeWer. A Personal
-            ' assigned without a positive Id, as ImportAusString does, is therefore replaced by
-            ' whatever the lookup returns for Nothing if this property is read before
+            ' A read replaces the backing field with the lookup for MassnahmeWer, except while a
+            ' Personal assigned without a positive Id, as ImportAusString does, waits for
             ' SpeichernInDB(True).
-            _MassnahmeWerPersonal = Personal.PersonallistePersonZuIdErmitteln(MassnahmeWer, True)
+            If MassnahmeWer.HasValue OrElse _MassnahmeWerPersonal Is Nothing OrElse _MassnahmeWerPersonal.Id > 0 Then _MassnahmeWerPersonal = Personal.PersonallistePersonZuIdErmitteln(MassnahmeWer, True)
             Return _MassnahmeWerPersonal
         End Get
         Set(value As Personal)
@@ -279,7 +278,7 @@ Public Class GefaehrdungsZeile
 
     Public Property WirksamkeitWerPersonal As Personal
         Get
-            _WirksamkeitWerPersonal = Personal.PersonallistePersonZuIdErmitteln(WirksamkeitWer, True)
+            If WirksamkeitWer.HasValue OrElse _WirksamkeitWerPersonal Is Nothing OrElse _WirksamkeitWerPersonal.Id > 0 Then _WirksamkeitWerPersonal = Personal.PersonallistePersonZuIdErmitteln(WirksamkeitWer, True)
             Return _WirksamkeitWerPersonal
         End Get
         Set(value As Personal)
@@ -392,7 +391,7 @@ Public Class GefaehrdungsZeile
                         Teilbereich = IstDBNull(dr(dr.Table.Columns(i).ColumnName), "")
                     Case "Risiko"
                         Risiko = IstDBNull(dr(dr.Table.Columns(i).ColumnName), "")
-                    Case "RisikoBewertungsmethode"
+                    Case "RisikoBewertungsmethode", "RisikoBewertungsmethodeCode"
                         RisikoBewertungsmethodeCode = IstDBNull(dr(dr.Table.Columns(i).ColumnName), 0)
                     Case "Gefaehrdung"
                         Gefaehrdung = IstDBNull(dr(dr.Table.Columns(i).ColumnName), "")
@@ -427,9 +426,9 @@ Public Class GefaehrdungsZeile
                     Case "MarkierungCode"
                         MarkierungCode = IstDBNull(dr(dr.Table.Columns(i).ColumnName), 0)
                     Case "Kommentar"
-                        Kommentar = IstDBNull(dr(dr.Table.Columns(i).ColumnName), 0)
+                        Kommentar = IstDBNull(dr(dr.Table.Columns(i).ColumnName), "")
                     Case "Notiz"
-                        Notiz = IstDBNull(dr(dr.Table.Columns(i).ColumnName), 0)
+                        Notiz = IstDBNull(dr(dr.Table.Columns(i).ColumnName), "")
                     Case "BearbeitungsstatusCode"
                         BearbeitungsstatusCode = IstDBNull(dr(dr.Table.Columns(i).ColumnName), 0)
                     Case "ErstelltAm"
@@ -476,6 +475,7 @@ Public Class GefaehrdungsZeile
             SchutzmassnahmenTEXT = katalogzeile.SchutzmassnahmenTEXT
             Infotexte = katalogzeile.Infotexte
             InfotexteTEXT = katalogzeile.InfotexteTEXT
+            rv.Success = True
 
         Catch ex As Exception
             NLogger.Log.Error(ex)
@@ -1265,6 +1265,7 @@ Public Class GefaehrdungsZeile
                     End If
                 End While
                 gruppeninhalt = StringZuschneiden(inhalt, "<GEFAEHRDUNGSDOKUMENTE>", "</GEFAEHRDUNGSDOKUMENTE>", True, False, True).Trim
+                Dim bilderfehler As Integer = gruppenzaehler
                 gruppenzaehler = 0
                 While gruppeninhalt.Length > 0
                     If gruppenzaehler >= maxgruppen Then Exit While ' schutz vor Endlosschleife
@@ -1278,9 +1279,9 @@ Public Class GefaehrdungsZeile
 
                 ' Failed attachments do not make the import fail. rv is still successful, and only
                 ' its message carries the count.
-                If gruppenzaehler > 0 Then
+                If gruppenzaehler + bilderfehler > 0 Then
                     ' Es sind Records, die nicht importiert werden konnten vorhanden.
-                    rv.SetValues(True, "Abgeschlossen mit " & gruppenzaehler.ToString & " Fehler(n)")
+                    rv.SetValues(True, "Abgeschlossen mit " & (gruppenzaehler + bilderfehler).ToString & " Fehler(n)")
                 Else
                     rv.SetValues(True, Nothing)
                 End If
@@ -1369,6 +1370,10 @@ Public Class GefaehrdungsZeile
             End If
             temp.AppendLine(StringZusammenfuegen(Me.IstBasiszeile, "<ISTBASISZEILE>", "</ISTBASISZEILE>"))
             temp.AppendLine(StringZusammenfuegen(Me.IstAusgeblendet, "<ISTAUSGEBLENDET>", "</ISTAUSGEBLENDET>"))
+            If AktuellerBetriebsmodus = Betriebsmodus.Redaktion Then
+                temp.AppendLine(StringZusammenfuegen(Me.MarkierungCode.ToString, "<MARKIERUNGCODE>", "</MARKIERUNGCODE>"))
+                temp.AppendLine(StringZusammenfuegen(Me.Kommentar, "<KOMMENTAR>", "</KOMMENTAR>"))
+            End If
             ' Notiz und Bearbeitungsstatus abweichend, da nur außerhalb der Redaktion verwendet
             If AktuellerBetriebsmodus <> Betriebsmodus.Redaktion Then
                 temp.AppendLine(StringZusammenfuegen(Me.Notiz, "<NOTIZ>", "</NOTIZ>"))
