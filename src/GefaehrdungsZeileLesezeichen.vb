@@ -76,7 +76,7 @@ Public Class GefaehrdungsZeileLesezeichen
         Try
             ' Inner joins mean a bookmark whose row, assessment or organisation unit no longer
             ' exists returns no row. It is then reported as not found.
-            Using command As New SqlCommand("SELECT gzl.*, oe.Id AS OrgId, OrgIdUnternehmen FROM GefaehrdungsZeileLesezeichen AS gzl INNER JOIN GefaehrdungsZeile AS gz ON gzl.GefaehrdungsZeileId = gz.id INNER JOIN GefaehrdungsBeurteilung GB ON gz.GefaehrdungsbeurteilungId = gb.id INNER JOIN OrganisationsEinheit OE ON gb.OrgId = oe.id WHERE Id = @Id", CurrentConnection)
+            Using command As New SqlCommand("SELECT gzl.*, oe.Id AS OrgId, OrgIdUnternehmen FROM GefaehrdungsZeileLesezeichen AS gzl INNER JOIN GefaehrdungsZeile AS gz ON gzl.GefaehrdungsZeileId = gz.id INNER JOIN GefaehrdungsBeurteilung GB ON gz.GefaehrdungsbeurteilungId = gb.id INNER JOIN OrganisationsEinheit OE ON gb.OrgId = oe.id WHERE gzl.Id = @Id", CurrentConnection)
                 command.Parameters.AddWithValue("@Id", id)
                 Dim table = New DataTable()
                 Dim adapter = New SqlDataAdapter(command)
@@ -111,7 +111,8 @@ Public Class GefaehrdungsZeileLesezeichen
         ' neither insert nor update runs and the error text from the catch is returned.
         Dim lesezeichenAnzahlAufZeile As Integer = -1
         Try
-            Using command As New SqlCommand("SELECT COUNT(*) As Anzahl FROM GefaehrdungsZeileLesezeichen WHERE GefaehrdungsZeileId = @GefaehrdungsZeileId AND LesezeichenTypId = @LesezeichenTypId and BenutzerId = @BenutzerId", CurrentConnection)
+            Using command As New SqlCommand("SELECT COUNT(*) As Anzahl FROM GefaehrdungsZeileLesezeichen WHERE GefaehrdungsZeileId = @GefaehrdungsZeileId AND LesezeichenTypId = @LesezeichenTypId and BenutzerId = @BenutzerId AND Id <> @Id", CurrentConnection)
+                command.Parameters.AddWithValue("@Id", Id)
                 command.Parameters.AddWithValue("@GefaehrdungsZeileId", GefaehrdungsZeileId)
                 command.Parameters.AddWithValue("@LesezeichenTypId", LesezeichenTypId)
                 command.Parameters.AddWithValue("@BenutzerId", BenutzerId)
@@ -190,6 +191,7 @@ Public Class GefaehrdungsZeileLesezeichen
                             command.Parameters.AddWithValue("@BenutzerId", BenutzerId)
                             command.Parameters.AddWithValue("@ErstelltDurchBenutzerId", IstDBNull(currentUserId, DBNull.Value))
                             command.Parameters.AddWithValue("@GeaendertDurchBenutzerId", IstDBNull(currentUserId, DBNull.Value))
+                            command.Parameters.AddWithValue("@LoginAm", DBNull.Value)
 
                             DebugPrintSqlQuery(command)
                             ' With OUTPUT, an UPDATE that matches no row returns no result, so
