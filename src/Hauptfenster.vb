@@ -119,7 +119,7 @@ Public Class Hauptfenster
                     BereichDashboard1.Visible = True
                     BereichExtras1.Visible = False
                     BereichHilfe1.Visible = False
-                    BereichKataloge1.BringToFront()
+                    BereichDashboard1.BringToFront()
                     HighlightMenuItem(Me.MiDashboard)
                     'Wizard ausblenden
                     If Globales.Wizard IsNot Nothing Then Globales.Wizard.Visible = False
@@ -783,11 +783,11 @@ Public Class Hauptfenster
         ' MsHauptmenue throws InvalidCastException here.
         For Each mnItem As ToolStripMenuItem In Me.MsHauptmenue.Items
             If mnItem.Enabled Then
-                mnItem.Font = New Font(mnItem.Font, AngewendetesFarbschema.HauptmenueAktivierbar.Schriftformat)
+                SchriftstilSetzen(mnItem, AngewendetesFarbschema.HauptmenueAktivierbar.Schriftformat)
                 mnItem.BackColor = AngewendetesFarbschema.HauptmenueAktivierbar.Hintergrund
                 mnItem.ForeColor = AngewendetesFarbschema.HauptmenueAktivierbar.Vordergrund
             Else
-                mnItem.Font = New Font(mnItem.Font, AngewendetesFarbschema.HauptmenueInaktiv.Schriftformat)
+                SchriftstilSetzen(mnItem, AngewendetesFarbschema.HauptmenueInaktiv.Schriftformat)
                 mnItem.BackColor = AngewendetesFarbschema.HauptmenueInaktiv.Hintergrund
                 mnItem.ForeColor = AngewendetesFarbschema.HauptmenueInaktiv.Vordergrund
             End If
@@ -795,11 +795,20 @@ Public Class Hauptfenster
 
         ' Overwrites the enabled or disabled style just set for the chosen item. MenuItem must not
         ' be Nothing.
-        MenuItem.Font = New Font(MenuItem.Font, AngewendetesFarbschema.HauptmenueAusgewaehlt.Schriftformat)
+        SchriftstilSetzen(MenuItem, AngewendetesFarbschema.HauptmenueAusgewaehlt.Schriftformat)
         MenuItem.BackColor = AngewendetesFarbschema.HauptmenueAusgewaehlt.Hintergrund
         MenuItem.ForeColor = AngewendetesFarbschema.HauptmenueAusgewaehlt.Vordergrund
         'Layout-Engine wieder anwerfen
         Me.ResumeLayout()
+    End Sub
+
+    Private Sub SchriftstilSetzen(item As ToolStripMenuItem, stil As FontStyle)
+        Dim alteSchrift As Font = item.Font
+        If alteSchrift.Style = stil Then Return
+        item.Font = New Font(alteSchrift, stil)
+        If alteSchrift IsNot Me.MsHauptmenue.Font AndAlso alteSchrift IsNot Control.DefaultFont Then
+            alteSchrift.Dispose()
+        End If
     End Sub
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
@@ -897,10 +906,11 @@ Public Class Hauptfenster
         NLogger.Log.Trace("")
         Dim datenOk As ReturnValue = Me.DatenGeaendert("")
         ' The close is cancelled for Abbrechen (Nothing) and for a failed save or reload (True).
-        ' The lock prompt below is still reached when Cancel is already set here.
+        ' The lock prompt below is skipped when Cancel is set here.
         If Not datenOk.Success.HasValue OrElse datenOk.Success.Value Then
             'Entweder Speichern fehlgeschlagen oder Nutzer hat Schließen abgebrochen
             e.Cancel = True
+            Exit Sub
         End If
 
         If ProgrammVerwaltung.ProduktFassung = Globales.ProduktFassung.Netzwerk AndAlso
