@@ -24,9 +24,30 @@ Public Class HinweisC1_Chat
         Dim result As String = ""
 
         Dim optionList As New List(Of String)
-        optionList.Add("OK")
+        Select Case (style And CType(7, MsgBoxStyle))
+            Case MsgBoxStyle.OkCancel
+                optionList.Add("OK")
+                optionList.Add("Cancel")
+            Case MsgBoxStyle.AbortRetryIgnore
+                optionList.Add("Abort")
+                optionList.Add("Retry")
+                optionList.Add("Ignore")
+            Case MsgBoxStyle.YesNoCancel
+                optionList.Add("Yes")
+                optionList.Add("No")
+                optionList.Add("Cancel")
+            Case MsgBoxStyle.YesNo
+                optionList.Add("Yes")
+                optionList.Add("No")
+            Case MsgBoxStyle.RetryCancel
+                optionList.Add("Retry")
+                optionList.Add("Cancel")
+            Case Else
+                optionList.Add("OK")
+        End Select
+        Dim cancelValue As String = If(optionList.Contains("Cancel"), "Cancel", "")
 
-        Using AuswahlDialog As HinweisC1_Chat = New HinweisC1_Chat(messageText, optionList, "OK", "", windowTitle)
+        Using AuswahlDialog As HinweisC1_Chat = New HinweisC1_Chat(messageText, optionList, optionList(0), cancelValue, windowTitle)
             AuswahlDialog.ShowDialog()
             result = AuswahlDialog.SelectedOption
         End Using
@@ -119,8 +140,8 @@ Public Class HinweisC1_Chat
 
             AllButtonsWidth += MessageBoxButtonPanel.Width
 
-            ' The property is read only here, during construction, so the buttons dock by the
-            ' value it holds at that moment.
+            ' The property is read here and again when the dialog loads, so a value set after
+            ' construction still decides how the buttons dock.
             If Me.ButtonsAlignedLeft = True Then
                 MessageBoxButtonPanel.Dock = DockStyle.Left
             Else
@@ -168,10 +189,11 @@ Public Class HinweisC1_Chat
                     Next
                 End If
             Next
+            AllButtonsWidth = optionList.Count * (LargestButtonWidth + ButtonMargin) + Me.pnlOptionButtons.Padding.Horizontal
         End If
 
-        If Me.Width < AllButtonsWidth Then
-            Me.Width = AllButtonsWidth
+        If Me.ClientSize.Width < AllButtonsWidth Then
+            Me.ClientSize = New System.Drawing.Size(AllButtonsWidth, Me.ClientSize.Height)
         End If
 
         ' The dialog cannot be shrunk below its size after the buttons were laid out.
@@ -297,6 +319,12 @@ Public Class HinweisC1_Chat
 
         Dim h As Integer = Me.Height
         Dim pnlh As Integer = lblMessage.Height + lblMessage.Top + (pnlOptionButtons.Top - pnlOptionButtons.Height)
+
+        For Each control As Control In Me.pnlOptionButtons.Controls
+            If control.GetType Is GetType(System.Windows.Forms.Panel) Then
+                control.Dock = If(Me.ButtonsAlignedLeft, DockStyle.Left, DockStyle.Right)
+            End If
+        Next
 
     End Sub
 
