@@ -11,7 +11,7 @@ Public Class HinweisC1_Suche
 
     Public Shared Function SingleUse(ByVal messageText As String, ByVal optionList As List(Of String), Optional ByVal defaultOption As String = "", Optional ByVal defaultCancelValue As String = "", Optional ByVal windowTitle As String = "") As String
         Dim result As String = ""
-        Using msgB As New HinweisC1_Chat(messageText, optionList, defaultOption, defaultCancelValue, windowTitle)
+        Using msgB As New HinweisC1_Suche(messageText, optionList, defaultOption, defaultCancelValue, windowTitle)
             msgB.ShowDialog()
             result = msgB.SelectedOption
         End Using
@@ -22,7 +22,7 @@ Public Class HinweisC1_Suche
         Dim messageHtmlText As String = messageText
         Dim optionList As List(Of String) = New List(Of String)
         optionList.Add("OK")
-        Using msgB As New HinweisC1_Chat(messageHtmlText, optionList, "OK", "", windowTitle)
+        Using msgB As New HinweisC1_Suche(messageHtmlText, optionList, "OK", "", windowTitle)
             msgB.ShowDialog()
             result = msgB.SelectedOption
         End Using
@@ -30,10 +30,10 @@ Public Class HinweisC1_Suche
     End Function
     Public Shared Function SingleUse() As String
         Dim result As String = ""
-        Dim messageHtmlText As String = HinweisC1_Chat.lblMessage.Text
+        Dim messageHtmlText As String = HinweisC1_Suche.lblMessage.Text
         Dim optionList As List(Of String) = New List(Of String)
         optionList.Add("OK")
-        Using msgB As New HinweisC1_Chat(messageHtmlText, optionList, "OK", "", HinweisC1_Chat.Text)
+        Using msgB As New HinweisC1_Suche(messageHtmlText, optionList, "OK", "", HinweisC1_Suche.Text)
             msgB.ShowDialog()
             result = msgB.SelectedOption
         End Using
@@ -88,8 +88,8 @@ Public Class HinweisC1_Suche
             ' to the final maximum. For example, buttons 75 and 120 give panels 85 and 130, and
             ' both end up at 130.
             Dim pnl As New Panel With {.Height = ButtonHeight, .Width = longestButtonWidth + margin}
-            ' Sums the running maximums rather than the final one, so 85 + 130 = 215 is the lower
-            ' bound used for the form width.
+            ' Sums the running maximums here; after the loop the total is recomputed from the
+            ' final maximum and the panel padding before it sets the form width.
             sumOfLongestWidths += pnl.Width
 
             If ButtonsAlignedLeft Then
@@ -131,7 +131,8 @@ Public Class HinweisC1_Suche
                 End If
             Next
         End If
-        If Me.Width < sumOfLongestWidths Then Me.Width = sumOfLongestWidths
+        If longestButtonWidth > 0 Then sumOfLongestWidths = optionList.Count * (longestButtonWidth + margin) + pnlOptionButtons.Padding.Horizontal
+        If Me.ClientSize.Width < sumOfLongestWidths Then Me.ClientSize = New Size(sumOfLongestWidths, Me.ClientSize.Height)
         ' Fixes the current size as the minimum, so the buttons cannot be squeezed by shrinking
         ' the window.
         Me.MinimumSize = New Size(Me.Width, Me.Height) ' Do not allow the height to go below the original
