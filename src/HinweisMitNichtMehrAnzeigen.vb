@@ -9,7 +9,7 @@ Public Class HinweisMitNichtMehrAnzeigen
         Me.StartPosition = FormStartPosition.CenterParent
 
         Me.TopMost = True
-        Me.Text = windowTitle
+        If Not String.IsNullOrEmpty(windowTitle) Then Me.Text = windowTitle
 
         Me.DialogName = EindeutigerDialogName
 
