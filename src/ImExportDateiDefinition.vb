@@ -120,6 +120,7 @@ Public Class ImExportDateiDefinition
                 Me.VersionVorhanden = aktuelleVersion.VersionsNummer
             End If
             Me.VersionNeu = "-"
+            Me.ObjektTyp = ImExport.ImExportObjektTyp.Katalog
         Catch ex As Exception
             NLogger.Log.Error(ex)
         End Try
