@@ -250,9 +250,10 @@ Public Class InhalteAnsicht
 
 
     AddHandler Me.FormClosing, Sub(sender As Object, e As FormClosingEventArgs)
-                                 ' Closing is always cancelled and the form is only hidden, so the
-                                 ' same instance and its handlers are reused. Escape and the
+                                 ' Closing by the user is cancelled and the form is only hidden, so
+                                 ' the same instance and its handlers are reused. Escape and the
                                  ' deactivation check both end here.
+                                 If e.CloseReason <> CloseReason.UserClosing Then Return
                                  e.Cancel = True
                                  ' Hide comes before IstSichtbar is cleared. The VisibleChanged
                                  ' raised by hiding then still sees True and does not reload.
