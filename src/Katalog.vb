@@ -309,7 +309,7 @@ Public Class Katalog
                                                                 @GesperrtAm,
                                                                 @GesperrtDurchBenutzerId)", DatabaseConnectionManager.CurrentConnection)
                     cmd.Parameters.AddWithValue("@KatalogTypCode", KatalogTypCode)
-                    cmd.Parameters.AddWithValue("@BrancheCode", BrancheCode)
+                    cmd.Parameters.AddWithValue("@BrancheCode", IstDBNull(BrancheCode, DBNull.Value))
                     cmd.Parameters.AddWithValue("@KatalogThema", KatalogThema)
                     cmd.Parameters.AddWithValue("@Uuid", Uuid)
                     cmd.Parameters.AddWithValue("@Bezeichnung", Bezeichnung)
@@ -351,7 +351,7 @@ Public Class Katalog
                                                             OUTPUT INSERTED.GeaendertAm
                                                             WHERE Id = @Id", DatabaseConnectionManager.CurrentConnection)
                         cmd.Parameters.AddWithValue("@KatalogTypCode", KatalogTypCode)
-                        cmd.Parameters.AddWithValue("@BrancheCode", BrancheCode)
+                        cmd.Parameters.AddWithValue("@BrancheCode", IstDBNull(BrancheCode, DBNull.Value))
                         cmd.Parameters.AddWithValue("@KatalogThema", KatalogThema)
                         cmd.Parameters.AddWithValue("@Uuid", Uuid)
                         cmd.Parameters.AddWithValue("@Bezeichnung", Bezeichnung)
@@ -539,7 +539,7 @@ Public Class Katalog
                 KatalogThema = StringZuschneiden(subInput, "<KATALOGTHEMA>", "</KATALOGTHEMA>", True, , True).Trim
 
                 Dim BrancheString = StringZuschneiden(subInput, "<BRANCHE>", "</BRANCHE>", True, , True).Trim
-                If Not ([Enum].TryParse(Of Globales.KatalogTyp)(BrancheString, True, Branche) AndAlso [Enum].IsDefined(GetType(Globales.Branche), BrancheCode)) Then Branche = Globales.Branche.Keine
+                If Not ([Enum].TryParse(Of Globales.Branche)(BrancheString, True, Branche) AndAlso [Enum].IsDefined(GetType(Globales.Branche), BrancheCode)) Then Branche = Globales.Branche.Keine
 
                 ' In edit mode the imported catalogue is attributed to the current user as creator
                 ' and last editor.
@@ -932,7 +932,7 @@ Public Class Katalog
                                 dr.Item("Katalog_Bezeichnung") = kat.Bezeichnung
                                 dr.Item("Katalog_AktivStatusCode") = kat.AktivStatusCode
                                 dr.Item("Katalog_KatalogTypCode") = kat.KatalogTypCode
-                                dr.Item("Katalog_BrancheCode") = kat.BrancheCode
+                                dr.Item("Katalog_BrancheCode") = IstDBNull(kat.BrancheCode, DBNull.Value)
                                 dr.Item("Katalog_KatalogThema") = kat.KatalogThema
                                 dr.Item("Katalog_GesperrtAm") = IstDBNull(kat.GesperrtAm, DBNull.Value)
                                 dr.Item("Katalog_GesperrtDurchBenutzerId") = IstDBNull(kat.GesperrtDurchBenutzerId, DBNull.Value)
@@ -1005,7 +1005,7 @@ Public Class Katalog
     Public Shared Function DatenFiltern(suchbegriff As String)
         Dim dv As DataView
         Dim filter As String =
-                        "KatalogThema LIKE '%{0}%' OR
+                        "Katalog_KatalogThema LIKE '%{0}%' OR
                         Arbeitsbereich LIKE '%{0}%' OR 
                                 Arbeitsumgebung LIKE '%{0}%' OR
                                 Teilbereich LIKE '%{0}%' OR 
