@@ -857,6 +857,11 @@ Public Class KatalogBasisdaten
             ' Set whenever SpeichernInDB returned, whether or not it reported success. Not set
             ' when an exception occurred.
             DatenExternNeuLaden = True
+            If rc = True Then
+                DatenAendern(False)
+            Else
+                AuswahlDialog.SingleUse("Der Katalog konnte nicht gespeichert werden: " & rc.Message, MsgBoxStyle.Critical, "Speichern - Fehler")
+            End If
 
         Catch ex As Exception
             Log.Error(ex)
