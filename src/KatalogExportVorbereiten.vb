@@ -37,12 +37,12 @@ Public Class KatalogExportVorbereiten
         Log.Trace("")
         AddHandler BtnVersionsKommentareAktualisieren.Click, AddressOf VersionsKommentare_DatenLaden
         AddHandler BtnVersionsKommentareKopieren.Click, Sub()
-                                                             Clipboard.SetText(TxtVersionsKommentareAusgabe.Text, TextDataFormat.Text)
+                                                             If Not String.IsNullOrEmpty(TxtVersionsKommentareAusgabe.Text) Then Clipboard.SetText(TxtVersionsKommentareAusgabe.Text, TextDataFormat.Text)
                                                          End Sub
 
         AddHandler BtnExportPruefungAktualisieren.Click, AddressOf ExportPruefung_DatenLaden
         AddHandler BtnExportPruefungKopieren.Click, Sub()
-                                                        Clipboard.SetText(TxtExportPruefungAusgabe.Text, TextDataFormat.Text)
+                                                        If Not String.IsNullOrEmpty(TxtExportPruefungAusgabe.Text) Then Clipboard.SetText(TxtExportPruefungAusgabe.Text, TextDataFormat.Text)
                                                     End Sub
         ' Only the tab selected at first show is loaded. The other tab stays empty until its
         ' Aktualisieren button is clicked.
