@@ -634,7 +634,7 @@ Public Class KatalogListe
                 Try
                     ' With no versions FirstOrDefault returns Nothing, and the exception sends
                     ' control to the fallback below.
-                    lVersionsNummer = (From v In lKatalog.KatalogVersionen Order By v.VersionsNummer Descending).FirstOrDefault.VersionsNummer
+                    lVersionsNummer = (From v In lKatalog.KatalogVersionen Order By Val(v.VersionsNummer) Descending).FirstOrDefault.VersionsNummer
                 Catch ex As Exception
                     lVersionsNummer = If(lKatalog.KatalogVersionAktuell Is Nothing, "0", lKatalog.KatalogVersionAktuell.VersionsNummer)
                 End Try
@@ -750,7 +750,7 @@ Public Class KatalogListe
                 Dim lNeueVersionsnummer As Integer = 0
                 Dim lVersionsNummer As String = ""
                 Try
-                    lVersionsNummer = (From v In lKatalogVersionKopie.Katalog.KatalogVersionen Order By v.VersionsNummer Descending).FirstOrDefault.VersionsNummer
+                    lVersionsNummer = (From v In lKatalogVersionKopie.Katalog.KatalogVersionen Order By Val(v.VersionsNummer) Descending).FirstOrDefault.VersionsNummer
                 Catch ex As Exception
                     ' If the catalogue's versions cannot be read, the copy's own number is used. A
                     ' source numbered 2 then gives 3.
