@@ -306,7 +306,7 @@ Public Class KatalogSucheFormular
                 ' If placement fails, maximising still gives a usable window.
                 Me.WindowState = FormWindowState.Maximized
             Catch ex2 As Exception
-                NLogger.Log.Error(ex)
+                NLogger.Log.Error(ex2)
             End Try
 
         End Try
@@ -794,6 +794,7 @@ Die ALLEVAN haftet, gleich aus welchem Rechtsgrund, im Rahmen der gesetzlichen B
 Möchten Sie damit fortfahren?", New List(Of String) From {"Ja", "Abbrechen"}, "Ja", "Abbrechen", "KI-Suche starten?")
                     kiHinweis.ShowDialog()
                     Dim auswahl = kiHinweis.SelectedOption
+                    kiHinweis.Dispose()
 
                     Select Case auswahl
                         Case "Abbrechen"
@@ -835,6 +836,7 @@ Möchten Sie damit fortfahren?", New List(Of String) From {"Ja", "Abbrechen"}, "
             .SuchText = KiLetzterSuchtext
         }
         feedback.ShowDialog()
+        feedback.Dispose()
     End Sub
 
 #End Region
