@@ -35,7 +35,7 @@ Public Class KatalogZeile
     Public Property Markierung As Globales.Markierung
         Get
             Dim value As Globales.Markierung = Globales.Markierung.Keine
-            Dim result As Boolean = [Enum].TryParse(Of Globales.KatalogTyp)(Me.MarkierungCode.ToString(), value)
+            Dim result As Boolean = [Enum].TryParse(Of Globales.Markierung)(Me.MarkierungCode.ToString(), value)
             Return If(result, CType(value, Globales.Markierung), Globales.Markierung.Keine)
         End Get
         Set(ByVal value As Globales.Markierung)
