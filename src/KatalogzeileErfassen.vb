@@ -162,6 +162,7 @@ Public Class KatalogzeileErfassen
                                                    ' unsaved edits and the dirty flag intact.
                                                    e.Cancel = True
                                            End Select
+                                           optionen.Dispose()
                                        Else
                                            ' Anzeigemodus abprüfen und ggf. beim verlassen des Dialoges den Fokus ausstelln, dass der Dialog aufgehoben
                                            If AktuellerAnzeigemodus = Globales.Bearbeitungsmodus.Anzeigen Then
@@ -180,9 +181,9 @@ Public Class KatalogzeileErfassen
     Private ReadOnly Property IstBeschreibbar As Boolean
         Get
             Dim result As Boolean = True
-            ' Writing is allowed only when the permission is not below Lesen and the form is not
+            ' Writing is allowed only when the permission is above Lesen and the form is not
             ' in Anzeigen mode.
-            If AktuellerBenutzer.Berechtigung < Benutzerberechtigung.Lesen Then result = False Else result = True
+            If AktuellerBenutzer.Berechtigung <= Benutzerberechtigung.Lesen Then result = False Else result = True
             If AktuellerAnzeigemodus = Globales.Bearbeitungsmodus.Anzeigen Then result = False
             Return result
         End Get
