@@ -513,6 +513,7 @@ Public Module KiApi
                         End Using
                     Else
                         NLogger.Log.Debug($"Request failed. Status Code: {response.StatusCode}")
+                        response.EnsureSuccessStatusCode()
                     End If
 
                     'response history hinzufügen
