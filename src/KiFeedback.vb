@@ -55,10 +55,11 @@ Public Class KiFeedback
         'Handler für Buttons
         AddHandler Me.BtnSpeichern.Click,
             Sub()
-                Call DatensatzSpeichern()
                 ' The send runs before the result is set, because setting the result closes a
                 ' modal dialog.
-                Me.DialogResult = DialogResult.OK
+                If DatensatzSpeichern().Success.GetValueOrDefault Then
+                    Me.DialogResult = DialogResult.OK
+                End If
             End Sub
 
         'Handler für Eingabeänderungen
@@ -157,8 +158,10 @@ Public Class KiFeedback
             Else
                 Call AuswahlDialog.SingleUse("Das Feedback konnte nicht gesendet werden! " & vbNewLine & RV.Message, MsgBoxStyle.Exclamation, "Fehler")
             End If
+            ReVal = RV
         Catch ex As Exception
             NLogger.Log.Error(ex)
+            Call AuswahlDialog.SingleUse("Das Feedback konnte nicht gesendet werden! " & vbNewLine & ex.Message, MsgBoxStyle.Exclamation, "Fehler")
         End Try
 
         Return ReVal
