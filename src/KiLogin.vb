@@ -61,9 +61,10 @@ Public Class KiLogin
         AddHandler BtnLoginMitDefaultPW.Click, Sub()
                                                    TxtBenutzername.Text = "BENUTZER_PLATZHALTER"
                                                    TxtPasswort.Text = "PASSWORT_PLATZHALTER"
-                                                   LoginAusführen()
-                                                   Me.SendToBack()
-                                                   Me.Enabled = False
+                                                   If LoginAusführen().Success Then
+                                                       Me.SendToBack()
+                                                       Me.Enabled = False
+                                                   End If
                                                End Sub
         AddHandler BtnLoginMitOfflineDummy.Click, Sub()
                                                       LoginOfflineDummyVerwenden = True
