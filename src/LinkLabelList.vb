@@ -44,7 +44,12 @@ Public Class LinkLabelList
         Dim x As Integer = Padding.Left
         Try
             LinkListSortieren()
+            Dim alteLinks As LinkLabel() = Controls.OfType(Of LinkLabel)().ToArray()
             Controls.Clear()
+            For Each alterLink As LinkLabel In alteLinks
+                RemoveHandler alterLink.LinkClicked, AddressOf LinkLabel_Geklickt
+                alterLink.Dispose()
+            Next
             For Each eintrag As LLink In Elemente
                 Dim Link As New LinkLabel With {
                     .Text = eintrag.Bezeichnung,
