@@ -35,10 +35,10 @@ Public Class MusterExportVorbereiten
         NLogger.Log.Trace("")
         AddHandler BtnVersionsKommentareAktualisieren.Click, AddressOf VersionsKommentare_DatenLaden
         ' Clipboard.SetText throws on an empty string, as before any report has loaded.
-        AddHandler BtnVersionsKommentareKopieren.Click, Sub() Clipboard.SetText(TxtVersionsKommentareAusgabe.Text, TextDataFormat.Text)
+        AddHandler BtnVersionsKommentareKopieren.Click, Sub() If Not String.IsNullOrEmpty(TxtVersionsKommentareAusgabe.Text) Then Clipboard.SetText(TxtVersionsKommentareAusgabe.Text, TextDataFormat.Text)
 
         AddHandler BtnExportPruefungAktualisieren.Click, AddressOf ExportPruefung_DatenLaden
-        AddHandler BtnExportPruefungKopieren.Click, Sub() Clipboard.SetText(TxtExportPruefungAusgabe.Text, TextDataFormat.Text)
+        AddHandler BtnExportPruefungKopieren.Click, Sub() If Not String.IsNullOrEmpty(TxtExportPruefungAusgabe.Text) Then Clipboard.SetText(TxtExportPruefungAusgabe.Text, TextDataFormat.Text)
 
         ' Only the tab selected at first display is loaded; the other stays empty until its
         ' Aktualisieren button is clicked.
