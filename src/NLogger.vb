@@ -61,8 +61,9 @@ Public Class NLogger
                         NLog.LogManager.Configuration.AddTarget(fileTarget)
                     End If
                     Dim fileRule As New NLog.Config.LoggingRule With {.LoggerNamePattern = "*"}
-                    ' Debug is not among these levels, so Debug messages do not reach this rule.
+                    ' Every level from Trace to Fatal reaches this rule.
                     fileRule.EnableLoggingForLevel(NLog.LogLevel.Trace)
+                    fileRule.EnableLoggingForLevel(NLog.LogLevel.Debug)
                     fileRule.EnableLoggingForLevel(NLog.LogLevel.Info)
                     fileRule.EnableLoggingForLevel(NLog.LogLevel.Warn)
                     fileRule.EnableLoggingForLevel(NLog.LogLevel.Error)
