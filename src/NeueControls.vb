@@ -44,7 +44,13 @@ Public Class AllevanPanel
         AddHandler FarbschemaGewechselt, AddressOf FarbschemaAnwenden
     End Sub
 
-    Private Sub FarbschemaAnwenden()
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        ' FarbschemaAnwenden has the event's parameters; a relaxed AddressOf would remove nothing.
+        If disposing Then RemoveHandler FarbschemaGewechselt, AddressOf FarbschemaAnwenden
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private Sub FarbschemaAnwenden(Optional sender As Object = Nothing, Optional e As EventArgs = Nothing)
         Me.BackColor = AngewendetesFarbschema.Mengentexte.Hintergrund
         Me.ForeColor = AngewendetesFarbschema.Mengentexte.Vordergrund
     End Sub
@@ -186,7 +192,13 @@ Public Class AllevanPanelMitScrollbar
         AddHandler FarbschemaGewechselt, AddressOf FarbschemaAnwenden
     End Sub
 
-    Private Sub FarbschemaAnwenden()
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        ' FarbschemaAnwenden has the event's parameters; a relaxed AddressOf would remove nothing.
+        If disposing Then RemoveHandler FarbschemaGewechselt, AddressOf FarbschemaAnwenden
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private Sub FarbschemaAnwenden(Optional sender As Object = Nothing, Optional e As EventArgs = Nothing)
         Me.BackColor = AngewendetesFarbschema.Mengentexte.Hintergrund
         Me.ForeColor = AngewendetesFarbschema.Mengentexte.Vordergrund
     End Sub
@@ -195,7 +207,7 @@ End Class
 
 Friend Class NativeMethods
 
-    Friend Declare Function EnableScrollBar Lib "user32" (ByVal hWnd As Long, ByVal wSBflags As ScrollBarEnums.SBFlags, ByVal wArrows As ScrollBarEnums.SBArrows) As Boolean
+    Friend Declare Function EnableScrollBar Lib "user32" (ByVal hWnd As IntPtr, ByVal wSBflags As ScrollBarEnums.SBFlags, ByVal wArrows As ScrollBarEnums.SBArrows) As Boolean
 
-    Friend Declare Function ShowScrollBar Lib "user32" (ByVal hWnd As Long, ByVal wSBflags As ScrollBarEnums.SBFlags, ByVal show As Boolean) As Boolean
+    Friend Declare Function ShowScrollBar Lib "user32" (ByVal hWnd As IntPtr, ByVal wSBflags As ScrollBarEnums.SBFlags, ByVal show As Boolean) As Boolean
 End Class
