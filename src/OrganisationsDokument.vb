@@ -333,7 +333,7 @@ Public Class OrganisationsDokument
 
             If input.Trim <> "" Then
 
-                Dim inputDokument As String = StringZuschneiden(input, "<ORGANISATIONSSDOKUMENT>", "</ORGANISATIONSSDOKUMENT>", True, False, False).Trim
+                Dim inputDokument As String = StringZuschneiden(input, "<ORGANISATIONSDOKUMENT>", "</ORGANISATIONSDOKUMENT>", True, False, False).Trim
 
                 ' Values are trimmed, so leading and trailing whitespace does not survive a round
                 ' trip.
