@@ -510,6 +510,7 @@ Public Class PathInfo
                 End If
                 fName &= p.FileExtension
                 p.LoadPathFromString(PathInfo.GetSafeDirectoryName(p.PathWithoutFilename, ""))
+                p.IsVirtualDirectory = True
                 p = p.Append(fName)
             End If
             Return p.FullPath
