@@ -493,7 +493,7 @@ Public Class Personal
                     '--- Geschlecht auslesen
                     Dim geschlechtString As String = Globales.StringZuschneiden(spaltenString, "<GESCHLECHTID>", "</GESCHLECHTID>", True, False).Trim
                     If [Enum].TryParse(Of Globales.Geschlecht)(geschlechtString, True, Me.Geschlecht) = False OrElse
-                    [Enum].IsDefined(GetType(Globales.Geschlecht), Me.GeschlechtCode) = False Then
+                    [Enum].IsDefined(GetType(Globales.Geschlecht), Me.Geschlecht) = False Then
                         Me.Geschlecht = Globales.Geschlecht.Keines
                     End If
                     '--- Vorname auslesen
@@ -807,7 +807,8 @@ Public Class Personal
                     For Each dr As DataRow In DT.Rows
                         ' Each Id is looked up in the cached PersonalListe, not in the database,
                         ' so people added since the cache was last loaded are not found here.
-                        Liste.Add(PersonalListe.Where(Function(p) p.Id = Globales.IstDBNull(dr("PersonalId"), 0)).FirstOrDefault)
+                        Dim gefundenePerson As Personal = PersonalListe.Where(Function(p) p.Id = Globales.IstDBNull(dr("PersonalId"), 0)).FirstOrDefault
+                        If gefundenePerson IsNot Nothing Then Liste.Add(gefundenePerson)
                     Next
                     Liste = Liste.OrderBy(Function(p) p.DisplayMember).ToList
                     '***
