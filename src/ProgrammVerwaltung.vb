@@ -201,8 +201,9 @@ Public Class ProgrammVerwaltung
 
             Catch ex As Exception
 
-                ' After this error the count is still 0, so execution continues into the
-                ' empty-table branch below.
+                ' After this error the count is set to -1, so neither the insert nor the
+                ' already-initialised branch below runs.
+                anzahlEintraegeVorhanden = -1
                 returnValue.SetValues(False, "Es konnte nicht ermittelt werden, ob die Verwaltung in der DB bereits initialisiert wurde." & vbNewLine &
                                       ex.Message)
 
@@ -287,7 +288,7 @@ Public Class ProgrammVerwaltung
 
                 End Try
 
-            Else
+            ElseIf anzahlEintraegeVorhanden > 0 Then
 
                 ' Wenn schon ein Datensatz existiert, können wir hier kein neuen anlegen
                 returnValue.SetValues(False, "Die Verwaltung ist in der DB bereits initialisiert. Versuchen Sie die Verwaltung zuvor zu laden.")
