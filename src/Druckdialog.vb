@@ -506,6 +506,7 @@ Public Class Druckdialog
             '--------------------
             'Berichte festlegen
             'Liste mit dem bzw. den Berichten erzeugen
+            Berichte.ForEach(Sub(bericht) bericht.Dispose())
             Berichte.Clear()
             ' The list is cleared and refilled on every run. Each run therefore starts with a
             ' fresh report whose variable list is empty, and the variables below are not added

@@ -302,6 +302,7 @@ Public Class DruckdialogBeurteilungszeile
         Try
             ' Every call rebuilds the report list, so repeated clicks never accumulate reports or
             ' variables from an earlier run.
+            Berichte.ForEach(Sub(bericht) bericht.Dispose())
             Berichte.Clear()
             ' The only report; BerichteAusgeben outputs Berichte(0) and nothing else.
             Berichte.Add(New Report With {.ReportName = "GefaehrdungsZeile_A4quer.lst", .ReportTitel = "Gefährdungszeile", .MitDruckMenu = True, .Vorschau = True})

@@ -327,6 +327,7 @@ Public Class DruckdialogKatalog
         NLogger.Log.Trace("")
         Dim r As New ReturnValue(False, "")
         Try
+            Berichte.ForEach(Sub(bericht) bericht.Dispose())
             Berichte.Clear()
             ' The single report, its layout file and its title.
             Berichte.Add(New Report With {.ReportName = "Katalog_A4quer.lst", .ReportTitel = "Katalog", .MitDruckMenu = True, .Vorschau = True})

@@ -4,6 +4,7 @@ Imports System.Linq
 Imports combit.Reporting
 
 Public Class Report
+    Implements IDisposable
 
     '===========================================================================
     Public Property ReportName As String = ""
@@ -67,6 +68,11 @@ Public Class Report
         Catch ex As Exception
             NLogger.Log.Error(ex)
         End Try
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If LLReport IsNot Nothing Then LLReport.Dispose()
+        LLReport = Nothing
     End Sub
 
     Public Function DatenBinden(Optional reportDaten As DataTable = Nothing) As Boolean

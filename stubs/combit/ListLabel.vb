@@ -99,6 +99,8 @@ Namespace combit.Reporting
     End Class
 
     Public Class ListLabel
+        Implements IDisposable
+
         Public ReadOnly Property Core As New ListLabelCore
         Public ReadOnly Property Variables As New VariableCollection
         Public ReadOnly Property ExportOptions As New Dictionary(Of LlExportOption, String)
@@ -110,6 +112,12 @@ Namespace combit.Reporting
         Public Property AutoFileAlsoNew As Boolean
         Public Property AutoShowPrintOptions As Boolean
         Public Property AutoBoxType As LlBoxType
+
+        ''' <summary>No print job is held; the bound data and the variables are let go.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Variables.Clear()
+            DataSource = Nothing
+        End Sub
 
         Public Sub SetDataBinding(dataSource As Object, Optional dataMember As String = "")
             Me.DataSource = dataSource
