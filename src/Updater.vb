@@ -14,6 +14,7 @@ Public Class Updater
     Public Shared UpdateDateiDefinitionen As New List(Of UpdateDateiDefinition)
 
     Public Shared UpdatePruefStatus As ReturnValue = New ReturnValue(False, "")
+    Private Shared downloadFertigRegistriert As Boolean = False
     Public Shared UpdateReleaseNotes As ReturnValue = New ReturnValue(False, "")
 
     Public Shared ReadOnly Property urlUpdateInfo() As String
@@ -220,7 +221,7 @@ Public Class Updater
                                 typ = elementSplit(0).Trim
 
                                 For index = 1 To elementSplit.Length - 1
-                                    urlDatei &= elementSplit(index)
+                                    urlDatei &= If(index > 1, "=", "") & elementSplit(index)
                                 Next
                                 Dim updateDef As New UpdateDateiDefinition With {
                                     .KomponentenTyp = CType([Enum].Parse(GetType(UpdateKomponente), typ, True), UpdateKomponente),
@@ -322,8 +323,15 @@ Public Class Updater
                 For Each updateDateiDef In UpdateDateiDefinitionen
                     If updateDateiDef.Url.Trim <> "" AndAlso (updateDateiDef.Url.Trim.ToLower.StartsWith("http://") Or updateDateiDef.Url.Trim.ToLower.StartsWith("https://")) Then
                         NLogger.Log.Info("Datei herunterladen: " & updateDateiDef.Url.Trim)
-                        AddHandler Updater.DownloadFertig, AddressOf DownloadAbschliessen
-                        DownloadStarten(updateDateiDef.Url.Trim, IO.Path.GetTempPath)
+                        If Not downloadFertigRegistriert Then
+                            AddHandler Updater.DownloadFertig, AddressOf DownloadAbschliessen
+                            downloadFertigRegistriert = True
+                        End If
+                        Dim downloadErgebnis As ReturnValue = DownloadStarten(updateDateiDef.Url.Trim, IO.Path.GetTempPath)
+                        If downloadErgebnis.Success = False Then
+                            NLogger.Log.Info(downloadErgebnis.Message)
+                            returnValu.SetValues(False, "Fehler beim Starten des Downloads: " & downloadErgebnis.Message)
+                        End If
                     Else
                         anzahlFehlgeschlagen += 1
                     End If
