@@ -407,13 +407,14 @@ Public Class WizardForm
     End Sub
 
     ''' <summary>
-    ''' A close request while the form is visible is turned into Hide and cancelled, so the instance
-    ''' survives and SchrittAnzeigen can be called on it again. VisibleChanged still fires and
+    ''' A close request by the user while the form is visible is turned into Hide and cancelled, so
+    ''' the instance survives and SchrittAnzeigen can be called on it again. A close by the owner,
+    ''' an application exit or restart, or a shutdown goes ahead. VisibleChanged still fires and
     ''' restores the wizard menu entry. A close while hidden goes ahead. Only BtnOK_Click stores
     ''' ChkWizardNichtAnzeigen, so closing this way does not save the checkbox.
     ''' </summary>
     Private Sub WizardForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        If Me.Visible = True Then
+        If Me.Visible = True AndAlso e.CloseReason = CloseReason.UserClosing Then
             Me.Hide()
             e.Cancel = True
         End If
