@@ -194,11 +194,11 @@ Public Class Chatfenster_WebWrapper
     End Sub
 
     Private Sub Chatfenster_WebWrapper_FormClosing(sender As Object, e As System.ComponentModel.CancelEventArgs)
-        ' Closing a visible window only hides it, so the page and its session remain. When the
+        ' Closing a visible window by the user only hides it, so the page and its session remain. When the
         ' window is already hidden, closing goes ahead. Shown modal, the close is not cancelled:
         ' a modal dialog is hidden, not disposed, anyway, and a cancelled modal close leaves the
         ' other windows disabled under Mono.
-        If Visible Then
+        If Visible AndAlso DirectCast(e, FormClosingEventArgs).CloseReason = CloseReason.UserClosing Then
             Hide()
             e.Cancel = Not Modal
         End If
