@@ -20,13 +20,19 @@ Public Class AllevanC1SplitContainer
 
     Private Sub AddHandlers()
         AddHandler Globales.FarbschemaGewechselt, AddressOf FarbschemaAnwenden
+        AddHandler Me.Disposed, AddressOf HandlerEntfernen
+    End Sub
+
+    Private Sub HandlerEntfernen(sender As Object, e As EventArgs)
+        ' FarbschemaAnwenden has the event's parameters; a relaxed AddressOf would remove nothing.
+        RemoveHandler Globales.FarbschemaGewechselt, AddressOf FarbschemaAnwenden
     End Sub
 
     ''' <summary>
     ''' Runs once at construction and on each FarbschemaGewechselt. There is no paint hook, so the
     ''' colours only change at those times.
     ''' </summary>
-    Private Sub FarbschemaAnwenden()
+    Private Sub FarbschemaAnwenden(Optional sender As Object = Nothing, Optional e As EventArgs = Nothing)
 
         Me.BackColor = Globales.AngewendetesFarbschema.Mengentexte.Hintergrund
         Me.ForeColor = Globales.AngewendetesFarbschema.Mengentexte.Vordergrund
