@@ -22,15 +22,19 @@ Public Class BasisForm
 
     Private Sub AddHandlers()
         ' Each instance re-applies the colours whenever the global scheme changes.
-        AddHandler Globales.FarbschemaGewechselt, Sub()
-                                                      FarbschemaAnwenden()
-                                                  End Sub
+        AddHandler Globales.FarbschemaGewechselt, AddressOf FarbschemaAnwenden
+        AddHandler Me.Disposed, AddressOf HandlerEntfernen
 
+    End Sub
+
+    Private Sub HandlerEntfernen(sender As Object, e As EventArgs)
+        ' FarbschemaAnwenden has the event's parameters; a relaxed AddressOf would remove nothing.
+        RemoveHandler Globales.FarbschemaGewechselt, AddressOf FarbschemaAnwenden
     End Sub
     ''' <summary>
     ''' Es müssen bereits alle Elemente bestückt sein
     ''' </summary>
-    Private Sub FarbschemaAnwenden()
+    Private Sub FarbschemaAnwenden(Optional sender As Object = Nothing, Optional e As EventArgs = Nothing)
 
 
         ' There is no exception handling here, so a failure leaves the constructor.
