@@ -23,9 +23,14 @@ Public Class Basiselement
     Private Sub AddHandlers()
 #Region "Globale Events"
         ' Every instance re-applies its colours whenever Globales.FarbschemaGewechselt is raised.
-        AddHandler Globales.FarbschemaGewechselt, Sub(a, b) Me.FarbschemaAnwenden()
+        AddHandler Globales.FarbschemaGewechselt, AddressOf BeiFarbschemaWechsel
+        AddHandler Me.Disposed, Sub(a, b) RemoveHandler Globales.FarbschemaGewechselt, AddressOf BeiFarbschemaWechsel
 #End Region
 
+    End Sub
+
+    Private Sub BeiFarbschemaWechsel(sender As Object, e As EventArgs)
+        Me.FarbschemaAnwenden()
     End Sub
 
     ''' <summary>
