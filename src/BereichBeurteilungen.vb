@@ -529,11 +529,11 @@ Partial Public Class BereichBeurteilungen
         AddHandler FilterDialog.FilterGeaendert, Sub(sender As Object, e As BeurteilungInhalteFilter.FilterAnzeigeGeaendertEventArgs)
                                                      ' IstGefiltert True means the dialog asked for a
                                                      ' reset, so the panel filter is cleared. Otherwise
-                                                     ' the panel's collapsed state follows
-                                                     ' IstEingeblendet.
+                                                     ' a shown panel (IstEingeblendet) is hidden and a
+                                                     ' hidden one shown.
                                                      If e.IstGefiltert Then 'Filter wurde zurückgesetzt
                                                          Filter.FilterZuruecksetzen()
-                                                     ElseIf Not e.IstEingeblendet Then
+                                                     ElseIf e.IstEingeblendet Then
                                                          PnlFilter.Collapsed = True
                                                      Else
                                                          PnlFilter.Collapsed = False
@@ -5422,8 +5422,7 @@ fertig:
             .Location = New Point(X, Y)
 
             .IstGefiltert = Filter.IstGefiltert
-            ' Passes the panel's collapse state, the same value that is stored in FilterAnzeigen.
-            .IstEingeblendet = PnlFilter.Collapsed
+            .IstEingeblendet = Not PnlFilter.Collapsed
 
             ' Shown modeless, so this handler returns at once.
             .Show()
