@@ -65,22 +65,23 @@ Public Class KatalogTests
                                 End Sub)
     End Sub
 
-    ' C2: Katalog anlegen, ändern, sperren und löschen.
+    ' C2: Katalog anlegen, ändern, sperren und löschen; ein Katalog ohne Branche wird auch gespeichert.
     <Fact>
     Public Sub KatalogAnlegenSperrenLoeschen()
-        Dim kat As New Katalog With {.Bezeichnung = "Brandschutz", .KatalogThema = "Feuer", .KatalogTypCode = 4, .BrancheCode = Globales.Branche.Keine,
-                                     .AktivStatus = Globales.AktivStatus.Neu}
+        Dim kat As New Katalog With {.Bezeichnung = "Brandschutz", .KatalogThema = "Feuer", .KatalogTypCode = 4, .AktivStatus = Globales.AktivStatus.Neu}
         Assert.True(kat.SpeichernInDB().ToBoolean)
         kat.Bezeichnung = "Brandschutz neu"
         Assert.True(kat.Sperren().ToBoolean)
         Dim geladen As New Katalog(kat.Id)
         Assert.Equal("Brandschutz neu", geladen.Bezeichnung)
         Assert.Equal(Globales.AktuellerBenutzer.Id, geladen.GesperrtDurchBenutzerId)
+        Assert.Null(geladen.BrancheCode)
         Assert.True(geladen.LoeschenInDB().ToBoolean)
         Assert.DoesNotContain(Katalog.ListeLadenAusDB(), Function(k) k.Id = kat.Id)
     End Sub
 
-    ' C3: neue Version, Kopie mit Zeilen; eine Version ohne Katalog wird nicht gespeichert.
+    ' C3: neue Version, Kopie mit Zeilen; eine Version ohne Katalog wird nicht gespeichert. "Neue Version" in der
+    ' Liste schlägt die Nummer nach der höchsten vor (nach 2 und 10 die 11).
     <Fact>
     Public Sub VersionAnlegenUndKopieren()
         Dim kat = Basiskatalog()
@@ -94,6 +95,23 @@ Public Class KatalogTests
         Assert.True(kopie.SpeichernInDB(True).ToBoolean)
         Assert.Equal(aktuell.KatalogZeilen.Count, KatalogZeile.ListeLadenAusDB(kopie.Id).Count)
         Assert.Equal(2, KatalogVersion.ListeLadenAusDB(kat.Id).Count)
+
+        NeueVersion(kat, "10")
+        Katalog.KatalogeLaden()
+        Dim f As New Windows.Forms.Form
+        Dim liste As New KatalogListe
+        f.Controls.Add(liste)
+        f.Show()
+        liste.Initialisieren()
+        liste.KatalogIdGewaehlt = kat.Id
+        Dim vorschlag As String = Nothing
+        Testdatenbank.Bedienen(Of BasisForm)(Sub() Aufrufen(liste, "KatalogVersion_StammdatenAnzeigen_Neu"),
+                                             Sub(dialog)
+                                                 vorschlag = dialog.Controls.OfType(Of KatalogVersionBasisdaten).Single().AngezeigteVersion.VersionsNummer
+                                                 Testdatenbank.Klicken(dialog, "Abbrechen")
+                                             End Sub)
+        f.Close()
+        Assert.Equal("11", vorschlag)
     End Sub
 
     ' C4: Zeile neu, ändern, löschen.
