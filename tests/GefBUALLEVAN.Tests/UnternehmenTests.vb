@@ -110,12 +110,12 @@ Public Class UnternehmenTests
         Assert.DoesNotContain(Personal.ListeLadenAusDB(), Function(p) p.Id = person.Id AndAlso Not p.IstGeloescht)
     End Sub
 
-    ' U4: Personal wird dem Unternehmen zugeordnet gespeichert, geändert und gelöscht.
+    ' U4: Personal wird dem Unternehmen zugeordnet gespeichert, geändert, exportiert und wieder eingelesen und gelöscht.
     <Fact>
     Public Sub PersonalPflegen()
         Starten()
         Dim u = UnternehmenAnlegen("Personal KG")
-        Dim person As New Personal With {.UnternehmensId = u.Id, .Vorname = "Max", .Nachname = "Muster", .Funktion = "SiFa"}
+        Dim person As New Personal With {.UnternehmensId = u.Id, .Vorname = "Max", .Nachname = "Muster", .Funktion = "SiFa", .Geschlecht = Globales.Geschlecht.w}
         Assert.True(person.SpeichernInDB().ToBoolean)
         person.Nachname = "Mustermann"
         Assert.True(person.SpeichernInDB().ToBoolean)
@@ -123,6 +123,11 @@ Public Class UnternehmenTests
         Assert.Equal("Mustermann", geladen.Nachname)
         Assert.Equal(u.Id, geladen.UnternehmensId)
         Assert.Equal("Max Mustermann (SiFa)", geladen.DisplayMember)
+
+        Dim eingelesen As New Personal
+        Assert.True(eingelesen.ImportAusString(geladen.ExportAlsString().Message).ToBoolean)
+        BereichImport.PersonalImport.Clear()
+        Assert.Equal({"Mustermann", "w"}, {eingelesen.Nachname, eingelesen.Geschlecht.ToString})
 
         Assert.True(person.LoeschenInDB().ToBoolean)
         Assert.DoesNotContain(Personal.ListeLadenAusDB(), Function(p) p.Id = person.Id AndAlso Not p.IstGeloescht)
