@@ -12,6 +12,13 @@ Public Class UpdateTests
         Assert.Equal(Updater.UpdateKomponente.Programm, Updater.UpdateDateiDefinitionen.Single().KomponentenTyp)
         Assert.True(Updater.UpdateReleaseNotes.ToBoolean)
         Assert.Contains("Neuerungen in Version 2.0.0.0", Updater.UpdateReleaseNotes.Message)
+
+        ' Ein "=" in der Adresse bleibt beim Auswerten der Versionsdatei erhalten.
+        Dim versionsdatei As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(versionsdatei, "Programm=https://gedoku.beispielverlag.example/updates/GEDOKU_Setup_2.0.0.0.exe?v=1")
+        Assert.True(Updater.VersionInfoLadenUndVergleichen(New Uri(versionsdatei).AbsoluteUri).ToBoolean)
+        IO.File.Delete(versionsdatei)
+        Assert.Equal("https://gedoku.beispielverlag.example/updates/GEDOKU_Setup_2.0.0.0.exe?v=1", Updater.UpdateDateiDefinitionen.Single().Url)
     End Sub
 
     <Fact>
