@@ -80,6 +80,8 @@ Public Class DashboardTests
                                                                End Sub
             Dim eintrag = Feld(Of List(Of ALLEVANDashboardElement))(d, "dbeMassnahmePlanung")(0)
             Assert.True(eintrag.Visible)
+            ' Die Maus über dem Maßnahmentext wirft nicht.
+            Aufrufen(eintrag.GetType().GetProperty("rtfMassnahme", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(eintrag), "OnMouseEnter", EventArgs.Empty)
             eintrag.GetType().GetMethod("lblLink_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(eintrag, {Nothing, Nothing})
             Assert.Equal(z.Id, gemeldet.Id)
             Assert.Equal(u.Id, oe.Id)
@@ -113,7 +115,7 @@ Public Class DashboardTests
         End Using
     End Sub
 
-    ' Seiten: zehn Einträge je Seite; nach einem leeren Bereich (Seite 0 von 0) beginnt er wieder auf Seite 1.
+    ' Seiten: zehn Einträge je Seite; nach einem leeren Bereich (Seite 0 von 0) beginnt er wieder auf Seite 1; leer geworden zeigt er kein "zurück".
     <Fact>
     Public Sub BereichZeigtZehnEintraegeJeSeiteUndBeginntNachLeeremBereichAufSeiteEins()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
@@ -137,6 +139,14 @@ Public Class DashboardTests
             Assert.Equal({1, 2, 10}, {seiten.AktuelleSeite, seiten.AnzahlSeiten, sichtbar()})
             Aufrufen(seiten, "PFOnBtnSeiteWeiterClick")
             Assert.Equal({2, 1}, {seiten.AktuelleSeite, sichtbar()})
+
+            ' Leert sich der Bereich auf Seite 2 (ein Unternehmen ohne Zeilen), verschwindet auch "zurück".
+            Globales.AktuellesUnternehmen = UnternehmenAnlegen("Leer GmbH")
+            d.UnternehmenslisteLaden()
+            Aufrufen(d, "BGW_DatenLaden")
+            Aufrufen(d, "BGW_DatenAnzeigen")
+            Assert.Equal({0, 0}, {seiten.AktuelleSeite, sichtbar()})
+            Assert.False(CType(seiten.GetType().GetProperty("BtnSeiteZurueck", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(seiten), System.Windows.Forms.Control).Visible)
         End Using
     End Sub
 
