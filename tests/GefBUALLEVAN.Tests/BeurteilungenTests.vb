@@ -201,4 +201,16 @@ Public Class BeurteilungenTests
         Assert.Equal(kopie.Id, Assert.Single(OrganisationsDokument.ListeLadenAusDB(unternehmen.Id, False)).Id)
     End Sub
 
+    ' B10: ohne geöffnetes Unternehmen schaltet "Nur folgende" die Filter auf Wirksamkeit frei.
+    <Fact>
+    Public Sub FilterWirksamkeitOhneUnternehmen()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        Globales.AktuellesUnternehmen = Nothing
+        Using filter As New BereichBeurteilungenFilter
+            filter.Initialisieren()
+            CType(filter.Controls.Find("RbFilterWirksamkeitFilter", True).Single(), Windows.Forms.RadioButton).Checked = True
+            Assert.True(filter.Controls.Find("ChkFilterWirksamkeitUnwirksam", True).Single().Enabled)
+        End Using
+    End Sub
+
 End Class
