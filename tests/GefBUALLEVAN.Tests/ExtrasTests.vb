@@ -34,14 +34,14 @@ Public Class ExtrasTests
         Assert.True(bu.SpeichernInDB().ToBoolean)
         ZeileAnlegen(bu, "Anfahren von Personen")
 
-        ' X2: die Einheit mit ihren Beurteilungen in eine .oe.vbgx-Datei exportieren
+        ' Die Einheit mit ihren Beurteilungen in eine .oe.vbgx-Datei exportieren
         Dim ziel = Path.Combine(Path.GetTempPath(), "j18-Export-" & Guid.NewGuid().ToString("N") & ".oe.vbgx")
         Dim rv = ImExport.Exportieren(ImExport.ImExportObjektTyp.Organisationseinheit, New List(Of ImExportDateiDefinition) From {New ImExportDateiDefinition(New Organisationseinheit(lager.Id))},
                                       ziel, New ImExportOptionen With {.Namen = True, .Termine = True})
         Assert.True(rv.ToBoolean, rv.Message)
         Assert.True(File.Exists(ziel))
 
-        ' X1: Datei lesen wie BereichImport.ImportLesen, Beurteilungen in ein anderes Unternehmen importieren
+        ' Datei lesen wie BereichImport.ImportLesen, Beurteilungen in ein anderes Unternehmen importieren
         Dim dateien = ImExport.ObjekteZumImportVerfuegbar(ImExport.ImExportObjektTyp.GefaehrdungsBeurteilung, ziel, True)
         ' Ob der Inhalt gelesen wurde, zeigt erst der Import aus ihm.
         ImExport.InhaltLesen(dateien)
@@ -75,7 +75,7 @@ Public Class ExtrasTests
     <Fact>
     Public Sub AnmeldungPrueftPasswortSperreUndLoeschung()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
-        ' X8: Registrierung speichert das Passwort nur verschlüsselt
+        ' Registrierung speichert das Passwort nur verschlüsselt
         Dim erika As New Benutzer With {.Benutzername = "erika", .Passwort = Benutzer.PasswortVerschluesseln("geheim1"), .Berechtigung = Globales.BenutzerBerechtigung.Schreiben}
         Assert.True(erika.SpeichernInDB().ToBoolean)
         ProgrammVerwaltung.WindowsLoginsSindUsernamen = False
@@ -105,7 +105,6 @@ Public Class ExtrasTests
     <Fact>
     Public Sub ProgrammverwaltungBleibtNachNeuemLadenErhalten()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
-        ' X11
         ProgrammVerwaltung.WindowsLoginsSindUsernamen = False
         ProgrammVerwaltung.BenutzerRegistrierungErlauben = False
         ProgrammVerwaltung.StandardBenutzerBerechtigung = Globales.BenutzerBerechtigung.Lesen
@@ -121,7 +120,6 @@ Public Class ExtrasTests
     <Fact>
     Public Sub LesezeichentypNameUndFarbeWerdenGespeichert()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
-        ' X7
         Dim typ = LesezeichenTyp.ListeLadenAusDB(Globales.AktuellerBenutzer.Id)(0)
         typ.Bezeichnung = "Dringend"
         typ.Farbe = Drawing.Color.Blue
@@ -134,7 +132,7 @@ Public Class ExtrasTests
     <Fact>
     Public Sub AllgemeineEinstellungenVergessenDasLetzteUnternehmenBeimAbwaehlen()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
-        ' X6: gespeichert wie mit BtnOK; eine abgewählte Wiederöffnung vergisst das Unternehmen, eine gezeigte Spalte behält ihren Wert.
+        ' Gespeichert wie mit BtnOK; eine abgewählte Wiederöffnung vergisst das Unternehmen, eine gezeigte Spalte behält ihren Wert.
         ' Die geänderten Einstellungen setzt Testdatenbank nach dem Test zurück.
         ConfigurationManager.LetztesUnternehmenOeffnen = True
         ConfigurationManager.LetztesUnternehmenID = 7
@@ -156,7 +154,7 @@ Public Class ExtrasTests
     <Fact>
     Public Sub ImportVerlangtSchreibrechtUndKeinMuster()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
-        ' X1: die Berechtigungsprüfung des Importbereichs sperrt Dateiauswahl und Import für Leser und in Mustern.
+        ' Die Berechtigungsprüfung des Importbereichs sperrt Dateiauswahl und Import für Leser und in Mustern.
         Globales.AktuellesUnternehmen = New Organisationseinheit(NeueOE("Firma Import").Id)
         Dim berechtigung = Globales.AktuellerBenutzer.Berechtigung
         Try
@@ -186,7 +184,7 @@ Public Class ExtrasTests
     <Fact>
     Public Sub BereichswechselSpeichertOderVerwirftDieRollenJeBranche()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
-        ' X13: beim Bereichswechsel speichert "Speichern" die Rollen der Benutzerverwaltung, "Verwerfen" lädt sie neu.
+        ' Beim Bereichswechsel speichert "Speichern" die Rollen der Benutzerverwaltung, "Verwerfen" lädt sie neu.
         Dim angemeldet As Benutzer = Globales.AktuellerBenutzer
         Dim modus = Globales.AktuellerBetriebsmodus
         Globales.AktuellerBenutzer = Benutzer.Administrator
