@@ -35,7 +35,7 @@ Public Class ExtrasTests
         ZeileAnlegen(bu, "Anfahren von Personen")
 
         ' Die Einheit mit ihren Beurteilungen in eine .oe.vbgx-Datei exportieren
-        Dim ziel = Path.Combine(Path.GetTempPath(), "j18-Export-" & Guid.NewGuid().ToString("N") & ".oe.vbgx")
+        Dim ziel = Path.Combine(Path.GetTempPath(), "ExportTest-" & Guid.NewGuid().ToString("N") & ".oe.vbgx")
         Dim rv = ImExport.Exportieren(ImExport.ImExportObjektTyp.Organisationseinheit, New List(Of ImExportDateiDefinition) From {New ImExportDateiDefinition(New Organisationseinheit(lager.Id))},
                                       ziel, New ImExportOptionen With {.Namen = True, .Termine = True})
         Assert.True(rv.ToBoolean, rv.Message)
