@@ -1,5 +1,5 @@
 ''' <summary>
-''' KI-Assistent (K1-K4) gegen den KI-Dienst-Ersatz unter KiApiUrl (stubs/KiServer). Der Ersatz durchsucht die
+''' KI-Assistent gegen den KI-Dienst-Ersatz unter KiApiUrl (stubs/KiServer). Der Ersatz durchsucht die
 ''' SQLite-Datei GEFBU_KI_DATA des SQL-Server-Ersatzes; diese Datenbank legen die Tests hier selbst an, und das
 ''' Programm füllt sie beim Start mit dem mitgelieferten Katalog.
 ''' </summary>
