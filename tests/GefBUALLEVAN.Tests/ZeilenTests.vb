@@ -181,6 +181,11 @@ Public Class ZeilenTests
         Assert.Equal(Globales.Bearbeitungsstatus.Bearbeitet, gespeichert.Bearbeitungsstatus)
         Assert.Equal("Mit Hausmeister klären", gespeichert.Notiz)
         Assert.Contains(GefaehrdungsZeileLesezeichen.ListeLadenAusDB(z.Id), Function(l) l.LesezeichenTypId = lz.LesezeichenTypId)
+        ' Das Lesezeichen lässt sich über seine Id laden und unverändert wieder speichern.
+        Dim geladen As New GefaehrdungsZeileLesezeichen(lz.Id)
+        Assert.Equal(lz.LesezeichenTypId, geladen.LesezeichenTypId)
+        Dim rv = geladen.SpeichernInDB()
+        Assert.True(rv.ToBoolean, rv.Message)
         Dim fehlt As New GefaehrdungsZeile With {.Id = 9999, .Notiz = "x"}
         Assert.False(fehlt.NotizSpeichernInDB().ToBoolean)
     End Sub
