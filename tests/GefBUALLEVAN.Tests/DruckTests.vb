@@ -41,7 +41,11 @@ Public Class DruckTests
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
         Dim u = UnternehmenAnlegen("Druck GmbH")
         Dim b = BeurteilungAnlegen(u, "Werkstatt")
-        ZeileAnlegen(b, "Quetschen an der Presse", Date.Today.AddDays(3))
+        Dim presse = ZeileAnlegen(b, "Quetschen an der Presse", Date.Today.AddDays(3))
+        Dim stapler = ZeileAnlegen(b, "Anfahren durch den Stapler")
+        presse.Arbeitsbereich = "Halle" : presse.Arbeitsumgebung = "Presse"
+        stapler.Arbeitsbereich = "Halle" : stapler.Arbeitsumgebung = "Stapler"
+        Assert.True(presse.SpeichernInDB().ToBoolean AndAlso stapler.SpeichernInDB().ToBoolean)
         Dim leer = BeurteilungAnlegen(u, "Büro")
         Globales.AktuellesUnternehmen = New Organisationseinheit(u.Id)
 
@@ -53,10 +57,12 @@ Public Class DruckTests
             Assert.Equal("Druck GmbH", Variable(ll, "Unternehmen.Bezeichnung1"))
             Assert.Equal(CStr(True), Variable(ll, "Ausgabe.Beurteilungen"))
             Dim zeilen = Tabelle(ll, "Zeilen")
-            Assert.Equal({"Quetschen an der Presse", ""}, zeilen.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Gefaehrdung"))))
+            Assert.Equal({"Quetschen an der Presse", "Anfahren durch den Stapler", ""}, zeilen.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Gefaehrdung"))))
+            ' Der Arbeitsbereich wechselt nur bei einem neuen Arbeitsbereich, nicht mit der Arbeitsumgebung.
+            Assert.Equal({True, False, True}, zeilen.Rows.Cast(Of DataRow).Select(Function(r) CBool(r("ArbeitsbereichWECHSEL"))))
             ' Eine Beurteilung ohne Zeilen bekommt eine Hinweiszeile; die Zeilennummern laufen durch.
-            Assert.Equal("Diese Beurteilung enthält keine Zeilen.", zeilen.Rows(1)("Arbeitsbereich"))
-            Assert.Equal({1, 2}, zeilen.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ZeilennummerGeneriert"))))
+            Assert.Equal("Diese Beurteilung enthält keine Zeilen.", zeilen.Rows(2)("Arbeitsbereich"))
+            Assert.Equal({1, 2, 3}, zeilen.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ZeilennummerGeneriert"))))
             Assert.Equal(2, Tabelle(ll, "Beurteilungen").Rows.Count)
             PdfSchreiben(bericht)
         End Using
