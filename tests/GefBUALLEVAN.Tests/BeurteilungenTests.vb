@@ -21,7 +21,7 @@ Public Class BeurteilungenTests
         Return oe
     End Function
 
-    ' B1: ohne Muster wird aus jedem Katalog eine Beurteilung mit den Zeilen der aktuellen Version.
+    ' Ohne Muster wird aus jedem Katalog eine Beurteilung mit den Zeilen der aktuellen Version.
     <Fact>
     Public Sub UnternehmenAusKatalogenBestuecken()
         Dim unternehmen = UnternehmenAnlegen()
@@ -32,7 +32,7 @@ Public Class BeurteilungenTests
         Assert.Equal(Katalog.Kataloge.First.KatalogVersionAktuell.KatalogZeilen.Count, New GefaehrdungsBeurteilung(gb.Id).GefaehrdungsZeilen.Count)
     End Sub
 
-    ' B3/B6: eine OE wird mit ihren Beurteilungen (samt Zeilen) unter eine andere kopiert.
+    ' Eine OE wird mit ihren Beurteilungen (samt Zeilen) unter eine andere kopiert.
     <Fact>
     Public Sub OeMitBeurteilungenKopieren()
         Dim unternehmen = UnternehmenAnlegen()
@@ -55,7 +55,7 @@ Public Class BeurteilungenTests
         Assert.Single(GefaehrdungsBeurteilung.ListeLadenAusDB(produktion.Id, False))
     End Sub
 
-    ' B4/B7: Beurteilung mit Kopf anlegen, beim Öffnen sperren, beim Schließen freigeben.
+    ' Beurteilung mit Kopf anlegen, beim Öffnen sperren, beim Schließen freigeben.
     <Fact>
     Public Sub BeurteilungAnlegenSperrenUndFreigeben()
         Dim unternehmen = UnternehmenAnlegen()
@@ -73,7 +73,7 @@ Public Class BeurteilungenTests
         Assert.Null(New GefaehrdungsBeurteilung(gb.Id).GesperrtDurchBenutzerId)
     End Sub
 
-    ' B5: gesperrt durch einen anderen Benutzer ist gesperrt, für den Administrator frei, nach Ablauf der Frist frei.
+    ' Gesperrt durch einen anderen Benutzer ist gesperrt, für den Administrator frei, nach Ablauf der Frist frei.
     <Fact>
     Public Sub SperreEinesAnderenBenutzers()
         Dim unternehmen = UnternehmenAnlegen()
@@ -111,7 +111,7 @@ Public Class BeurteilungenTests
         End Try
     End Sub
 
-    ' B3: Berechtigungsprüfung des Bereichs (Rechte, Musterschutz).
+    ' Berechtigungsprüfung des Bereichs (Rechte, Musterschutz).
     <Fact>
     Public Sub BerechtigungPruefen()
         Dim unternehmen = UnternehmenAnlegen()
@@ -134,7 +134,7 @@ Public Class BeurteilungenTests
         End Using
     End Sub
 
-    ' B6: Beurteilung kopieren (neue Id, eigene Zeilen) und löschen.
+    ' Beurteilung kopieren (neue Id, eigene Zeilen) und löschen.
     <Fact>
     Public Sub BeurteilungKopierenUndLoeschen()
         Dim unternehmen = UnternehmenAnlegen()
@@ -151,7 +151,7 @@ Public Class BeurteilungenTests
         Assert.Equal(original.GefaehrdungsZeilen.Count, New GefaehrdungsBeurteilung(original.Id).GefaehrdungsZeilen.Count)
     End Sub
 
-    ' B8: die Kopfzeile lädt und speichert Standardwerte und erweiterte Beteiligte; "geplant" bleibt leer, ein Datum in der Zukunft ist dann erlaubt.
+    ' Die Kopfzeile lädt und speichert Standardwerte und erweiterte Beteiligte; "geplant" bleibt leer, ein Datum in der Zukunft ist dann erlaubt.
     <Fact>
     Public Sub KopfzeileStandardwerteSpeichern()
         Dim unternehmen = UnternehmenAnlegen()
@@ -184,7 +184,7 @@ Public Class BeurteilungenTests
         Assert.Null(geladen.StandardWirksamkeitWie)
     End Sub
 
-    ' B9: Dokument (Verweis auf Datei oder URL) einer OE anlegen, kopieren und löschen.
+    ' Dokument (Verweis auf Datei oder URL) einer OE anlegen, kopieren und löschen.
     <Fact>
     Public Sub DokumentAnlegenKopierenLoeschen()
         Dim unternehmen = UnternehmenAnlegen()
@@ -201,7 +201,7 @@ Public Class BeurteilungenTests
         Assert.Equal(kopie.Id, Assert.Single(OrganisationsDokument.ListeLadenAusDB(unternehmen.Id, False)).Id)
     End Sub
 
-    ' B10: ohne geöffnetes Unternehmen schaltet "Nur folgende" die Filter auf Wirksamkeit frei.
+    ' Ohne geöffnetes Unternehmen schaltet "Nur folgende" die Filter auf Wirksamkeit frei.
     <Fact>
     Public Sub FilterWirksamkeitOhneUnternehmen()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)

@@ -35,7 +35,7 @@ End Module
 
 Public Class DashboardTests
 
-    ' D1: das Dashboard lädt (wie sein Hintergrund-Worker) die Zeilen des gewählten Unternehmens in seine Bereiche.
+    ' Das Dashboard lädt (wie sein Hintergrund-Worker) die Zeilen des gewählten Unternehmens in seine Bereiche.
     <Fact>
     Public Sub DashboardVerteiltZeilenDesUnternehmensAufDieBereiche()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
@@ -61,7 +61,7 @@ Public Class DashboardTests
         End Using
     End Sub
 
-    ' D2: ein Klick auf den Link eines Eintrags meldet dessen Zeile und Organisationseinheit an das Hauptfenster weiter.
+    ' Ein Klick auf den Link eines Eintrags meldet dessen Zeile und Organisationseinheit an das Hauptfenster weiter.
     <Fact>
     Public Sub KlickAufEintragMeldetZeileUndUnternehmen()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
@@ -88,7 +88,7 @@ Public Class DashboardTests
         End Using
     End Sub
 
-    ' D3: ausgeblendete Bereiche werden mit der Anordnung gespeichert; Zurücksetzen zeigt wieder alle, Laden stellt die gespeicherte her.
+    ' Ausgeblendete Bereiche werden mit der Anordnung gespeichert; Zurücksetzen zeigt wieder alle, Laden stellt die gespeicherte her.
     <Fact>
     Public Sub AnordnungSpeichernZuruecksetzenUndLaden()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)

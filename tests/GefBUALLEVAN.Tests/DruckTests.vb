@@ -35,7 +35,7 @@ Public Class DruckTests
         Return pfad
     End Function
 
-    ' P1: die ausgewählten Beurteilungen des Unternehmens mit ihren Zeilen und den Ausgabeoptionen.
+    ' Die ausgewählten Beurteilungen des Unternehmens mit ihren Zeilen und den Ausgabeoptionen.
     <Fact>
     Public Sub BeurteilungDruckenUebergibtUnternehmenZeilenUndOptionen()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
@@ -68,7 +68,7 @@ Public Class DruckTests
         End Using
     End Sub
 
-    ' P2: eine einzelne Zeile aus dem Zeileneditor.
+    ' Eine einzelne Zeile aus dem Zeileneditor.
     <Fact>
     Public Sub ZeileDruckenUebergibtDieZeile()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
@@ -86,7 +86,7 @@ Public Class DruckTests
         End Using
     End Sub
 
-    ' P3: ein Katalog mit seiner Version und seinen Zeilen.
+    ' Ein Katalog mit seiner Version und seinen Zeilen.
     <Fact>
     Public Sub KatalogDruckenUebergibtVersionUndZeilen()
         Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Kataloge im Redaktionsmodus (S2, C1-C9): über die Klassen des Programms, auf einer frisch gestarteten Datenbank
+''' Kataloge im Redaktionsmodus: über die Klassen des Programms, auf einer frisch gestarteten Datenbank
 ''' mit dem mitgelieferten Katalog.
 ''' </summary>
 Public Class KatalogTests
@@ -41,7 +41,7 @@ Public Class KatalogTests
         Return typ.GetProperty(name, flags).GetValue(If(TypeOf obj Is Type, Nothing, obj))
     End Function
 
-    ' S2: im Redaktionsmodus braucht der Start mindestens einen aktuellen Katalog mit Zeilen.
+    ' Im Redaktionsmodus braucht der Start mindestens einen aktuellen Katalog mit Zeilen.
     <Fact>
     Public Sub RedaktionsmodusLaedtNurAktuelleKatalogeUndScheitertOhneKatalog()
         ' Ein Katalog in Vorbereitung mit einer aktuellen Version (Kopie des Basiskatalogs mit Zeilen).
@@ -65,7 +65,7 @@ Public Class KatalogTests
                                 End Sub)
     End Sub
 
-    ' C2: Katalog anlegen, ändern, sperren und löschen; ein Katalog ohne Branche wird auch gespeichert.
+    ' Katalog anlegen, ändern, sperren und löschen; ein Katalog ohne Branche wird auch gespeichert.
     <Fact>
     Public Sub KatalogAnlegenSperrenLoeschen()
         Dim kat As New Katalog With {.Bezeichnung = "Brandschutz", .KatalogThema = "Feuer", .KatalogTypCode = 4, .AktivStatus = Globales.AktivStatus.Neu}
@@ -80,7 +80,7 @@ Public Class KatalogTests
         Assert.DoesNotContain(Katalog.ListeLadenAusDB(), Function(k) k.Id = kat.Id)
     End Sub
 
-    ' C3: neue Version, Kopie mit Zeilen; eine Version ohne Katalog wird nicht gespeichert. "Neue Version" in der
+    ' Neue Version, Kopie mit Zeilen; eine Version ohne Katalog wird nicht gespeichert. "Neue Version" in der
     ' Liste schlägt die Nummer nach der höchsten vor (nach 2 und 10 die 11).
     <Fact>
     Public Sub VersionAnlegenUndKopieren()
@@ -114,7 +114,7 @@ Public Class KatalogTests
         Assert.Equal("11", vorschlag)
     End Sub
 
-    ' C4: Zeile neu, ändern, löschen.
+    ' Zeile neu, ändern, löschen.
     <Fact>
     Public Sub ZeileAnlegenAendernLoeschen()
         Dim ver = NeueVersion(Basiskatalog(), "2")
@@ -127,7 +127,7 @@ Public Class KatalogTests
         Assert.Empty(KatalogZeile.ListeLadenAusDB(ver.Id))
     End Sub
 
-    ' C3 + C4: in den Inhalten einer kopierten Version (nach denen von 1.0 geöffnet) wird per Doppelklick die Zeile
+    ' In den Inhalten einer kopierten Version (nach denen von 1.0 geöffnet) wird per Doppelklick die Zeile
     ' dieser Version bearbeitet; die Zeile von 1.0 bleibt, und die Ansicht zeigt die gespeicherte Zeile.
     <Fact>
     Public Sub ZeileDerKopiertenVersionImBereichKatalogeBearbeiten()
@@ -170,7 +170,7 @@ Public Class KatalogTests
                                 End Sub)
     End Sub
 
-    ' C5 + C7: Export der aktuellen Kataloge in eine Datei und Import in eine neue Datenbank mit denselben Zeilen.
+    ' Export der aktuellen Kataloge in eine Datei und Import in eine neue Datenbank mit denselben Zeilen.
     <Fact>
     Public Sub ExportUndImportInNeueDatenbank()
         Katalog.KatalogeLaden()
@@ -200,7 +200,7 @@ Public Class KatalogTests
         Assert.Equal(zeilenVorher, zeilenNachher)
     End Sub
 
-    ' C6: Export prüfen und Versionskommentare ausgeben; zwei aktuelle Versionen sind ein Fehler.
+    ' Export prüfen und Versionskommentare ausgeben; zwei aktuelle Versionen sind ein Fehler.
     <Fact>
     Public Sub ExportPruefenUndKommentare()
         Katalog.KatalogeLaden()
@@ -216,7 +216,7 @@ Public Class KatalogTests
         Assert.Contains("MEHRERE", pruefung.Message)
     End Sub
 
-    ' C9: der Filter der Kataloge blendet Zeilen ohne den Suchtext oder ohne Kommentar aus; zurückgesetzt bleiben alle.
+    ' Der Filter der Kataloge blendet Zeilen ohne den Suchtext oder ohne Kommentar aus; zurückgesetzt bleiben alle.
     <Fact>
     Public Sub ZeilenNachTextUndKommentarFiltern()
         ' Der Filter liest seine Werte aus dem Filterbereich des Hauptfensters (Standardinstanz des Programms).
@@ -260,9 +260,9 @@ Public Class KatalogTests
         Assert.False(New BranchenRollen().RolleSetzen(Globales.Branche.Kirchen, Globales.BenutzerRolle.Redakteur).ToBoolean)
     End Sub
 
-    ' C4: Bildlaufleiste und Mausrad blättern die Zeilen einer Version, auch so, wie Mono sie meldet (den Bildlauf
+    ' Bildlaufleiste und Mausrad blättern die Zeilen einer Version, auch so, wie Mono sie meldet (den Bildlauf
     ' der senkrechten Leiste als waagerecht, das Mausrad ohne Handled); die erste Zeile einer danach geöffneten leeren
-    ' Version steht oben (wie issue 36 bei den Beurteilungen).
+    ' Version steht oben (wie bei den Beurteilungen).
     <Fact>
     Public Sub BildlaufleisteUndMausradBlaetternDieKatalogzeilen()
         Dim leer = NeueVersion(Basiskatalog(), "2.0")

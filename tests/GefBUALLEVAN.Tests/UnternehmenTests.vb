@@ -13,7 +13,7 @@ Public Class UnternehmenTests
         Return u
     End Function
 
-    ' S7: bekannter Benutzer wird angemeldet; unbekannter ohne erlaubte Registrierung scheitert.
+    ' Bekannter Benutzer wird angemeldet; unbekannter ohne erlaubte Registrierung scheitert.
     <Fact>
     Public Sub AnmeldungAusEinstellungen()
         Starten()
@@ -33,7 +33,7 @@ Public Class UnternehmenTests
         End Try
     End Sub
 
-    ' S9: "Nicht mehr anzeigen" wird beim Schließen in VerborgeneDialoge gemerkt.
+    ' "Nicht mehr anzeigen" wird beim Schließen in VerborgeneDialoge gemerkt.
     <Fact>
     Public Sub HinweisNichtMehrAnzeigenWirdGemerkt()
         Dim name As String = "TestHinweis" & Guid.NewGuid().ToString("N").Substring(0, 6)
@@ -47,7 +47,7 @@ Public Class UnternehmenTests
         Assert.False(ConfigurationManager.DialogVerbergen(" "))
     End Sub
 
-    ' U1: Öffnen setzt das aktuelle Unternehmen und merkt es für den nächsten Start; eine Abteilung ist kein Unternehmen.
+    ' Öffnen setzt das aktuelle Unternehmen und merkt es für den nächsten Start; eine Abteilung ist kein Unternehmen.
     <Fact>
     Public Sub UnternehmenOeffnen()
         Starten()
@@ -65,7 +65,7 @@ Public Class UnternehmenTests
         End Using
     End Sub
 
-    ' U2: Stammdaten speichern legt das Unternehmen an und meldet seine neue Id.
+    ' Stammdaten speichern legt das Unternehmen an und meldet seine neue Id.
     <Fact>
     Public Sub UnternehmenAnlegenUeberStammdaten()
         Starten()
@@ -87,7 +87,7 @@ Public Class UnternehmenTests
         End Using
     End Sub
 
-    ' U3: Bearbeiten speichert unter derselben Id; Löschen entfernt Unternehmen, Abteilungen und Personal.
+    ' Bearbeiten speichert unter derselben Id; Löschen entfernt Unternehmen, Abteilungen und Personal.
     <Fact>
     Public Sub UnternehmenBearbeitenUndLoeschen()
         Starten()
@@ -110,7 +110,7 @@ Public Class UnternehmenTests
         Assert.DoesNotContain(Personal.ListeLadenAusDB(), Function(p) p.Id = person.Id AndAlso Not p.IstGeloescht)
     End Sub
 
-    ' U4: Personal wird dem Unternehmen zugeordnet gespeichert, geändert, exportiert und wieder eingelesen und gelöscht.
+    ' Personal wird dem Unternehmen zugeordnet gespeichert, geändert, exportiert und wieder eingelesen und gelöscht.
     <Fact>
     Public Sub PersonalPflegen()
         Starten()
@@ -133,7 +133,7 @@ Public Class UnternehmenTests
         Assert.DoesNotContain(Personal.ListeLadenAusDB(), Function(p) p.Id = person.Id AndAlso Not p.IstGeloescht)
     End Sub
 
-    ' U5: die Schnelleingabe legt die Person beim aktuellen Unternehmen an; nie berührte Felder bleiben leer.
+    ' Die Schnelleingabe legt die Person beim aktuellen Unternehmen an; nie berührte Felder bleiben leer.
     <Fact>
     Public Sub PersonSchnellAnlegen()
         Starten()
@@ -156,7 +156,7 @@ Public Class UnternehmenTests
         End Using
     End Sub
 
-    ' H2: ohne offene Änderungen und ohne geöffnete Beurteilung lässt das Hauptfenster sich ohne Rückfrage schließen.
+    ' Ohne offene Änderungen und ohne geöffnete Beurteilung lässt das Hauptfenster sich ohne Rückfrage schließen.
     <Fact>
     Public Sub SchliessenOhneAenderungen()
         Starten()
@@ -187,7 +187,7 @@ Public Class UnternehmenTests
         End Try
     End Sub
 
-    ' U6: aktive Musterunternehmen werden in eine .muster.vbgx exportiert und in eine andere Datenbank eingelesen.
+    ' Aktive Musterunternehmen werden in eine .muster.vbgx exportiert und in eine andere Datenbank eingelesen.
     <Fact>
     Public Sub MusterExportierenUndImportieren()
         Starten()
@@ -221,7 +221,7 @@ Public Class UnternehmenTests
         Assert.Contains(Organisationseinheit.ListeLadenAusDB(0, 1), Function(o) o.Bezeichnung1 = "Muster Bäckerei" AndAlso o.IstMuster)
     End Sub
 
-    ' U7: beim Bereichswechsel speichert "Speichern" Stammdaten und Personal zusammen, "Verwerfen" lädt beide neu.
+    ' Beim Bereichswechsel speichert "Speichern" Stammdaten und Personal zusammen, "Verwerfen" lädt beide neu.
     <Fact>
     Public Sub BereichswechselSpeichertOderVerwirftStammdatenUndPersonal()
         Starten()

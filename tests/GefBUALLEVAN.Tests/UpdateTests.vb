@@ -1,5 +1,5 @@
 ''' <summary>
-''' Programm-Updates (S5/X5) gegen den Update-Server-Ersatz
+''' Programm-Updates gegen den Update-Server-Ersatz
 ''' (https://gedoku.beispielverlag.example, stubs/UpdateServer).
 ''' </summary>
 Public Class UpdateTests

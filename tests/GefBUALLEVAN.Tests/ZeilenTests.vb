@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Zeilen einer Beurteilung (Z1-Z5) und der Zeileneditor (E1-E4, E6, E7) über die Klassen des Programms.
+''' Zeilen einer Beurteilung und der Zeileneditor über die Klassen des Programms.
 ''' Die Inhaltsansicht liegt dazu unsichtbar auf einem Formular; ihre Friend-Methoden werden per Reflection
 ''' aufgerufen, wie die Menüs und Aktionsschaltflächen sie aufrufen.
 ''' </summary>
@@ -64,7 +64,6 @@ Public Class ZeilenTests
         Return inhalte
     End Function
 
-    ' Z2
     <Fact>
     Public Sub LeereZeileWirdHinterDerGeklicktenZeileGespeichert()
         Dim inhalte = InhalteOeffnen()
@@ -75,7 +74,7 @@ Public Class ZeilenTests
         Assert.Equal(Globales.AktuelleBeurteilung.Id, New GefaehrdungsZeile(c.Id).GefaehrdungsbeurteilungId)
     End Sub
 
-    ' Z1-Z4: nach dem Anzeigen der Zeilen reichen die Spalten über die ganze Höhe der Ansicht
+    ' Nach dem Anzeigen der Zeilen reichen die Spalten über die ganze Höhe der Ansicht
     <Fact>
     Public Sub SpaltenFuellenNachDemAnzeigenDieHoeheDerAnsicht()
         Dim inhalte = InhalteOeffnen()
@@ -90,7 +89,6 @@ Public Class ZeilenTests
         inhalte.ParentForm.Close()
     End Sub
 
-    ' Z1
     <Fact>
     Public Sub KatalogzeilenErsetzenDieLeereGeklickteZeile()
         Dim inhalte = InhalteOeffnen()
@@ -105,8 +103,8 @@ Public Class ZeilenTests
         Assert.Equal(New KatalogZeile(Katalogzeile(1)).GefaehrdungTEXT, zeilen(1).GefaehrdungTEXT)
     End Sub
 
-    ' Z1: die erste Katalogzeile einer leeren Beurteilung steht sofort in der Ansicht, auch wenn davor
-    ' eine andere Beurteilung nach unten gescrollt war (issue 36)
+    ' Die erste Katalogzeile einer leeren Beurteilung steht sofort in der Ansicht, auch wenn davor
+    ' eine andere Beurteilung nach unten gescrollt war
     <Fact>
     Public Sub ErsteZeileNachGescrollterBeurteilungWirdAngezeigt()
         Dim inhalte = InhalteMitAllenKatalogzeilen()
@@ -122,7 +120,7 @@ Public Class ZeilenTests
         inhalte.ParentForm.Close()
     End Sub
 
-    ' B5: Bildlaufleiste und Mausrad blättern die Zeilen, auch so, wie Mono sie meldet: den Bildlauf der senkrechten
+    ' Bildlaufleiste und Mausrad blättern die Zeilen, auch so, wie Mono sie meldet: den Bildlauf der senkrechten
     ' Leiste als waagerecht, das Mausrad ohne Handled (HandledMouseEventArgs).
     <Fact>
     Public Sub BildlaufleisteUndMausradBlaetternDieZeilen()
@@ -133,7 +131,7 @@ Public Class ZeilenTests
         inhalte.ParentForm.Close()
     End Sub
 
-    ' Z4: Verschieben, auch an den Enden der Liste
+    ' Verschieben, auch an den Enden der Liste
     <Fact>
     Public Sub VerschiebenAendertDieGespeicherteReihenfolgeNurInnerhalbDerListe()
         Dim inhalte = InhalteOeffnen()
@@ -147,7 +145,7 @@ Public Class ZeilenTests
         Assert.Equal(New List(Of Integer) From {c.Id, a.Id, b.Id}, GespeicherteReihenfolge())
     End Sub
 
-    ' Z4: Ausblenden, Kopieren/Einfügen, Löschen
+    ' Ausblenden, Kopieren/Einfügen, Löschen
     <Fact>
     Public Sub AusblendenKopierenUndLoeschenLandenInDerDatenbank()
         Dim inhalte = InhalteOeffnen()
@@ -165,7 +163,7 @@ Public Class ZeilenTests
         Assert.Equal(New List(Of Integer) From {reihenfolge(1), b.Id}, GespeicherteReihenfolge())
     End Sub
 
-    ' Z5 und E6: Bearbeitungsstand, Notiz, Lesezeichen; eine Zeile, die es nicht gibt, meldet einen Fehler
+    ' Bearbeitungsstand, Notiz, Lesezeichen; eine Zeile, die es nicht gibt, meldet einen Fehler
     <Fact>
     Public Sub StandNotizUndLesezeichenWerdenGespeichert()
         Dim inhalte = InhalteOeffnen()
@@ -190,7 +188,7 @@ Public Class ZeilenTests
         Assert.False(fehlt.NotizSpeichernInDB().ToBoolean)
     End Sub
 
-    ' Z3 und E1: Zeile im Editor bearbeiten und speichern
+    ' Zeile im Editor bearbeiten und speichern
     <Fact>
     Public Sub EditorSpeichertGefaehrdungVerantwortlichenUndTermin()
         Dim inhalte = InhalteOeffnen()
@@ -212,7 +210,7 @@ Public Class ZeilenTests
         Assert.Equal(New Date(2027, 1, 15), gespeichert.MassnahmeWann.Value)
     End Sub
 
-    ' E2: Risiko aus der Matrix
+    ' Risiko aus der Matrix
     <Fact>
     Public Sub RisikoKommtAusDerMatrixDerBeurteilung()
         Dim standard = RisikoMatrix.MatrixAusIdErmitteln(1)
@@ -232,7 +230,7 @@ Public Class ZeilenTests
         Assert.Equal("Hoch", New GefaehrdungsZeile(z.Id).RisikoRisiko.Bezeichnung)
     End Sub
 
-    ' E3: Bild an eine Zeile hängen
+    ' Bild an eine Zeile hängen
     <Fact>
     Public Sub BildWirdMitDerZeileGespeichert()
         Dim inhalte = InhalteOeffnen()
@@ -247,7 +245,7 @@ Public Class ZeilenTests
         Assert.Equal(Drawing.RotateFlipType.Rotate90FlipNone, bilder(0).BildAusrichtung)
     End Sub
 
-    ' E3: Dokument im Editor anhängen, ändern und die Zuordnung wieder aufheben
+    ' Dokument im Editor anhängen, ändern und die Zuordnung wieder aufheben
     <Fact>
     Public Sub DokumentWirdMitDerZeileGespeichertGeaendertUndEntfernt()
         Dim inhalte = InhalteOeffnen()
@@ -266,7 +264,7 @@ Public Class ZeilenTests
         Assert.Empty(GefaehrdungsDokument.ListeLadenAusDB(z.Id))
     End Sub
 
-    ' E4: Termin als Kalenderdatei; ohne Datum keine Datei
+    ' Termin als Kalenderdatei; ohne Datum keine Datei
     <Fact>
     Public Sub TerminWirdAlsIcsDateiGeschrieben()
         Dim inhalte = InhalteOeffnen()
@@ -289,7 +287,7 @@ Public Class ZeilenTests
         Assert.Contains("_" & z.Id & "_W", IO.File.ReadAllText(wirksamkeit.Message))
     End Sub
 
-    ' E7: Person aus dem Editor anlegen: "Neu" beim Prüfer öffnet die Personaleingabe; die gespeicherte Person ist danach gewählt.
+    ' Person aus dem Editor anlegen: "Neu" beim Prüfer öffnet die Personaleingabe; die gespeicherte Person ist danach gewählt.
     <Fact>
     Public Sub NeuePersonStehtDanachZurAuswahl()
         Dim inhalte = InhalteOeffnen()
