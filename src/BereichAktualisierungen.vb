@@ -74,8 +74,8 @@ Public Class BereichAktualisierungen
         AddHandler BtnUpdateSuchen.MouseClick, AddressOf UpdatesSuchenUndStatusSetzen
         AddHandler BtnUpdateSuchen.KeyUp,
             Sub(sender As Object, e As KeyEventArgs)
-                ' Key code 13 is Enter, so the keyboard triggers the same action as a mouse click.
-                If e.KeyValue <> 13 Then Return
+                ' Enter on the keyboard triggers the same action as a mouse click.
+                If e.KeyValue <> Keys.Enter Then Return
 
                 UpdatesSuchenUndStatusSetzen()
             End Sub
@@ -83,7 +83,7 @@ Public Class BereichAktualisierungen
         AddHandler BtnUpdateDownload.MouseClick, AddressOf UpdatesStarten
         AddHandler BtnUpdateDownload.KeyUp,
             Sub(sender As Object, e As KeyEventArgs)
-                If e.KeyValue <> 13 Then Return
+                If e.KeyValue <> Keys.Enter Then Return
 
                 UpdatesStarten()
             End Sub

@@ -98,15 +98,15 @@ Public Class BereichBeurteilungenFilter : Inherits Basiselement
 
         AddHandler BtnFilterAnwenden.MouseClick, Sub() FilterSetzen()
         AddHandler BtnFilterAnwenden.KeyUp, Sub(sender As Object, e As KeyEventArgs)
-                                                  ' Key value 13 is Enter, so a focused button also
-                                                  ' responds to the keyboard.
-                                                  If e.KeyValue = 13 Then
+                                                  ' A focused button also responds to Enter on the
+                                                  ' keyboard.
+                                                  If e.KeyValue = Keys.Enter Then
                                                       FilterSetzen()
                                                   End If
                                               End Sub
         AddHandler BtnFilterZuruecksetzen.MouseClick, Sub() FilterZuruecksetzen()
         AddHandler BtnFilterZuruecksetzen.KeyUp, Sub(sender As Object, e As KeyEventArgs)
-                                                     If e.KeyValue = 13 Then
+                                                     If e.KeyValue = Keys.Enter Then
                                                          FilterZuruecksetzen()
                                                      End If
                                                  End Sub

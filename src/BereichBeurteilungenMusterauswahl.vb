@@ -70,9 +70,9 @@ Public Class BereichBeurteilungenMusterauswahl
                                                            End Sub
 
         AddHandler BtnWeiter.MouseClick, AddressOf UnternehmenAnlegenWieAusgewaehlt
-        ' MouseClick does not fire for keyboard activation, so Enter (key code 13) on the button
+        ' MouseClick does not fire for keyboard activation, so Enter on the button
         ' is handled here to start the same action.
-        AddHandler BtnWeiter.KeyUp, Sub(sender, e) If e.KeyValue = 13 Then UnternehmenAnlegenWieAusgewaehlt()
+        AddHandler BtnWeiter.KeyUp, Sub(sender, e) If e.KeyValue = Keys.Enter Then UnternehmenAnlegenWieAusgewaehlt()
         AddHandler BtnMusterAusBranchenkatalog.Click, AddressOf TEST_UnternehmenAusKatalogstrukturErstellen
 
         AddHandler ZusatzkatalogAuswahl.AuswahlFertig, AddressOf ZusatzkatalogAuswahlFertigstellen

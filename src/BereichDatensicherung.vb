@@ -34,13 +34,13 @@ Partial Public Class BereichDatensicherung
 
         AddHandler BtnSichern.MouseClick, Sub() DatenSichern()
         AddHandler BtnSichern.KeyUp, Sub(sender As Object, e As KeyEventArgs)
-                                         ' Key value 13 is Enter. MouseClick does not fire for the
-                                         ' keyboard, so Enter is handled separately.
-                                         If e.KeyValue = 13 Then DatenSichern()
+                                         ' MouseClick does not fire for the keyboard, so Enter is
+                                         ' handled separately.
+                                         If e.KeyValue = Keys.Enter Then DatenSichern()
                                      End Sub
         AddHandler BtnWiederherstellen.MouseClick, Sub() DatenWiederherstellen()
         AddHandler BtnWiederherstellen.KeyUp, Sub(sender As Object, e As KeyEventArgs)
-                                                  If e.KeyValue = 13 Then DatenWiederherstellen()
+                                                  If e.KeyValue = Keys.Enter Then DatenWiederherstellen()
                                               End Sub
     End Sub
 

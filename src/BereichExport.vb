@@ -1023,8 +1023,7 @@ Public Class BereichExport
     ''' had focus.
     ''' </summary>
     Private Sub DgvDatensatzAuswahl_BUs_KeyDown(sender As Object, e As KeyEventArgs)
-        'e.KeyValue: Enter = 13
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             e.Handled = True
         End If
     End Sub
@@ -1033,8 +1032,7 @@ Public Class BereichExport
     ''' only once.
     ''' </summary>
     Private Sub DgvDatensatzAuswahl_BUs_KeyUp(sender As Object, e As KeyEventArgs)
-        'e.KeyValue: Enter = 13, Leertaste = 32
-        If e.KeyValue = 13 Or e.KeyValue = 32 Then
+        If e.KeyValue = Keys.Enter Or e.KeyValue = Keys.Space Then
             If Me.DgvDatensatzAuswahl_BUs.CurrentCell IsNot Nothing Then
                 Me.DgvDatensatzAuswahl_BUs.Rows(Me.DgvDatensatzAuswahl_BUs.CurrentCell.RowIndex).Cells(Me.ColAuswahl.Name).Value = Not CBool(Me.DgvDatensatzAuswahl_BUs.Rows(Me.DgvDatensatzAuswahl_BUs.CurrentCell.RowIndex).Cells(Me.ColAuswahl.Name).Value)
                 AnzeigeUmschalten()

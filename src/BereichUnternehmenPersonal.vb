@@ -72,8 +72,7 @@ Public Class BereichUnternehmenPersonal
                                          End If
                                      End Sub
         AddHandler BtnOK.KeyUp, Sub(sender As Object, e As KeyEventArgs)
-                                    ' Key value 13 is the Enter key.
-                                    If e.KeyValue = 13 Then ' Enter
+                                    If e.KeyValue = Keys.Enter Then
                                         Dim rv As ReturnValue = PersonalListeSpeichern()
                                         If rv = True Then
                                             PersonalListeAnzeigen()

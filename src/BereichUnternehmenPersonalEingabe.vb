@@ -112,9 +112,8 @@ Public Class BereichUnternehmenPersonalEingabe
                                                 Me.Close()
                                             End Sub
         AddHandler BtnSpeichern.KeyUp, Sub(sender As Object, e As KeyEventArgs)
-                                           ' Key value 13 is Enter, so Enter on the focused button
-                                           ' acts like a click.
-                                           If e.KeyValue = 13 Then
+                                           ' Enter on the focused button acts like a click.
+                                           If e.KeyValue = Keys.Enter Then
                                                If DatenSpeichern() = False Then Exit Sub
                                                Me.DialogResult = DialogResult.OK
                                                Me.Close()
@@ -124,7 +123,7 @@ Public Class BereichUnternehmenPersonalEingabe
         'BtnAbbrechen: Klick auf Abbrechen-Button
         AddHandler BtnAbbrechen.MouseClick, Sub() Me.Close()
         AddHandler BtnAbbrechen.KeyUp, Sub(sender As Object, e As KeyEventArgs)
-                                           If e.KeyValue = 13 Then
+                                           If e.KeyValue = Keys.Enter Then
                                                Me.Close()
                                            End If
                                        End Sub

@@ -72,15 +72,15 @@ Public Class BeurteilungKopfzeile
         AddHandler CboKatalogVersion.MouseHover, Sub()
                                                      TtpCboKatalogVersion.Show(CboKatalogVersion.Text, Me, 5000)
                                                  End Sub
-        ' Save runs on a mouse click, or on releasing key code 13 (Enter) while the button has
+        ' Save runs on a mouse click, or on releasing Enter while the button has
         ' focus.
         AddHandler BtnOK.MouseClick, Sub() Speichern()
         AddHandler BtnOK.KeyUp, Sub(sender As Object, e As KeyEventArgs)
-                                    If e.KeyValue = 13 Then Speichern()
+                                    If e.KeyValue = Keys.Enter Then Speichern()
                                 End Sub
         AddHandler BtnCancel.MouseClick, AddressOf BearbeitungAbbrechen
         AddHandler BtnCancel.KeyUp, Sub(sender As Object, e As KeyEventArgs)
-                                        If e.KeyValue = 13 Then BearbeitungAbbrechen(sender, e)
+                                        If e.KeyValue = Keys.Enter Then BearbeitungAbbrechen(sender, e)
                                     End Sub
 
         ' Clicking a label focuses its field with the cursor placed after the existing text.

@@ -1854,9 +1854,9 @@ Partial Public Class BeurteilungszeileErfassen_RTF
 
 
     Private Sub Bilder_Oeffnen_Taste(sender As Object, e As KeyEventArgs)
-        ' Key value 13 is Enter; each of these handlers runs the same action as the matching
+        ' On Enter, each of these handlers runs the same action as the matching
         ' button.
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Bilder_Oeffnen()
         End If
     End Sub
@@ -1870,25 +1870,25 @@ Partial Public Class BeurteilungszeileErfassen_RTF
     End Sub
 
     Private Sub Bilder_Hinzufuegen_Taste(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Bilder_Hinzufuegen()
         End If
     End Sub
 
     Private Sub Bilder_Bearbeiten_Taste(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Bilder_Bearbeiten()
         End If
     End Sub
 
     Private Sub Bilder_Loeschen_Taste(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Bilder_Loeschen()
         End If
     End Sub
 
     Private Sub Dokumente_Oeffnen_Taste(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Dokumente_Oeffnen()
         End If
     End Sub
@@ -1901,31 +1901,31 @@ Partial Public Class BeurteilungszeileErfassen_RTF
     End Sub
 
     Private Sub Dokumente_Hinzufuegen_Taste(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Dokumente_Hinzufuegen()
         End If
     End Sub
 
     Private Sub Dokumente_Bearbeiten_Taste(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Dokumente_Bearbeiten()
         End If
     End Sub
 
     Private Sub Dokumente_Loeschen_Taste(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Dokumente_Loeschen()
         End If
     End Sub
 
     Private Sub Speichern_Taste(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             GefaehrdungszeileSpeichern()
         End If
     End Sub
 
     Private Sub Zuruecksetzen_Taste(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             GefaehrdungszeileZuruecksetzen()
         End If
     End Sub
@@ -1935,14 +1935,14 @@ Partial Public Class BeurteilungszeileErfassen_RTF
     End Sub
 
     Private Sub Schliessen_Taste(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             ' Same as Schliessen, called directly on Enter.
             Close()
         End If
     End Sub
 
     Private Sub Drucken_Taste(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             GefaehrdungszeileDrucken()
         End If
     End Sub

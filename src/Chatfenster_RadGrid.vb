@@ -258,8 +258,8 @@ Public Class Chatfenster_RadGrid
     End Sub
 
     Private Sub txtMessage_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-        ' KeyValue 13 is Enter. With any modifier held, the message is not sent.
-        If e.KeyValue = 13 And e.Modifiers = Nothing Then
+        ' Enter sends the message; with any modifier held, it is not sent.
+        If e.KeyValue = Keys.Enter And e.Modifiers = Nothing Then
             If txtMessage.Text.Trim = "" Then Return
 
             Dim message = Trim(txtMessage.Text)

@@ -740,7 +740,7 @@ Public Class KatalogSucheFormular
 
 
     Private Sub BtnSuche_PreviewKeyDown(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             If ConfigurationManager.KI_IstAktiv And ChkKISuche.Checked Then
                 FilternMitKI()
             Else
@@ -754,7 +754,7 @@ Public Class KatalogSucheFormular
     End Sub
 
     Private Sub btnUebernehmen_KeyPreviewDown(sender As Object, e As KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             AuswahlUebernehmen()
         End If
     End Sub
