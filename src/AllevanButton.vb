@@ -45,7 +45,7 @@ Public Class AllevanButton
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
 
         ' The scheme is applied before the base paint, so the colours take effect in this paint.
-        If (Not DesignMode) AndAlso m.Msg = 15 And (Not IsHover) Then
+        If (Not DesignMode) AndAlso m.Msg = Globales.WM_PAINT And (Not IsHover) Then
             Me.FarbschemaAnwenden()
 
         End If

@@ -23,7 +23,7 @@ Public Class AllevanComboBox
         ' The base paint runs first, then the frame is drawn over it.
         MyBase.WndProc(m)
 
-        If (Not DesignMode) AndAlso m.Msg = 15 Then 'Windows message value 15 is a WM_PAINT message
+        If (Not DesignMode) AndAlso m.Msg = Globales.WM_PAINT Then
 
             If Me.Enabled Then
                 If Me.Focused Then

@@ -22,7 +22,7 @@ Public Class AllevanComboBoxC1
 
 		' The designer keeps default painting. Elsewhere the frame is drawn after the base paint
 		' so it lies on top.
-		If DesignMode = False AndAlso m.Msg = &HF Then
+		If DesignMode = False AndAlso m.Msg = Globales.WM_PAINT Then
 			If Enabled = True Then
 				If Focused = True Then
 					Me.Anzeigestatus = Globales.ControlAnzeigestatus.Angesteuert

@@ -53,8 +53,8 @@ Public Class AllevanDatePicker
 
     <DebuggerStepThrough>
     Protected Overrides Sub WndProc(ByRef m As Message)
-        ' &HF is WM_PAINT, so a change of colour scheme shows up on the next repaint.
-        If m.Msg = &HF Then
+        ' A change of colour scheme shows up on the next repaint.
+        If m.Msg = WM_PAINT Then
             Me.BackColor = AngewendetesFarbschema.Mengentexte.Hintergrund
             Me.ForeColor = AngewendetesFarbschema.Mengentexte.Vordergrund
         End If

@@ -146,13 +146,13 @@ Public Class AllevanDateiAuswahl
 #Region "Methoden"
 
     ''' <summary>
-    ''' Message 15 is WM_PAINT. The colours are reassigned before the base paint, so each repaint
+    ''' The colours are reassigned before the base paint, so each repaint
     ''' uses the current scheme.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
 
-        If m.Msg = 15 Then
+        If m.Msg = Globales.WM_PAINT Then
             Me.BackColor = Globales.AngewendetesFarbschema.Mengentexte.Hintergrund
             Me.ForeColor = Globales.AngewendetesFarbschema.Mengentexte.Vordergrund
         End If

@@ -428,7 +428,7 @@ Public Class AllevanNumericUpDown
         If Not Me.DesignMode Then
             ' Colours are reapplied before every paint, so focus and enabled changes take effect
             ' without separate handlers.
-            If m.Msg = 15 Then 'Paint
+            If m.Msg = WM_PAINT Then
                 FarbschemaAnwenden()
             End If
 
@@ -502,7 +502,7 @@ Public Class AllevanMoshButton
         If Not Me.DesignMode Then
             ' Skipping this while hovering keeps the hover colours set in MeMouseHover from being
             ' overwritten on each paint.
-            If m.Msg = 15 And IsHover = False Then 'Wert 15 steht für Paint und twird nur darauf geprüft um die Performance zu erhöhen
+            If m.Msg = WM_PAINT And IsHover = False Then 'Wird nur darauf geprüft, um die Performance zu erhöhen
                 FarbschemaAnwenden()
             End If
 

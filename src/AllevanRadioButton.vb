@@ -22,7 +22,7 @@ Public Class AllevanRadioButton
         ' The base paint runs first, so the frame below is drawn over it and not painted out.
         MyBase.WndProc(m)
 
-        If (Not DesignMode) AndAlso m.Msg = 15 Then 'Windows message value 15 is a WM_PAINT message
+        If (Not DesignMode) AndAlso m.Msg = Globales.WM_PAINT Then
 
             ' Precedence: disabled gives Inaktiv, even when focused. Enabled and focused gives
             ' Angesteuert, otherwise Normal.

@@ -348,8 +348,8 @@ Public Class AllevanRichTextbox
 
         If Not Me.DesignMode Then
             ' Change default border in order to remove default 3D effect
-            If m.Msg = 15 Then
-                ' 15 is WM_PAINT. The client area is cleared and the frame drawn by hand: focused
+            If m.Msg = Globales.WM_PAINT Then
+                ' The client area is cleared and the frame drawn by hand: focused
                 ' uses a 2-pixel pen and 2-pixel padding, otherwise 1, so RTB always sits inside
                 ' the line.
                 Using g As Graphics = Graphics.FromHwnd(Me.Handle)
