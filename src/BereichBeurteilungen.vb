@@ -540,32 +540,32 @@ Partial Public Class BereichBeurteilungen
                                                      End If
                                                  End Sub
 
-        AddHandler Steuerungsmenu.BtnFilter.Click, AddressOf bft
-        AddHandler Steuerungsmenu.BtnSchliessen.MouseClick, AddressOf bfv
+        AddHandler Steuerungsmenu.BtnFilter.Click, AddressOf Steuerungsmenu_BtnFilter_Click
+        AddHandler Steuerungsmenu.BtnSchliessen.MouseClick, AddressOf Steuerungsmenu_BtnSchliessen_MouseClick
         ' MouseClick reacts only to the mouse, so keyboard use is handled here; only Enter
         ' triggers the action, all other keys are ignored.
         AddHandler Steuerungsmenu.BtnSchliessen.KeyUp, Sub(sender As Object, e As KeyEventArgs)
                                                            If e.KeyValue <> Keys.Enter Then Exit Sub
                                                            UnterbereichWechseln_Liste()
                                                        End Sub
-        AddHandler Steuerungsmenu.BtnKopfzeile.MouseClick, AddressOf bfy
+        AddHandler Steuerungsmenu.BtnKopfzeile.MouseClick, AddressOf Steuerungsmenu_BtnKopfzeile_MouseClick
         ' Same rule as for the close button: mouse through MouseClick, keyboard only through
         ' Enter.
         AddHandler Steuerungsmenu.BtnKopfzeile.KeyUp, Sub(sender As Object, e As KeyEventArgs)
                                                           If e.KeyValue <> Keys.Enter Then Exit Sub
                                                           UnterbereichWechseln_Kopfzeile()
                                                       End Sub
-        AddHandler Steuerungsmenu.BtnInhalte.MouseClick, AddressOf bgb
+        AddHandler Steuerungsmenu.BtnInhalte.MouseClick, AddressOf Steuerungsmenu_BtnInhalte_MouseClick
         AddHandler Steuerungsmenu.BtnInhalte.KeyUp, Sub(sender As Object, e As KeyEventArgs)
                                                         If e.KeyValue <> Keys.Enter Then Exit Sub
                                                         UnterbereichWechseln_Inhalte()
                                                     End Sub
-        AddHandler Steuerungsmenu.BtnDokumente.MouseClick, AddressOf bge
+        AddHandler Steuerungsmenu.BtnDokumente.MouseClick, AddressOf Steuerungsmenu_BtnDokumente_MouseClick
         AddHandler Steuerungsmenu.BtnDokumente.KeyUp, Sub(sender As Object, e As KeyEventArgs)
                                                           If e.KeyValue <> Keys.Enter Then Exit Sub
                                                           UnterbereichWechseln_Dokumente()
                                                       End Sub
-        AddHandler Steuerungsmenu.BtnZoom.Click, AddressOf bgh
+        AddHandler Steuerungsmenu.BtnZoom.Click, AddressOf Steuerungsmenu_BtnZoom_Click
         AddHandler ZoomDialog.InhalteZoomGeaendert, Sub(sender As Object, e As BeurteilungInhalteZoom.InhalteZoomEventArgs)
                                                         ' The wait cursor is shown only while the content
                                                         ' rows are rescaled.
@@ -573,7 +573,7 @@ Partial Public Class BereichBeurteilungen
                                                         BeurteilungInhalteZeilen1.Skalieren()
                                                         Me.Cursor = Cursors.Default
                                                     End Sub
-        AddHandler Steuerungsmenu.BtnAnsicht.Click, AddressOf bgk
+        AddHandler Steuerungsmenu.BtnAnsicht.Click, AddressOf Steuerungsmenu_BtnAnsicht_Click
         AddHandler AnsichtDialog.InhalteAnsichtGeaendert, Sub(sender As Object, e As InhalteAnsicht.InhalteAnsichtEventArgs)
                                                               ' The wait cursor is shown only while the column
                                                               ' layout of the content rows is switched.
@@ -581,39 +581,39 @@ Partial Public Class BereichBeurteilungen
                                                               BeurteilungInhalteZeilen1.SpaltenAnzeigeUmstellen(False)
                                                               Me.Cursor = Cursors.Default
                                                           End Sub
-        AddHandler Me.VisibleChanged, AddressOf bgn
-        AddHandler MiAnzeige_ToggleBaum.Click, AddressOf bgp
-        AddHandler MiAnzeige_ToggleInfo.Click, AddressOf bgr
-        AddHandler MiAnzeige_ToggleFilter.Click, AddressOf bgt
-        AddHandler MiDrucken.Click, AddressOf bgv
-        AddHandler MiOrganisationsstruktur.EnabledChanged, AddressOf bgx
-        AddHandler MiBeurteilung.EnabledChanged, AddressOf bgz
-        AddHandler MiDokumente.EnabledChanged, AddressOf bhb
-        AddHandler MiAnzeige.EnabledChanged, AddressOf bhd
-        AddHandler MiDrucken.EnabledChanged, AddressOf bhf
-        AddHandler MsMenueBeurteilungen.EnabledChanged, AddressOf bhh
-        AddHandler MiBeurteilung.DropDownOpening, AddressOf bhj
+        AddHandler Me.VisibleChanged, AddressOf BereichBeurteilungen_VisibleChanged
+        AddHandler MiAnzeige_ToggleBaum.Click, AddressOf MiAnzeige_ToggleBaum_Click
+        AddHandler MiAnzeige_ToggleInfo.Click, AddressOf MiAnzeige_ToggleInfo_Click
+        AddHandler MiAnzeige_ToggleFilter.Click, AddressOf MiAnzeige_ToggleFilter_Click
+        AddHandler MiDrucken.Click, AddressOf MiDrucken_Click
+        AddHandler MiOrganisationsstruktur.EnabledChanged, AddressOf MiOrganisationsstruktur_EnabledChanged
+        AddHandler MiBeurteilung.EnabledChanged, AddressOf MiBeurteilung_EnabledChanged
+        AddHandler MiDokumente.EnabledChanged, AddressOf MiDokumente_EnabledChanged
+        AddHandler MiAnzeige.EnabledChanged, AddressOf MiAnzeige_EnabledChanged
+        AddHandler MiDrucken.EnabledChanged, AddressOf MiDrucken_EnabledChanged
+        AddHandler MsMenueBeurteilungen.EnabledChanged, AddressOf MsMenueBeurteilungen_EnabledChanged
+        AddHandler MiBeurteilung.DropDownOpening, AddressOf MiBeurteilung_DropDownOpening
 
-        AddHandler BeurteilungKopfzeile1.VisibleChanged, AddressOf bhl
-        AddHandler BeurteilungInhalteZeilen1.VisibleChanged, AddressOf bhn
+        AddHandler BeurteilungKopfzeile1.VisibleChanged, AddressOf BeurteilungKopfzeile1_VisibleChanged
+        AddHandler BeurteilungInhalteZeilen1.VisibleChanged, AddressOf BeurteilungInhalteZeilen1_VisibleChanged
 
-        AddHandler BtnBeurteilungenLeerInfo.MouseClick, AddressOf bhp
+        AddHandler BtnBeurteilungenLeerInfo.MouseClick, AddressOf BtnBeurteilungenLeerInfo_MouseClick
         ' Keyboard counterpart of the empty-list button; only Enter starts the action.
         AddHandler BtnBeurteilungenLeerInfo.KeyUp, Sub(sender As Object, e As KeyEventArgs)
                                                        If e.KeyValue <> Keys.Enter Then Exit Sub
                                                        BeurteilungenLeerAktion()
                                                    End Sub
-        AddHandler BtnDokumenteLeerInfo.MouseClick, AddressOf bhs
+        AddHandler BtnDokumenteLeerInfo.MouseClick, AddressOf BtnDokumenteLeerInfo_MouseClick
         AddHandler BtnDokumenteLeerInfo.KeyUp, Sub(sender As Object, e As KeyEventArgs)
                                                    If e.KeyValue <> Keys.Enter Then Exit Sub
                                                    DokumenteLeerAktion()
                                                End Sub
-        AddHandler CmsBaum.Opening, AddressOf bhu
-        AddHandler CmsDgvBeurteilungenDirekt.Opening, AddressOf bhw
-        AddHandler CmsDgvDokumenteDirekt.Opening, AddressOf bhy
+        AddHandler CmsBaum.Opening, AddressOf CmsBaum_Opening
+        AddHandler CmsDgvBeurteilungenDirekt.Opening, AddressOf CmsDgvBeurteilungenDirekt_Opening
+        AddHandler CmsDgvDokumenteDirekt.Opening, AddressOf CmsDgvDokumenteDirekt_Opening
 
-        AddHandler MiDokumente.DropDownOpening, AddressOf bia
-        AddHandler MiOrganisationsstruktur.DropDownOpening, AddressOf bic
+        AddHandler MiDokumente.DropDownOpening, AddressOf MiDokumente_DropDownOpening
+        AddHandler MiOrganisationsstruktur.DropDownOpening, AddressOf MiOrganisationsstruktur_DropDownOpening
 
         'Buttons der Beurteilungstelle
         AddHandler DgvBeurteilungenDirekt.KeyDown,
@@ -651,36 +651,36 @@ Partial Public Class BereichBeurteilungen
 
         ' Copy, cut and move get a separate handler for each menu, while new, rename and delete
         ' share one handler across menus.
-        AddHandler MiOrganisationsstruktur_OeKopieren.Click, AddressOf bij
-        AddHandler CmsBaum_OeKopieren.Click, AddressOf bil
+        AddHandler MiOrganisationsstruktur_OeKopieren.Click, AddressOf MiOrganisationsstruktur_OeKopieren_Click
+        AddHandler CmsBaum_OeKopieren.Click, AddressOf CmsBaum_OeKopieren_Click
 
-        AddHandler MiOrganisationsstruktur_OeAusschneiden.Click, AddressOf bin
-        AddHandler CmsBaum_OeAusschneiden.Click, AddressOf bip
+        AddHandler MiOrganisationsstruktur_OeAusschneiden.Click, AddressOf MiOrganisationsstruktur_OeAusschneiden_Click
+        AddHandler CmsBaum_OeAusschneiden.Click, AddressOf CmsBaum_OeAusschneiden_Click
 
         AddHandler MiOrganisationsstruktur_OeEinfuegen.Click, AddressOf OeEinfuegen
 
         AddHandler MiOrganisationsstruktur_OeLoeschen.Click, AddressOf OeLoeschen
         AddHandler CmsBaum_OeLoeschen.Click, AddressOf OeLoeschen
 
-        AddHandler MiOrganisationsstruktur_OeVerschiebenHoch.Click, AddressOf bir
-        AddHandler CmsBaum_OeVerschiebenHoch.Click, AddressOf bit
+        AddHandler MiOrganisationsstruktur_OeVerschiebenHoch.Click, AddressOf MiOrganisationsstruktur_OeVerschiebenHoch_Click
+        AddHandler CmsBaum_OeVerschiebenHoch.Click, AddressOf CmsBaum_OeVerschiebenHoch_Click
 
-        AddHandler MiOrganisationsstruktur_OeVerschiebenRunter.Click, AddressOf biv
-        AddHandler CmsBaum_OeVerschiebenRunter.Click, AddressOf bix
+        AddHandler MiOrganisationsstruktur_OeVerschiebenRunter.Click, AddressOf MiOrganisationsstruktur_OeVerschiebenRunter_Click
+        AddHandler CmsBaum_OeVerschiebenRunter.Click, AddressOf CmsBaum_OeVerschiebenRunter_Click
 
         ' Open, copy and cut have one handler per grid and per menu; delete shares one handler for
         ' all three.
-        AddHandler MiBeurteilung_Oeffnen.Click, AddressOf biz
-        AddHandler CmsDgvBeurteilungenDirekt_Oeffnen.Click, AddressOf bjb
-        AddHandler CmsDgvBeurteilungenUntergeordnet_Oeffnen.Click, AddressOf bjd
+        AddHandler MiBeurteilung_Oeffnen.Click, AddressOf MiBeurteilung_Oeffnen_Click
+        AddHandler CmsDgvBeurteilungenDirekt_Oeffnen.Click, AddressOf CmsDgvBeurteilungenDirekt_Oeffnen_Click
+        AddHandler CmsDgvBeurteilungenUntergeordnet_Oeffnen.Click, AddressOf CmsDgvBeurteilungenUntergeordnet_Oeffnen_Click
 
-        AddHandler MiBeurteilung_Kopieren.Click, AddressOf bjf
-        AddHandler CmsDgvBeurteilungenDirekt_Kopieren.Click, AddressOf bjh
-        AddHandler CmsDgvBeurteilungenUntergeordnet_Kopieren.Click, AddressOf bjj
+        AddHandler MiBeurteilung_Kopieren.Click, AddressOf MiBeurteilung_Kopieren_Click
+        AddHandler CmsDgvBeurteilungenDirekt_Kopieren.Click, AddressOf CmsDgvBeurteilungenDirekt_Kopieren_Click
+        AddHandler CmsDgvBeurteilungenUntergeordnet_Kopieren.Click, AddressOf CmsDgvBeurteilungenUntergeordnet_Kopieren_Click
 
-        AddHandler MiBeurteilung_Ausschneiden.Click, AddressOf bjl
-        AddHandler CmsDgvBeurteilungenDirekt_Ausschneiden.Click, AddressOf bjn
-        AddHandler CmsDgvBeurteilungenUntergeordnet_Ausschneiden.Click, AddressOf bjp
+        AddHandler MiBeurteilung_Ausschneiden.Click, AddressOf MiBeurteilung_Ausschneiden_Click
+        AddHandler CmsDgvBeurteilungenDirekt_Ausschneiden.Click, AddressOf CmsDgvBeurteilungenDirekt_Ausschneiden_Click
+        AddHandler CmsDgvBeurteilungenUntergeordnet_Ausschneiden.Click, AddressOf CmsDgvBeurteilungenUntergeordnet_Ausschneiden_Click
 
         ' New is offered from the main menu, the tree and the direct grid; the subordinate grid
         ' has no new command.
@@ -695,7 +695,7 @@ Partial Public Class BereichBeurteilungen
         AddHandler CmsDgvBeurteilungenDirekt_Loeschen.Click, AddressOf BeurteilungLoeschen
         AddHandler CmsDgvBeurteilungenUntergeordnet_Loeschen.Click, AddressOf BeurteilungLoeschen
 
-        AddHandler MiBeurteilung_Schliessen.Click, AddressOf bjr
+        AddHandler MiBeurteilung_Schliessen.Click, AddressOf MiBeurteilung_Schliessen_Click
 
         ' The lists are reloaded before the new id is opened, and edit mode is entered only after
         ' it is open. The second reload argument is passed only when the fast-connection option is
@@ -713,8 +713,8 @@ Partial Public Class BereichBeurteilungen
                                                                      BeurteilungBearbeiten(Globales.Bearbeitungsmodus.Bearbeiten, True)
                                                                  End Sub
 
-        AddHandler BeurteilungKopfzeile1.BeurteilungBearbeitet, AddressOf bju
-        AddHandler BeurteilungKopfzeile1.BeurteilungGeschlossen, AddressOf bjw
+        AddHandler BeurteilungKopfzeile1.BeurteilungBearbeitet, AddressOf BeurteilungKopfzeile1_BeurteilungBearbeitet
+        AddHandler BeurteilungKopfzeile1.BeurteilungGeschlossen, AddressOf BeurteilungKopfzeile1_BeurteilungGeschlossen
 
         ' All content-row commands share one handler, which tells them apart by the clicked item.
         AddHandler MiBeurteilung_Inhalt_ZeileAusblenden.Click, AddressOf BuZeile_ImGridBearbeiten
@@ -728,25 +728,25 @@ Partial Public Class BereichBeurteilungen
         AddHandler MiBeurteilung_Inhalt_ZeileNeuLeer.Click, AddressOf BuZeile_ImGridBearbeiten
 
         'Buttons der Dokumente
-        AddHandler MiDokumente_Oeffnen.Click, AddressOf bjy
-        AddHandler CmsDgvDokumenteDirekt_Oeffnen.Click, AddressOf bka
-        AddHandler CmsDgvDokumenteUntergeordnet_Oeffnen.Click, AddressOf bkc
+        AddHandler MiDokumente_Oeffnen.Click, AddressOf MiDokumente_Oeffnen_Click
+        AddHandler CmsDgvDokumenteDirekt_Oeffnen.Click, AddressOf CmsDgvDokumenteDirekt_Oeffnen_Click
+        AddHandler CmsDgvDokumenteUntergeordnet_Oeffnen.Click, AddressOf CmsDgvDokumenteUntergeordnet_Oeffnen_Click
 
         AddHandler MiDokumente_Neu.Click, AddressOf DokumentNeuAnlegen
         AddHandler CmsBaum_DokNeu.Click, AddressOf DokumentNeuAnlegen
         AddHandler CmsDgvDokumenteDirekt_Neu.Click, AddressOf DokumentNeuAnlegen
 
-        AddHandler MiDokumente_Bearbeiten.Click, AddressOf bke
-        AddHandler CmsDgvDokumenteDirekt_Bearbeiten.Click, AddressOf bkg
-        AddHandler CmsDgvDokumenteUntergeordnet_Bearbeiten.Click, AddressOf bki
+        AddHandler MiDokumente_Bearbeiten.Click, AddressOf MiDokumente_Bearbeiten_Click
+        AddHandler CmsDgvDokumenteDirekt_Bearbeiten.Click, AddressOf CmsDgvDokumenteDirekt_Bearbeiten_Click
+        AddHandler CmsDgvDokumenteUntergeordnet_Bearbeiten.Click, AddressOf CmsDgvDokumenteUntergeordnet_Bearbeiten_Click
 
-        AddHandler MiDokumente_Kopieren.Click, AddressOf bkk
-        AddHandler CmsDgvDokumenteDirekt_Kopieren.Click, AddressOf bkm
-        AddHandler CmsDgvDokumenteUntergeordnet_Kopieren.Click, AddressOf bko
+        AddHandler MiDokumente_Kopieren.Click, AddressOf MiDokumente_Kopieren_Click
+        AddHandler CmsDgvDokumenteDirekt_Kopieren.Click, AddressOf CmsDgvDokumenteDirekt_Kopieren_Click
+        AddHandler CmsDgvDokumenteUntergeordnet_Kopieren.Click, AddressOf CmsDgvDokumenteUntergeordnet_Kopieren_Click
 
-        AddHandler MiDokumente_Ausschneiden.Click, AddressOf bkq
-        AddHandler CmsDgvDokumenteDirekt_Ausschneiden.Click, AddressOf bks
-        AddHandler CmsDgvDokumenteUntergeordnet_Ausschneiden.Click, AddressOf bku
+        AddHandler MiDokumente_Ausschneiden.Click, AddressOf MiDokumente_Ausschneiden_Click
+        AddHandler CmsDgvDokumenteDirekt_Ausschneiden.Click, AddressOf CmsDgvDokumenteDirekt_Ausschneiden_Click
+        AddHandler CmsDgvDokumenteUntergeordnet_Ausschneiden.Click, AddressOf CmsDgvDokumenteUntergeordnet_Ausschneiden_Click
 
         AddHandler MiDokumente_Einfuegen.Click, AddressOf DokumentEinfuegen
         AddHandler CmsDgvDokumenteDirekt_Einfuegen.Click, AddressOf DokumentEinfuegen
@@ -762,186 +762,186 @@ Partial Public Class BereichBeurteilungen
     End Sub
 
     ' Die Ziele der AddHandler-Aufrufe oben; jedes ruft die Methode auf, die die Aktion ausführt.
-    Private Sub bft(sender As Object, e As EventArgs)
+    Private Sub Steuerungsmenu_BtnFilter_Click(sender As Object, e As EventArgs)
         Filter_Click(sender, e)
     End Sub
-    Private Sub bfv(sender As Object, e As EventArgs)
+    Private Sub Steuerungsmenu_BtnSchliessen_MouseClick(sender As Object, e As EventArgs)
         UnterbereichWechsel_Liste()
     End Sub
-    Private Sub bfy(sender As Object, e As EventArgs)
+    Private Sub Steuerungsmenu_BtnKopfzeile_MouseClick(sender As Object, e As EventArgs)
         UnterbereichWechsel_Kopfdaten()
     End Sub
-    Private Sub bgb(sender As Object, e As EventArgs)
+    Private Sub Steuerungsmenu_BtnInhalte_MouseClick(sender As Object, e As EventArgs)
         UnterbereichWechsel_Zeilen()
     End Sub
-    Private Sub bge(sender As Object, e As EventArgs)
+    Private Sub Steuerungsmenu_BtnDokumente_MouseClick(sender As Object, e As EventArgs)
         UnterbereichWechsel_Dokumente()
     End Sub
-    Private Sub bgh(sender As Object, e As EventArgs)
+    Private Sub Steuerungsmenu_BtnZoom_Click(sender As Object, e As EventArgs)
         ZoomMenu_Click(sender, e)
     End Sub
-    Private Sub bgk(sender As Object, e As EventArgs)
+    Private Sub Steuerungsmenu_BtnAnsicht_Click(sender As Object, e As EventArgs)
         InhalteAnsicht_Click(sender, e)
     End Sub
-    Private Sub bgn(sender As Object, e As EventArgs)
+    Private Sub BereichBeurteilungen_VisibleChanged(sender As Object, e As EventArgs)
         ToggleBeurteilung()
     End Sub
-    Private Sub bgp(sender As Object, e As EventArgs)
+    Private Sub MiAnzeige_ToggleBaum_Click(sender As Object, e As EventArgs)
         ToggleBaum()
     End Sub
-    Private Sub bgr(sender As Object, e As EventArgs)
+    Private Sub MiAnzeige_ToggleInfo_Click(sender As Object, e As EventArgs)
         ToggleInfoBereich()
     End Sub
-    Private Sub bgt(sender As Object, e As EventArgs)
+    Private Sub MiAnzeige_ToggleFilter_Click(sender As Object, e As EventArgs)
         ToggleFilterBereich()
     End Sub
-    Private Sub bgv(sender As Object, e As EventArgs)
+    Private Sub MiDrucken_Click(sender As Object, e As EventArgs)
         Drucken_Click(sender, e)
     End Sub
-    Private Sub bgx(sender As Object, e As EventArgs)
+    Private Sub MiOrganisationsstruktur_EnabledChanged(sender As Object, e As EventArgs)
         FarbschemaAnwenden_Reaktion(sender, e)
     End Sub
-    Private Sub bgz(sender As Object, e As EventArgs)
+    Private Sub MiBeurteilung_EnabledChanged(sender As Object, e As EventArgs)
         FarbschemaAnwenden_Reaktion(sender, e)
     End Sub
-    Private Sub bhb(sender As Object, e As EventArgs)
+    Private Sub MiDokumente_EnabledChanged(sender As Object, e As EventArgs)
         FarbschemaAnwenden_Reaktion(sender, e)
     End Sub
-    Private Sub bhd(sender As Object, e As EventArgs)
+    Private Sub MiAnzeige_EnabledChanged(sender As Object, e As EventArgs)
         FarbschemaAnwenden_Reaktion(sender, e)
     End Sub
-    Private Sub bhf(sender As Object, e As EventArgs)
+    Private Sub MiDrucken_EnabledChanged(sender As Object, e As EventArgs)
         FarbschemaAnwenden_Reaktion(sender, e)
     End Sub
-    Private Sub bhh(sender As Object, e As EventArgs)
+    Private Sub MsMenueBeurteilungen_EnabledChanged(sender As Object, e As EventArgs)
         FarbschemaAnwenden_Reaktion(sender, e)
     End Sub
-    Private Sub bhj(sender As Object, e As EventArgs)
+    Private Sub MiBeurteilung_DropDownOpening(sender As Object, e As EventArgs)
         MenuAktualisieren_Beurteilungsliste(sender, e)
     End Sub
-    Private Sub bhl(sender As Object, e As EventArgs)
+    Private Sub BeurteilungKopfzeile1_VisibleChanged(sender As Object, e As EventArgs)
         MenuAktualisieren_Beurteilung(sender, e)
     End Sub
-    Private Sub bhn(sender As Object, e As EventArgs)
+    Private Sub BeurteilungInhalteZeilen1_VisibleChanged(sender As Object, e As EventArgs)
         MenuAktualisieren_Beurteilung(sender, e)
     End Sub
-    Private Sub bhp(sender As Object, e As EventArgs)
+    Private Sub BtnBeurteilungenLeerInfo_MouseClick(sender As Object, e As EventArgs)
         BtnBeurteilungen_Clear_Click(sender, e)
     End Sub
-    Private Sub bhs(sender As Object, e As EventArgs)
+    Private Sub BtnDokumenteLeerInfo_MouseClick(sender As Object, e As EventArgs)
         BtnDokumente_Clear_Click(sender, e)
     End Sub
-    Private Sub bhu(sender As Object, e As CancelEventArgs)
+    Private Sub CmsBaum_Opening(sender As Object, e As CancelEventArgs)
         Cms_Baum_Opening(sender, e)
     End Sub
-    Private Sub bhw(sender As Object, e As EventArgs)
+    Private Sub CmsDgvBeurteilungenDirekt_Opening(sender As Object, e As EventArgs)
         MenuAktualisieren_BeurteilungenDirektAktiv(sender, e)
     End Sub
-    Private Sub bhy(sender As Object, e As EventArgs)
+    Private Sub CmsDgvDokumenteDirekt_Opening(sender As Object, e As EventArgs)
         MenuAktualisieren_DokumenteDirektAktiv(sender, e)
     End Sub
-    Private Sub bia(sender As Object, e As EventArgs)
+    Private Sub MiDokumente_DropDownOpening(sender As Object, e As EventArgs)
         CmsDgvDokumente_Opening(sender, e)
     End Sub
-    Private Sub bic(sender As Object, e As EventArgs)
+    Private Sub MiOrganisationsstruktur_DropDownOpening(sender As Object, e As EventArgs)
         MenuAktualisieren_OeEinfuegenZiel(sender, e)
     End Sub
-    Private Sub bij(sender As Object, e As EventArgs)
+    Private Sub MiOrganisationsstruktur_OeKopieren_Click(sender As Object, e As EventArgs)
         OeKopieren(sender, e)
     End Sub
-    Private Sub bil(sender As Object, e As EventArgs)
+    Private Sub CmsBaum_OeKopieren_Click(sender As Object, e As EventArgs)
         OeKopieren(sender, e)
     End Sub
-    Private Sub bin(sender As Object, e As EventArgs)
+    Private Sub MiOrganisationsstruktur_OeAusschneiden_Click(sender As Object, e As EventArgs)
         OeVerschieben(sender, e)
     End Sub
-    Private Sub bip(sender As Object, e As EventArgs)
+    Private Sub CmsBaum_OeAusschneiden_Click(sender As Object, e As EventArgs)
         OeVerschieben(sender, e)
     End Sub
-    Private Sub bir(sender As Object, e As EventArgs)
+    Private Sub MiOrganisationsstruktur_OeVerschiebenHoch_Click(sender As Object, e As EventArgs)
         BaumKnotenSortierungNachOben(sender, e)
     End Sub
-    Private Sub bit(sender As Object, e As EventArgs)
+    Private Sub CmsBaum_OeVerschiebenHoch_Click(sender As Object, e As EventArgs)
         BaumKnotenSortierungNachOben(sender, e)
     End Sub
-    Private Sub biv(sender As Object, e As EventArgs)
+    Private Sub MiOrganisationsstruktur_OeVerschiebenRunter_Click(sender As Object, e As EventArgs)
         BaumKnotenSortierungNachUnten(sender, e)
     End Sub
-    Private Sub bix(sender As Object, e As EventArgs)
+    Private Sub CmsBaum_OeVerschiebenRunter_Click(sender As Object, e As EventArgs)
         BaumKnotenSortierungNachUnten(sender, e)
     End Sub
-    Private Sub biz(sender As Object, e As EventArgs)
+    Private Sub MiBeurteilung_Oeffnen_Click(sender As Object, e As EventArgs)
         BeurteilungBearbeitenMenu_CLick(sender, e)
     End Sub
-    Private Sub bjb(sender As Object, e As EventArgs)
+    Private Sub CmsDgvBeurteilungenDirekt_Oeffnen_Click(sender As Object, e As EventArgs)
         BeurteilungBearbeitenContextMenu_CLick(sender, e)
     End Sub
-    Private Sub bjd(sender As Object, e As EventArgs)
+    Private Sub CmsDgvBeurteilungenUntergeordnet_Oeffnen_Click(sender As Object, e As EventArgs)
         BeurteilungBearbeitenContextMenu_CLick(sender, e)
     End Sub
-    Private Sub bjf(sender As Object, e As EventArgs)
+    Private Sub MiBeurteilung_Kopieren_Click(sender As Object, e As EventArgs)
         BeurteilungenKopieren(sender, e)
     End Sub
-    Private Sub bjh(sender As Object, e As EventArgs)
+    Private Sub CmsDgvBeurteilungenDirekt_Kopieren_Click(sender As Object, e As EventArgs)
         BeurteilungenKopieren(sender, e)
     End Sub
-    Private Sub bjj(sender As Object, e As EventArgs)
+    Private Sub CmsDgvBeurteilungenUntergeordnet_Kopieren_Click(sender As Object, e As EventArgs)
         BeurteilungenKopieren(sender, e)
     End Sub
-    Private Sub bjl(sender As Object, e As EventArgs)
+    Private Sub MiBeurteilung_Ausschneiden_Click(sender As Object, e As EventArgs)
         BeurteilungKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
     End Sub
-    Private Sub bjn(sender As Object, e As EventArgs)
+    Private Sub CmsDgvBeurteilungenDirekt_Ausschneiden_Click(sender As Object, e As EventArgs)
         BeurteilungKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
     End Sub
-    Private Sub bjp(sender As Object, e As EventArgs)
+    Private Sub CmsDgvBeurteilungenUntergeordnet_Ausschneiden_Click(sender As Object, e As EventArgs)
         BeurteilungKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
     End Sub
-    Private Sub bjr(sender As Object, e As EventArgs)
+    Private Sub MiBeurteilung_Schliessen_Click(sender As Object, e As EventArgs)
         BeurteilungSchliessen()
     End Sub
-    Private Sub bju(sender As Object, e As BeurteilungBearbeitetEventArgs)
+    Private Sub BeurteilungKopfzeile1_BeurteilungBearbeitet(sender As Object, e As BeurteilungBearbeitetEventArgs)
         BeurteilungenLadenUndAnzeigen(True)
         ' Mit gefüllten Pflichtfeldern wird der Inhalt wählbar (Assistent Schritt 6).
         Steuerungsmenu.BtnInhalte.Enabled = BeurteilungKopfzeile1.PflichtfelderGefuellt(False)
     End Sub
-    Private Sub bjw(sender As Object, e As BeurteilungBearbeitetEventArgs)
+    Private Sub BeurteilungKopfzeile1_BeurteilungGeschlossen(sender As Object, e As BeurteilungBearbeitetEventArgs)
         BeurteilungSchliessen()
     End Sub
-    Private Sub bjy(sender As Object, e As EventArgs)
+    Private Sub MiDokumente_Oeffnen_Click(sender As Object, e As EventArgs)
         DokumentOeffnen()
     End Sub
-    Private Sub bka(sender As Object, e As EventArgs)
+    Private Sub CmsDgvDokumenteDirekt_Oeffnen_Click(sender As Object, e As EventArgs)
         DokumentOeffnen()
     End Sub
-    Private Sub bkc(sender As Object, e As EventArgs)
+    Private Sub CmsDgvDokumenteUntergeordnet_Oeffnen_Click(sender As Object, e As EventArgs)
         DokumentOeffnen()
     End Sub
-    Private Sub bke(sender As Object, e As EventArgs)
+    Private Sub MiDokumente_Bearbeiten_Click(sender As Object, e As EventArgs)
         DokumentBearbeiten()
     End Sub
-    Private Sub bkg(sender As Object, e As EventArgs)
+    Private Sub CmsDgvDokumenteDirekt_Bearbeiten_Click(sender As Object, e As EventArgs)
         DokumentBearbeiten()
     End Sub
-    Private Sub bki(sender As Object, e As EventArgs)
+    Private Sub CmsDgvDokumenteUntergeordnet_Bearbeiten_Click(sender As Object, e As EventArgs)
         DokumentBearbeiten()
     End Sub
-    Private Sub bkk(sender As Object, e As EventArgs)
+    Private Sub MiDokumente_Kopieren_Click(sender As Object, e As EventArgs)
         DokumentKopieraktionInitialisieren(Globales.KopierAktionsTyp.Kopieren)
     End Sub
-    Private Sub bkm(sender As Object, e As EventArgs)
+    Private Sub CmsDgvDokumenteDirekt_Kopieren_Click(sender As Object, e As EventArgs)
         DokumentKopieraktionInitialisieren(Globales.KopierAktionsTyp.Kopieren)
     End Sub
-    Private Sub bko(sender As Object, e As EventArgs)
+    Private Sub CmsDgvDokumenteUntergeordnet_Kopieren_Click(sender As Object, e As EventArgs)
         DokumentKopieraktionInitialisieren(Globales.KopierAktionsTyp.Kopieren)
     End Sub
-    Private Sub bkq(sender As Object, e As EventArgs)
+    Private Sub MiDokumente_Ausschneiden_Click(sender As Object, e As EventArgs)
         DokumentKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
     End Sub
-    Private Sub bks(sender As Object, e As EventArgs)
+    Private Sub CmsDgvDokumenteDirekt_Ausschneiden_Click(sender As Object, e As EventArgs)
         DokumentKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
     End Sub
-    Private Sub bku(sender As Object, e As EventArgs)
+    Private Sub CmsDgvDokumenteUntergeordnet_Ausschneiden_Click(sender As Object, e As EventArgs)
         DokumentKopieraktionInitialisieren(Globales.KopierAktionsTyp.Verschieben)
     End Sub
 
