@@ -150,31 +150,31 @@ Partial Public Class BereichBeurteilungen
     ''' </summary>
     Public Property AktiverUnterbereich As String
         Get
-            Dim __bereich As String = ""
+            Dim bereich As String = ""
 
             If BeurteilungInhalteZeilen1.Visible Then
-                __bereich = BeurteilungInhalteZeilen1.Name
+                bereich = BeurteilungInhalteZeilen1.Name
             ElseIf BeurteilungKopfzeile1.Visible Then
-                __bereich = BeurteilungKopfzeile1.Name
+                bereich = BeurteilungKopfzeile1.Name
             ElseIf BeurteilungListe.Visible Then
-                __bereich = BeurteilungListe.Name
+                bereich = BeurteilungListe.Name
             ElseIf DokumenteListe.Visible Then
-                __bereich = DokumenteListe.Name
+                bereich = DokumenteListe.Name
             Else
                 Log.Warn("unbekannter bereich")
             End If
 
-            Return __bereich
+            Return bereich
         End Get
         Set(value As String)
             ' Matching ignores case and surrounding spaces, so " beurteilungliste " selects the
             ' list view. A Nothing value throws here, before any view changes.
-            Dim __bereich As String = value.Trim().ToUpper()
+            Dim bereich As String = value.Trim().ToUpper()
 
             ' Each branch makes exactly one of the four views visible, fills the info text and
             ' restyles all four tab buttons. A new view needs a branch here and a check in the
             ' getter.
-            If __bereich = BeurteilungListe.Name.ToUpper() Then
+            If bereich = BeurteilungListe.Name.ToUpper() Then
                 BeurteilungListe.Visible = True
                 BeurteilungKopfzeile1.Visible = False
                 BeurteilungInhalteZeilen1.Visible = False
@@ -199,7 +199,7 @@ Partial Public Class BereichBeurteilungen
                 Steuerungsmenu.BtnZoom.Enabled = False
                 Steuerungsmenu.BtnSchliessen.BringToFront()
 
-            ElseIf __bereich = BeurteilungKopfzeile1.Name.ToUpper() Then
+            ElseIf bereich = BeurteilungKopfzeile1.Name.ToUpper() Then
                 BeurteilungListe.Visible = False
                 BeurteilungKopfzeile1.Visible = True
                 BeurteilungInhalteZeilen1.Visible = False
@@ -227,7 +227,7 @@ Partial Public Class BereichBeurteilungen
                     WizardAnzeigen(6, ParentForm)
                 End If
 
-            ElseIf __bereich = BeurteilungInhalteZeilen1.Name.ToUpper() Then
+            ElseIf bereich = BeurteilungInhalteZeilen1.Name.ToUpper() Then
                 BeurteilungListe.Visible = False
                 BeurteilungKopfzeile1.Visible = False
                 BeurteilungInhalteZeilen1.Visible = True
@@ -253,7 +253,7 @@ Partial Public Class BereichBeurteilungen
                 End If
 
 
-            ElseIf __bereich = DokumenteListe.Name.ToUpper() Then
+            ElseIf bereich = DokumenteListe.Name.ToUpper() Then
                 BeurteilungListe.Visible = False
                 BeurteilungKopfzeile1.Visible = False
                 BeurteilungInhalteZeilen1.Visible = False
@@ -314,13 +314,13 @@ Partial Public Class BereichBeurteilungen
     ''' </summary>
     Public ReadOnly Property DatenGeaendert As Boolean
         Get
-            Dim __flag As Boolean = False
+            Dim geaendert As Boolean = False
 
             If BeurteilungKopfzeile1.DatenGeaendert Then
-                __flag = True
+                geaendert = True
             End If
 
-            Return __flag
+            Return geaendert
         End Get
     End Property
 
@@ -508,8 +508,8 @@ Partial Public Class BereichBeurteilungen
             End If
             AnzeigeUmschalten()
 
-        Catch __exception As Exception
-            Log.Error(__exception)
+        Catch ex As Exception
+            Log.Error(ex)
         End Try
     End Sub
 
