@@ -342,8 +342,6 @@ Partial Public Class BereichBeurteilungen
                 TvBaum.ContextMenuStrip.Enabled = False
                 MsMenueBeurteilungen.Enabled = False
 
-                Dim __unternehmen As Organisationseinheit = AktuellesUnternehmen
-
             Else
                 ScBeurteilungenUndInfoUndFilter.BringToFront()
                 TvBaum.ContextMenuStrip.Enabled = True
