@@ -5562,11 +5562,11 @@ fertig:
         MiBeurteilung.Enabled = BeurteilungListe.Visible Or BeurteilungKopfzeile1.Visible Or BeurteilungInhalteZeilen1.Visible
     End Sub
 
-    Private Sub BtnBeurteilungen_Clear_Click(BtnBeurteilungen_WidgetAdded As Object, e As EventArgs)
+    Private Sub BtnBeurteilungen_Clear_Click(sender As Object, e As EventArgs)
         BeurteilungenLeerAktion()
     End Sub
 
-    Private Sub BtnDokumente_Clear_Click(BtnBeurteilungen_WidgetAdded As Object, e As EventArgs)
+    Private Sub BtnDokumente_Clear_Click(sender As Object, e As EventArgs)
         DokumenteLeerAktion()
     End Sub
 
