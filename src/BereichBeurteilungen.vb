@@ -1503,7 +1503,7 @@ Partial Public Class BereichBeurteilungen
                 End If
             End If
 
-            Dim OrgTypCode As Integer = 2
+            Dim OrgTypCode As Integer = Organisationstyp.Organisationseinheit
             Dim NameDerNeuenOe As String = ""
 
             Dim ed As EingabeDialog = New EingabeDialog("Bitte geben Sie die Bezeichnung der neuen OE ein:",
@@ -4082,7 +4082,7 @@ Partial Public Class BereichBeurteilungen
             If quellknoten IsNot Nothing Then
                 BaumtiefeErmitteln(OeEbenenTiefe, quellknoten)
             End If
-            If zielknoten.Level + OeEbenenTiefe > 5 Then
+            If zielknoten.Level + OeEbenenTiefe > MaximaleBaumTiefe Then
                 errormessage.SetValues(False, "Es kann keine weitere untergeordnete OE an dieser Stelle erstellt werden, da die maximale Anzahl an Ebenen erreicht ist.")
                 Return errormessage
             End If
@@ -5106,7 +5106,7 @@ Partial Public Class BereichBeurteilungen
                     '###############################################
 
                     'Nur, wenn der aktuelle Benutzer die Berechtigung hat, die Beurteilungen zu sperren.
-                    If Globales.AktuellerBenutzer Is Nothing OrElse CInt(Globales.AktuellerBenutzer.Berechtigung) < 1 Then
+                    If Globales.AktuellerBenutzer Is Nothing OrElse Globales.AktuellerBenutzer.Berechtigung < Globales.BenutzerBerechtigung.Schreiben Then
                         ' The hint is added only while the lock is still pending, so a refusal
                         ' caused by another user's lock keeps its own message. The jump leaves
                         ' Success unchanged, so a pending lock without rights is returned as
