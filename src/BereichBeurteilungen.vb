@@ -3385,8 +3385,7 @@ Partial Public Class BereichBeurteilungen
             End If
             ' Requires a selected node whose Tag is an Organisationseinheit. Unlike the display
             ' method, this has no check for Nothing.
-            Dim strukturBaumNode As TreeNode = DirectCast(TvBaum.SelectedNode, TreeNode)
-            Dim org_einheit As Organisationseinheit = DirectCast(strukturBaumNode.Tag, Organisationseinheit)
+            Dim org_einheit As Organisationseinheit = DirectCast(TvBaum.SelectedNode.Tag, Organisationseinheit)
             Dim rv As New ReturnValue()
             ' Only in the network edition with the extra fast-connection functions is the unit
             ' reloaded from the database first. If that fails, the tree is rebuilt and no document
