@@ -456,9 +456,9 @@ Partial Public Class BeurteilungInhalte
     Private Sub AddHandlers()
         NLogger.Log.Trace("")
 
-        AddHandler ZeilenSchnellfilter1.SchnellfilterGeaendert, AddressOf kr
+        AddHandler ZeilenSchnellfilter1.SchnellfilterGeaendert, AddressOf ZeilenSchnellfilter1_SchnellfilterGeaendert
 
-        AddHandler BtnLeerInfo.MouseClick, AddressOf kt
+        AddHandler BtnLeerInfo.MouseClick, AddressOf BtnLeerInfo_MouseClick
 
 
         AddHandler BtnLeerInfo.KeyUp, Sub(sender As Object, e As KeyEventArgs)
@@ -492,25 +492,25 @@ Partial Public Class BeurteilungInhalte
 
                                              End Sub
         AddHandler Arbeitsbereich.MouseEnter, Sub(sender As Object, e As EventArgs)
-                                                  ky()
+                                                  Arbeitsbereich_MouseEnter()
                                               End Sub
         AddHandler Arbeitsumgebung.MouseEnter, Sub(sender As Object, e As EventArgs)
-                                                   lb()
+                                                   Arbeitsumgebung_MouseEnter()
                                                End Sub
         AddHandler Teilbereich.MouseEnter, Sub(sender As Object, e As EventArgs)
-                                               ld()
+                                               Teilbereich_MouseEnter()
                                            End Sub
         AddHandler Gefaehrdung.MouseEnter, Sub(sender As Object, e As EventArgs)
-                                               lf()
+                                               Gefaehrdung_MouseEnter()
                                            End Sub
         AddHandler Massnahme.MouseEnter, Sub(sender As Object, e As EventArgs)
-                                             lh()
+                                             Massnahme_MouseEnter()
                                          End Sub
         AddHandler MassnahmeWerWannWie.MouseEnter, Sub(sender As Object, e As EventArgs)
-                                                       lj()
+                                                       MassnahmeWerWannWie_MouseEnter()
                                                    End Sub
         AddHandler WirksamkeitWerWannWie.MouseEnter, Sub(sender As Object, e As EventArgs)
-                                                         ll()
+                                                         WirksamkeitWerWannWie_MouseEnter()
                                                      End Sub
 
         AddHandler col01_Arbeitsbereich.SizeChanged, Sub(sender As Object, e As EventArgs)
@@ -562,7 +562,7 @@ Partial Public Class BeurteilungInhalte
                                                             End Sub
 
         AddHandler Me.VisibleChanged, Sub(sender As Object, e As EventArgs)
-                                          lu()
+                                          BeurteilungInhalte_VisibleChanged()
                                       End Sub
 
     End Sub
@@ -570,38 +570,38 @@ Partial Public Class BeurteilungInhalte
         SpaltenÄnderungHandeln = True
     End Sub
     REM Schnellfilter geändert: alle oder nur gewählte Zeilen von oben anzeigen
-    Private Sub kr()
+    Private Sub ZeilenSchnellfilter1_SchnellfilterGeaendert()
         AlleZeilenAngezeigt = ZeilenSchnellfilter1.AnzeigenAlle
         ZeilenAnzeigen(-2)
         VerticalAuf0Scrollen()
     End Sub
-    Private Sub kt()
+    Private Sub BtnLeerInfo_MouseClick()
         LeerAktion()
     End Sub
     REM Maus über einem Spaltenkopf: eine folgende Breitenänderung der Spalte kommt vom Anwender
-    Private Sub ky()
+    Private Sub Arbeitsbereich_MouseEnter()
         WurdeGeklickt()
     End Sub
-    Private Sub lb()
+    Private Sub Arbeitsumgebung_MouseEnter()
         WurdeGeklickt()
     End Sub
-    Private Sub ld()
+    Private Sub Teilbereich_MouseEnter()
         WurdeGeklickt()
     End Sub
-    Private Sub lf()
+    Private Sub Gefaehrdung_MouseEnter()
         WurdeGeklickt()
     End Sub
-    Private Sub lh()
+    Private Sub Massnahme_MouseEnter()
         WurdeGeklickt()
     End Sub
-    Private Sub lj()
+    Private Sub MassnahmeWerWannWie_MouseEnter()
         WurdeGeklickt()
     End Sub
-    Private Sub ll()
+    Private Sub WirksamkeitWerWannWie_MouseEnter()
         WurdeGeklickt()
     End Sub
     REM Beim Einblenden die Spaltenansicht anwenden
-    Private Sub lu()
+    Private Sub BeurteilungInhalte_VisibleChanged()
         If Me.Visible AndAlso IstInitialisiert Then SpaltenAnzeigeUmstellen()
     End Sub
     REM Drop nur für eine Zeile, die in diesem Inhalt gezogen wird (DragDropZeile)
