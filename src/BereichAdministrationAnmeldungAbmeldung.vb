@@ -42,9 +42,9 @@ Public Class BereichAdministrationAnmeldungAbmeldung
 
     Private Sub AddHandlers()
         NLogger.Log.Trace("")
-        ' VisibleChanged fires on both show and hide; ahr refreshes only when the panel becomes
-        ' visible.
-        AddHandler Me.VisibleChanged, Sub() ahr()
+        ' VisibleChanged fires on both show and hide; BereichAdministrationAnmeldungAbmeldung_VisibleChanged
+        ' refreshes only when the panel becomes visible.
+        AddHandler Me.VisibleChanged, Sub() BereichAdministrationAnmeldungAbmeldung_VisibleChanged()
     End Sub
 
     Public Sub AdminAngemeldet(angemeldet As Boolean)
@@ -86,7 +86,7 @@ Public Class BereichAdministrationAnmeldungAbmeldung
         End If
     End Sub
 
-    Private Sub ahr()
+    Private Sub BereichAdministrationAnmeldungAbmeldung_VisibleChanged()
         If Visible Then Me.LoginOderInhalteAnzeigen()
     End Sub
 
