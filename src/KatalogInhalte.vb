@@ -526,7 +526,7 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
             ' All column tables share row indices. Column 0 of the first panel holds the control
             ' whose Tag is the KatalogZeile, so a click in any column resolves its row through
             ' that panel.
-            Dim zeile As KatalogZeile = DirectCast(DirectCast(ColsContainer.Panels(0), C1.Win.C1SplitContainer.C1SplitterPanel).Controls(0), TableLayoutPanel).GetControlFromPosition(0, rowIndex).Tag
+            Dim zeile As KatalogZeile = DirectCast(ColsContainer.Panels(0).Controls(0), TableLayoutPanel).GetControlFromPosition(0, rowIndex).Tag
             Dim AnzeigePositionVonSender As Boolean = True
             ' A right click always selects the row. A left click toggles it, and deselecting
             ' passes -1 so that no row stays highlighted.
@@ -570,7 +570,7 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
                 DirectCast(sender.Parent, TableLayoutPanel).GetRow(sender)
                 ' Controls in column 0 of the first panel must be KatalogAktionControl.
                 ' MousePosition is in screen coordinates, so the menu opens at the cursor.
-                DirectCast(DirectCast(DirectCast(ColsContainer.Panels(0), C1.Win.C1SplitContainer.C1SplitterPanel).Controls(0), TableLayoutPanel).GetControlFromPosition(0, rowIndex), KatalogAktionControl).AktionsMenuAnzeigen(
+                DirectCast(DirectCast(ColsContainer.Panels(0).Controls(0), TableLayoutPanel).GetControlFromPosition(0, rowIndex), KatalogAktionControl).AktionsMenuAnzeigen(
                 MousePosition, BearbeitungsModus)
             End If
         Catch ex As Exception
@@ -583,7 +583,7 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
         Try
             Dim rowIndex =
                 DirectCast(sender.Parent, TableLayoutPanel).GetRow(sender)
-            Dim zeile As KatalogZeile = DirectCast(DirectCast(ColsContainer.Panels(0), C1.Win.C1SplitContainer.C1SplitterPanel).Controls(0), TableLayoutPanel).GetControlFromPosition(0, rowIndex).Tag
+            Dim zeile As KatalogZeile = DirectCast(ColsContainer.Panels(0).Controls(0), TableLayoutPanel).GetControlFromPosition(0, rowIndex).Tag
             ' A double click opens the edit dialog for the row. The clicked cell is passed as
             ' sender.
             ZeileBearbeiten(sender, New ZeileBearbeitenEventArgs(zeile))
@@ -606,11 +606,11 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
             Next
 
             aktzeile = Nothing
-            contpanel = DirectCast((Me.ColsContainer.Panels(0)), C1.Win.C1SplitContainer.C1SplitterPanel)
+            contpanel = Me.ColsContainer.Panels(0)
             zeilenTlp = Nothing
 
             If zeileTlpRowIndex > -1 Then
-                zeilenTlp = DirectCast(DirectCast(ColsContainer.Panels(0), C1.Win.C1SplitContainer.C1SplitterPanel).Controls(0), TableLayoutPanel)
+                zeilenTlp = DirectCast(ColsContainer.Panels(0).Controls(0), TableLayoutPanel)
                 aktzeile = zeilenTlp.GetControlFromPosition(0, zeileTlpRowIndex).Tag
                 aktzeile.AnzeigeZeileAusgewaehlt = True
             End If
@@ -621,7 +621,7 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
             For j = 0 To AnzahlDarstellbarerZeilen
                 Dim rowIndex = j + 1
                 Dim Zeile As KatalogZeile = Nothing
-                zeilenTlp = DirectCast(DirectCast(contpanel.Controls(0), TableLayoutPanel), TableLayoutPanel)
+                zeilenTlp = DirectCast(contpanel.Controls(0), TableLayoutPanel)
                 ' Only the first panel is checked for a missing control. The column loop below
                 ' expects a control at every displayed row in each visible panel.
                 If (Not zeilenTlp Is Nothing) AndAlso (Not zeilenTlp.GetControlFromPosition(0, rowIndex) Is Nothing) Then
@@ -631,9 +631,9 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
                     For Each ColKatalog As ColsKatalog In [Enum].GetValues(GetType(ColsKatalog))
                         ' The ColsKatalog value is used as the panel index, so the enum order must
                         ' match the panel order in ColsContainer. Value 0 is the action column.
-                        contpanel = DirectCast((Me.ColsContainer.Panels(ColKatalog)), C1.Win.C1SplitContainer.C1SplitterPanel)
-                        If DirectCast(contpanel, C1.Win.C1SplitContainer.C1SplitterPanel).Visible Then
-                            zeilenTlp = DirectCast(DirectCast(contpanel.Controls(0), TableLayoutPanel), TableLayoutPanel)
+                        contpanel = Me.ColsContainer.Panels(ColKatalog)
+                        If contpanel.Visible Then
+                            zeilenTlp = DirectCast(contpanel.Controls(0), TableLayoutPanel)
 
                             ' The action column always gets the header background, whatever state
                             ' the row is in.
@@ -659,11 +659,11 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
             ' row. A hidden row keeps its inactive colour even when selected.
             If zeileTlpRowIndex > -1 Then
                 For Each ColKatalog As ColsKatalog In [Enum].GetValues(GetType(ColsKatalog))
-                    contpanel = DirectCast((Me.ColsContainer.Panels(ColKatalog)), C1.Win.C1SplitContainer.C1SplitterPanel)
-                    If DirectCast(contpanel, C1.Win.C1SplitContainer.C1SplitterPanel).Visible AndAlso
+                    contpanel = Me.ColsContainer.Panels(ColKatalog)
+                    If contpanel.Visible AndAlso
                         ColKatalog <> 0 Then
                         Dim rowIndex = zeileTlpRowIndex
-                        zeilenTlp = DirectCast(DirectCast(contpanel.Controls(0), TableLayoutPanel), TableLayoutPanel)
+                        zeilenTlp = DirectCast(contpanel.Controls(0), TableLayoutPanel)
 
                         If aktzeile IsNot Nothing AndAlso aktzeile.IstAusgeblendet Then
                             zeilenTlp.GetControlFromPosition(0, rowIndex).BackColor = AngewendetesFarbschema.TabellenZeileInaktiv.Hintergrund
@@ -823,7 +823,7 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
                                                  ' layout before that are not saved.
                                                  SpaltenÄnderungHandeln = True
                                                  If e.Button = MouseButtons.Right Then
-                                                     Dim zeilenTlp As TableLayoutPanel = DirectCast(DirectCast(ColsContainer.Panels(0), C1.Win.C1SplitContainer.C1SplitterPanel).Controls(0), TableLayoutPanel)
+                                                     Dim zeilenTlp As TableLayoutPanel = DirectCast(ColsContainer.Panels(0).Controls(0), TableLayoutPanel)
                                                      Dim rowIndex = 0
                                                      ' Searches bottom-up for the last visible row so
                                                      ' that a right click below the rows targets it. If
