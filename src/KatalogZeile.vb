@@ -36,7 +36,7 @@ Public Class KatalogZeile
         Get
             Dim value As Globales.Markierung = Globales.Markierung.Keine
             Dim result As Boolean = [Enum].TryParse(Of Globales.Markierung)(Me.MarkierungCode.ToString(), value)
-            Return If(result, CType(value, Globales.Markierung), Globales.Markierung.Keine)
+            Return If(result, value, Globales.Markierung.Keine)
         End Get
         Set(ByVal value As Globales.Markierung)
             ' The enum is stored by its numeric value.
