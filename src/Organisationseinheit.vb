@@ -51,7 +51,7 @@ Public Class Organisationseinheit
             Dim tmpString As String = OrganisationsTypCode.ToString
             Dim success As Boolean = [Enum].TryParse(Of KatalogTyp)(tmpString, result)
             If success Then
-                Return CType(result, Organisationstyp)
+                Return result
             Else
                 Return Organisationstyp.Keiner
             End If
