@@ -55,12 +55,12 @@ Public Class AllevanPanel
         Me.ForeColor = AngewendetesFarbschema.Mengentexte.Vordergrund
     End Sub
     Public Sub BeginUpdate()
-        ' Message 11 is WM_SETREDRAW; wParam 0 stops drawing until EndUpdate sends 1.
-        Globales.NativeMethods.SendMessage(Me.Handle, 11, IntPtr.Zero, IntPtr.Zero)
+        ' wParam 0 stops drawing until EndUpdate sends 1.
+        Globales.NativeMethods.SendMessage(Me.Handle, WM_SETREDRAW, IntPtr.Zero, IntPtr.Zero)
     End Sub
 
     Public Sub EndUpdate()
-        Globales.NativeMethods.SendMessage(Me.Handle, 11, New IntPtr(1), IntPtr.Zero)
+        Globales.NativeMethods.SendMessage(Me.Handle, WM_SETREDRAW, New IntPtr(1), IntPtr.Zero)
         ' Invalidates the parent and all its children so changes made meanwhile get painted; the
         ' panel must have a parent here.
         Me.Parent.Invalidate(True)
