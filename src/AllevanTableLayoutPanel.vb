@@ -18,8 +18,8 @@ Public Class AllevanTableLayoutPanel
 
     <Global.System.Diagnostics.DebuggerStepThrough()>
     Protected Overrides Sub WndProc(ByRef m As Message)
-        If Not Me.DesignMode AndAlso m.Msg = 15 Then
-            ' The colour scheme is re-read before each WM_PAINT (15), so a scheme change shows at
+        If Not Me.DesignMode AndAlso m.Msg = WM_PAINT Then
+            ' The colour scheme is re-read before each WM_PAINT, so a scheme change shows at
             ' the next repaint.
             FarbschemaAnwenden()
         End If
@@ -28,12 +28,12 @@ Public Class AllevanTableLayoutPanel
     End Sub
 
     Public Sub BeginUpdate()
-        ' &HB is WM_SETREDRAW, and 0 stops redrawing. Pair every call with EndUpdate.
-        Globales.NativeMethods.SendMessage(Me.Handle, &HB, IntPtr.Zero, IntPtr.Zero)
+        ' wParam 0 stops redrawing. Pair every call with EndUpdate.
+        Globales.NativeMethods.SendMessage(Me.Handle, WM_SETREDRAW, IntPtr.Zero, IntPtr.Zero)
     End Sub
 
     Public Sub EndUpdate()
-        Globales.NativeMethods.SendMessage(Me.Handle, &HB, New IntPtr(1), IntPtr.Zero)
+        Globales.NativeMethods.SendMessage(Me.Handle, WM_SETREDRAW, New IntPtr(1), IntPtr.Zero)
         ' Nothing was drawn while redraw was off, so the parent and its children are repainted.
         Me.Parent.Invalidate(True)
     End Sub
