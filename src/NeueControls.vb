@@ -137,11 +137,11 @@ Public Class AllevanPanelMitScrollbar
         Set(value)
             _ScrollbarAktiviertY = value
             If value = True Then
-                NativeMethods.EnableScrollBar(CLng(Handle), ScrollBarEnums.SBFlags.SB_VERT, ScrollBarEnums.SBArrows.ESB_ENABLE_BOTH)
+                NativeMethods.EnableScrollBar(Handle, ScrollBarEnums.SBFlags.SB_VERT, ScrollBarEnums.SBArrows.ESB_ENABLE_BOTH)
             Else
-                NativeMethods.EnableScrollBar(CLng(Handle), ScrollBarEnums.SBFlags.SB_VERT, ScrollBarEnums.SBArrows.ESB_DISABLE_BOTH)
+                NativeMethods.EnableScrollBar(Handle, ScrollBarEnums.SBFlags.SB_VERT, ScrollBarEnums.SBArrows.ESB_DISABLE_BOTH)
             End If
-            NativeMethods.ShowScrollBar(CLng(Handle), ScrollBarEnums.SBFlags.SB_VERT, value)
+            NativeMethods.ShowScrollBar(Handle, ScrollBarEnums.SBFlags.SB_VERT, value)
         End Set
     End Property
 
@@ -154,11 +154,11 @@ Public Class AllevanPanelMitScrollbar
         Set(value)
             _ScrollbarAktiviertX = value
             If value = True Then
-                NativeMethods.EnableScrollBar(CLng(Handle), ScrollBarEnums.SBFlags.SB_HORZ, ScrollBarEnums.SBArrows.ESB_ENABLE_BOTH)
+                NativeMethods.EnableScrollBar(Handle, ScrollBarEnums.SBFlags.SB_HORZ, ScrollBarEnums.SBArrows.ESB_ENABLE_BOTH)
             Else
-                NativeMethods.EnableScrollBar(CLng(Handle), ScrollBarEnums.SBFlags.SB_HORZ, ScrollBarEnums.SBArrows.ESB_DISABLE_BOTH)
+                NativeMethods.EnableScrollBar(Handle, ScrollBarEnums.SBFlags.SB_HORZ, ScrollBarEnums.SBArrows.ESB_DISABLE_BOTH)
             End If
-            NativeMethods.ShowScrollBar(CLng(Handle), ScrollBarEnums.SBFlags.SB_HORZ, value)
+            NativeMethods.ShowScrollBar(Handle, ScrollBarEnums.SBFlags.SB_HORZ, value)
         End Set
     End Property
 
