@@ -637,7 +637,7 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
 
                             ' The action column always gets the header background, whatever state
                             ' the row is in.
-                            If ColKatalog = 0 Then
+                            If ColKatalog = ColsKatalog.col00_ZeilenAktion Then
                                 zeilenTlp.GetControlFromPosition(0, rowIndex).BackColor = AngewendetesFarbschema.TabellenKopf.Hintergrund
                                 zeilenTlp.GetControlFromPosition(0, rowIndex).ForeColor = Color.Black
                             Else
@@ -661,7 +661,7 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
                 For Each ColKatalog As ColsKatalog In [Enum].GetValues(GetType(ColsKatalog))
                     contpanel = Me.ColsContainer.Panels(ColKatalog)
                     If contpanel.Visible AndAlso
-                        ColKatalog <> 0 Then
+                        ColKatalog <> ColsKatalog.col00_ZeilenAktion Then
                         Dim rowIndex = zeileTlpRowIndex
                         zeilenTlp = DirectCast(contpanel.Controls(0), TableLayoutPanel)
 
