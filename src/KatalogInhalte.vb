@@ -808,8 +808,8 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
             End Sub
         AddHandler BtnLeerInfo.KeyUp,
             Sub(sender As Object, e As KeyEventArgs)
-                ' Key code 13 is Enter, so Enter on the button does the same as a click.
-                If e.KeyValue = 13 Then
+                ' Enter on the button does the same as a click.
+                If e.KeyValue = Keys.Enter Then
                     LeerAktion()
                 End If
             End Sub
