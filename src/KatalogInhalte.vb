@@ -775,15 +775,15 @@ Partial Public Class KatalogInhalte : Inherits Basiselement
                     If contpanel.Controls.Count > 0 Then
                         Dim zeilenTlp As TableLayoutPanel = DirectCast(contpanel.Controls(0), TableLayoutPanel)
                         For i = 0 To zeilenTlp.RowCount - 1
-                            Dim luI As Control =
+                            Dim zelle As Control =
                                     zeilenTlp.GetControlFromPosition(0, i)
                             ' Row 0 is the header in every column table.
                             If i = 0 Then
-                                luI.BackColor = AngewendetesFarbschema.TabellenKopf.Hintergrund
-                                luI.ForeColor = AngewendetesFarbschema.TabellenKopf.Vordergrund
+                                zelle.BackColor = AngewendetesFarbschema.TabellenKopf.Hintergrund
+                                zelle.ForeColor = AngewendetesFarbschema.TabellenKopf.Vordergrund
                             Else
-                                luI.BackColor = AngewendetesFarbschema.TabellenZeileNormal.Hintergrund
-                                luI.ForeColor = AngewendetesFarbschema.TabellenZeileNormal.Vordergrund
+                                zelle.BackColor = AngewendetesFarbschema.TabellenZeileNormal.Hintergrund
+                                zelle.ForeColor = AngewendetesFarbschema.TabellenZeileNormal.Vordergrund
                             End If
                         Next
                     End If
@@ -2113,10 +2113,10 @@ Handles Me.SizeChanged
                     RTFZoomen()
                 End If
                 If ConfigurationManager.DialogVerbergen(Globales.DialogVerbergenDialognamen.ZeileEingefügtAnpassungErforderlich.ToString) = False Then
-                    Dim rhv As New HinweisMitNichtMehrAnzeigen("Die gewählten Zeilen wurden eingefügt." & vbCrLf & vbCrLf & "Bitte beachten Sie:" & vbCrLf & "Sie müssen die Inhalte der soeben kopierten Vorlagen noch an die individuellen Gegebenheiten in Ihrem Unternehmen anpassen!", Globales.DialogVerbergenDialognamen.ZeileEingefügtAnpassungErforderlich.ToString, "Anpassung erforderlich") With {
+                    Dim Dialog As New HinweisMitNichtMehrAnzeigen("Die gewählten Zeilen wurden eingefügt." & vbCrLf & vbCrLf & "Bitte beachten Sie:" & vbCrLf & "Sie müssen die Inhalte der soeben kopierten Vorlagen noch an die individuellen Gegebenheiten in Ihrem Unternehmen anpassen!", Globales.DialogVerbergenDialognamen.ZeileEingefügtAnpassungErforderlich.ToString, "Anpassung erforderlich") With {
                         .StartPosition = FormStartPosition.CenterScreen
                     }
-                    rhv.ShowDialog()
+                    Dialog.ShowDialog()
                 End If
             End If
         Catch ex As Exception
