@@ -751,8 +751,8 @@ Partial Public Class BeurteilungInhalte
             REM Zeile hinzufügen (hervorheben)
             If zeileTlpRowIndex > -1 Then
                 tlp = ctl.Controls(0)
-                Dim ityp As GefaehrdungsZeile = tlp.GetControlFromPosition(0, zeileTlpRowIndex).Tag
-                ityp.AnzeigeZeileAusgewaehlt = True
+                Dim zeile As GefaehrdungsZeile = tlp.GetControlFromPosition(0, zeileTlpRowIndex).Tag
+                zeile.AnzeigeZeileAusgewaehlt = True
             End If
             REM Alle möglichen Zeilen auf normal setzen
             For iRow = 0 To AnzahlDarstellbarerZeilen
