@@ -49,7 +49,7 @@ Public Class Organisationseinheit
         Get
             Dim result As Organisationstyp = Organisationstyp.Keiner
             Dim tmpString As String = OrganisationsTypCode.ToString
-            Dim success As Boolean = [Enum].TryParse(Of KatalogTyp)(tmpString, result)
+            Dim success As Boolean = [Enum].TryParse(Of Organisationstyp)(tmpString, result)
             If success Then
                 Return result
             Else
