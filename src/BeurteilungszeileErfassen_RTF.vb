@@ -1273,23 +1273,23 @@ Partial Public Class BeurteilungszeileErfassen_RTF
             PnlLesezeichen.SuspendLayout()
             ' c counts matching bookmarks. Two bookmarks of one type count twice but still show
             ' one marker.
-            For Each bzz As GefaehrdungsZeileLesezeichen In AngezeigterDatensatz.Lesezeichen
-                If bzz.LesezeichenTypId = AllevanLesezeichenSymbol1.Tag Then
+            For Each zeilenLesezeichen As GefaehrdungsZeileLesezeichen In AngezeigterDatensatz.Lesezeichen
+                If zeilenLesezeichen.LesezeichenTypId = AllevanLesezeichenSymbol1.Tag Then
                     c += 1
-                    AllevanLesezeichenSymbol1.Bezeichnung = BenutzerLesezeichenTypen.Find(Function(x) x.Id = bzz.LesezeichenTypId).Bezeichnung
-                    AllevanLesezeichenSymbol1.Farbe = BenutzerLesezeichenTypen.Find(Function(x) x.Id = bzz.LesezeichenTypId).Farbe
+                    AllevanLesezeichenSymbol1.Bezeichnung = BenutzerLesezeichenTypen.Find(Function(x) x.Id = zeilenLesezeichen.LesezeichenTypId).Bezeichnung
+                    AllevanLesezeichenSymbol1.Farbe = BenutzerLesezeichenTypen.Find(Function(x) x.Id = zeilenLesezeichen.LesezeichenTypId).Farbe
                     AllevanLesezeichenSymbol1.Width = 10
                 End If
-                If bzz.LesezeichenTypId = AllevanLesezeichenSymbol2.Tag Then
+                If zeilenLesezeichen.LesezeichenTypId = AllevanLesezeichenSymbol2.Tag Then
                     c += 1
-                    AllevanLesezeichenSymbol2.Bezeichnung = BenutzerLesezeichenTypen.Find(Function(x) x.Id = bzz.LesezeichenTypId).Bezeichnung
-                    AllevanLesezeichenSymbol2.Farbe = BenutzerLesezeichenTypen.Find(Function(x) x.Id = bzz.LesezeichenTypId).Farbe
+                    AllevanLesezeichenSymbol2.Bezeichnung = BenutzerLesezeichenTypen.Find(Function(x) x.Id = zeilenLesezeichen.LesezeichenTypId).Bezeichnung
+                    AllevanLesezeichenSymbol2.Farbe = BenutzerLesezeichenTypen.Find(Function(x) x.Id = zeilenLesezeichen.LesezeichenTypId).Farbe
                     AllevanLesezeichenSymbol2.Width = 10
                 End If
-                If bzz.LesezeichenTypId = AllevanLesezeichenSymbol3.Tag Then
+                If zeilenLesezeichen.LesezeichenTypId = AllevanLesezeichenSymbol3.Tag Then
                     c += 1
-                    AllevanLesezeichenSymbol3.Bezeichnung = BenutzerLesezeichenTypen.Find(Function(x) x.Id = bzz.LesezeichenTypId).Bezeichnung
-                    AllevanLesezeichenSymbol3.Farbe = BenutzerLesezeichenTypen.Find(Function(x) x.Id = bzz.LesezeichenTypId).Farbe
+                    AllevanLesezeichenSymbol3.Bezeichnung = BenutzerLesezeichenTypen.Find(Function(x) x.Id = zeilenLesezeichen.LesezeichenTypId).Bezeichnung
+                    AllevanLesezeichenSymbol3.Farbe = BenutzerLesezeichenTypen.Find(Function(x) x.Id = zeilenLesezeichen.LesezeichenTypId).Farbe
                     AllevanLesezeichenSymbol3.Width = 10
                 End If
             Next

@@ -2062,17 +2062,17 @@ Handles Me.SizeChanged
                 'Zeile(n) anlegen:
                 '-----------------
                 Dim dv As New DataView(Katalog.Daten)
-                Dim zelleny = dv.ToTable
+                Dim tabelle = dv.ToTable
                 ' Columns are removed from a copy of Katalog.Daten, iterating backwards so a
                 ' removal does not shift columns not yet visited. This keeps catalogue-level
                 ' fields of the template out of the new KatalogZeile.
-                For i = zelleny.Columns.Count - 1 To 0 Step -1
-                    Dim column = zelleny.Columns(i)
+                For i = tabelle.Columns.Count - 1 To 0 Step -1
+                    Dim column = tabelle.Columns(i)
                     If column.ColumnName.StartsWith("Katalog_") Or column.ColumnName.StartsWith("KatalogVersion_") Then
-                        zelleny.Columns.Remove(column)
+                        tabelle.Columns.Remove(column)
                     End If
                 Next
-                dv = New DataView(zelleny)
+                dv = New DataView(tabelle)
                 If e.KatalogzeilenIds.Count > 0 Then
                     For i = 0 To e.KatalogzeilenIds.Count - 1
                         ' If an id matches no row, dv(0) throws. The outer Catch reports it,

@@ -435,7 +435,7 @@ Public Class KatalogVersionBasisdaten
     Private Sub AnzeigeUmschalten()
         NLogger.Log.Trace("")
         Dim Bearbeitbar As Boolean = True
-        Dim SbSd As Boolean = False
+        Dim istSuperUser As Boolean = False
         Dim Loeschbar As Boolean = True
         Dim Sperrbar As Boolean = True
         Dim ObjKatalog As Katalog = Nothing
@@ -466,7 +466,7 @@ Public Class KatalogVersionBasisdaten
                         Loeschbar = False
                         Sperrbar = False
                         ' Skips all later checks. ObjKatalog stays Nothing, so the button rules
-                        ' below fall back to SbSd.
+                        ' below fall back to istSuperUser.
                         Exit Try
                     Else
                         Select Case Me.AngezeigteVersion.SperrStatus
@@ -514,7 +514,7 @@ Public Class KatalogVersionBasisdaten
                 End If
 
             Else 'SuperUser
-                SbSd = True
+                istSuperUser = True
             End If
 
 
@@ -525,7 +525,7 @@ Public Class KatalogVersionBasisdaten
         End Try
 
         Try
-            If SbSd Then
+            If istSuperUser Then
                 Bearbeitbar = True
                 Loeschbar = True
                 Sperrbar = True
@@ -565,10 +565,10 @@ Public Class KatalogVersionBasisdaten
                     ' Loeschbar and deleting follows Bearbeitbar.
                     Me.BtnLoeschen.Enabled = Bearbeitbar
                 Else
-                    ' SuperUsers also land here, because ObjKatalog is Nothing for them; SbSd then
+                    ' SuperUsers also land here, because ObjKatalog is Nothing for them; istSuperUser then
                     ' enables both.
-                    Me.CboAktivStatus.Enabled = SbSd
-                    Me.BtnLoeschen.Enabled = SbSd
+                    Me.CboAktivStatus.Enabled = istSuperUser
+                    Me.BtnLoeschen.Enabled = istSuperUser
                 End If
                 'Sperren
                 Me.BtnSperre.Enabled = Sperrbar
