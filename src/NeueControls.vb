@@ -164,7 +164,6 @@ Public Class AllevanPanelMitScrollbar
 
     Sub New()
         If DesignMode = False Then
-            AddHandlers()
             FarbschemaAnwenden()
         End If
     End Sub
@@ -182,23 +181,12 @@ Public Class AllevanPanelMitScrollbar
         ScrollbarAktiviertX = True
 
         If DesignMode = False Then
-            AddHandlers()
             FarbschemaAnwenden()
         End If
 
     End Sub
 
-    Private Sub AddHandlers()
-        AddHandler FarbschemaGewechselt, AddressOf FarbschemaAnwenden
-    End Sub
-
-    Protected Overrides Sub Dispose(disposing As Boolean)
-        ' FarbschemaAnwenden has the event's parameters; a relaxed AddressOf would remove nothing.
-        If disposing Then RemoveHandler FarbschemaGewechselt, AddressOf FarbschemaAnwenden
-        MyBase.Dispose(disposing)
-    End Sub
-
-    Private Sub FarbschemaAnwenden(Optional sender As Object = Nothing, Optional e As EventArgs = Nothing)
+    Private Sub FarbschemaAnwenden()
         Me.BackColor = AngewendetesFarbschema.Mengentexte.Hintergrund
         Me.ForeColor = AngewendetesFarbschema.Mengentexte.Vordergrund
     End Sub
