@@ -365,14 +365,12 @@ Public Class Druckdialog
 
                     'Ausgabe in separatem Thread starten (damit das Programm nicht als "Nicht reagierend" eingeordnet wird)
                     Me.Cursor = Cursors.WaitCursor
-                    ' The first loop waits until the thread is running or has already ended, the second until it has
-                    ' ended. The method therefore returns only after output is finished, and the
-                    ' message below follows the actual end. BerichteAusgeben receives the worker
-                    ' thread as its current thread.
+                    ' Join blocks until the thread has ended. The method therefore returns only
+                    ' after output is finished, and the message below follows the actual end.
+                    ' BerichteAusgeben receives the worker thread as its current thread.
                     Dim ausgabeThread As New System.Threading.Thread(AddressOf Me.BerichteAusgeben)
                     ausgabeThread.Start()
-                    Do : Loop Until ausgabeThread.IsAlive OrElse (ausgabeThread.ThreadState And System.Threading.ThreadState.Stopped) <> 0
-                    Do : Loop While ausgabeThread.IsAlive
+                    ausgabeThread.Join()
                     Me.Cursor = Cursors.Default
 
                     'Info-Meldung anzeigen, wenn alles soweit geklappt hat

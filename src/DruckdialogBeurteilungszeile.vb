@@ -188,18 +188,12 @@ Public Class DruckdialogBeurteilungszeile
                     'Einen Thread erzeugen und die Berichts-Ausgabe starten. Wichtig: So wird vermieden, dass
                     'bei der Ausgabe selbst die Steuerung unserer Form blockiert wird!
                     Dim ausgabeThread As New Thread(AddressOf BerichteAusgeben)
-                    ' The two loops below hold this method until the thread has started and then
-                    ' until it has finished, so the message and GC.Collect come only after the
-                    ' output.
+                    ' Join holds this method until the thread has finished, so the message and
+                    ' GC.Collect come only after the output.
                     ausgabeThread.Start()
 
-                    'Abwarten, bis der Thread initialisiert wurde
-                    Do Until ausgabeThread.IsAlive = True OrElse (ausgabeThread.ThreadState And ThreadState.Stopped) <> 0
-                    Loop
-
                     'Abwarten, bis der Thread abgearbeitet wurde
-                    Do Until ausgabeThread.IsAlive = False
-                    Loop
+                    ausgabeThread.Join()
 
                     ' The completion message is shown only for PDF output, never after printing.
                     If pdfAusgabe = True AndAlso wurdeAbgebrochen = False Then
