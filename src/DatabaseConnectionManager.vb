@@ -66,7 +66,8 @@ Public Class DatabaseConnectionManager
         Catch ex As Exception
             NLogger.Log.Error(ex)
             CurrentConnection = Nothing
-            CurrentConnectionSet.Clear()
+            ' The set is Nothing when the configuration gave none, e.g. for an unsupported database type.
+            If CurrentConnectionSet IsNot Nothing Then CurrentConnectionSet.Clear()
         End Try
 
         Return CurrentConnection
@@ -156,8 +157,8 @@ Public Class DatabaseConnectionManager
         NLogger.Log.Trace()
 
         Dim ret As New ReturnValue(False)
-        ' True when the shared connection was fetched here; Finally then tears it down, including
-        ' its connection set.
+        ' True when the shared connection was built anew here; Finally then tears it down, including
+        ' its connection set. A shared connection that was already in use is left as it is.
         Dim manualConnect As Boolean = False
         ' Only a connection opened here is closed again, so a caller's connection is returned in
         ' the state it arrived in.
@@ -167,8 +168,8 @@ Public Class DatabaseConnectionManager
 
             '# entweder eine übergebene Verbindung prüfen oder die aktuell uptodate
             If dbCon Is Nothing Then
+                manualConnect = CurrentConnection Is Nothing OrElse CurrentConnection.State = Data.ConnectionState.Closed
                 dbCon = GetCurrentConnection()
-                manualConnect = True
             End If
 
             ' If no connection could be built, ret stays False with no message.

@@ -9,6 +9,9 @@ Public Class DatenbankTests
         Assert.False(DatabaseUpdater.UpdateRequired().ToBoolean)
 
         DatabaseConnectionManager.GetCurrentConnection().Open()
+        ' Die Prüfung lässt die offene, geteilte Verbindung offen.
+        Assert.True(DatabaseTools.CheckDatabaseConnection().ToBoolean)
+        Assert.Equal(System.Data.ConnectionState.Open, DatabaseConnectionManager.CurrentConnection.State)
         ' Leere Tabelle: Success Nothing, dann legt das Programm den Datensatz an.
         Assert.Null(ProgrammVerwaltung.LadenAusDb().Success)
         ProgrammVerwaltung.KatalogStand = "20261215"
@@ -32,6 +35,16 @@ Public Class DatenbankTests
             ConfigurationManager.SqlServerAuthPass = passwort
             DatabaseConnectionManager.CloseCurrentConnection()
         End Try
+    End Sub
+
+    ' Ein Datenbanktyp in den Einstellungen, den das Programm nicht kennt (z. B. 2), ergibt Nothing statt einer Ausnahme.
+    <Fact>
+    Public Sub UnbekannterDatenbankTypLiefertKeineVerbindung()
+        DatabaseConnectionManager.CloseCurrentConnection()
+        Dim einstellungen = CType(GetType(Programm).Assembly.GetType("GefBU_ALLEVAN.My.MySettings").GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)
+        einstellungen("DBTyp") = CType(2, Globales.DatenbankTyp)
+        Assert.Null(DatabaseConnectionManager.GetCurrentConnection())
+        Assert.False(DatabaseTools.CheckDatabaseConnection().ToBoolean)
     End Sub
 
 End Class
