@@ -849,7 +849,7 @@ Public Class Organisationseinheit
             For Each oe In Organisationseinheiten
                 oe.LoeschenRekursiv()
             Next
-            LoeschenInDB()
+            rvResult = LoeschenInDB()
         Catch ex As Exception
             NLogger.Log.Error(ex)
             rvResult.SetValues(False, ex.Message)

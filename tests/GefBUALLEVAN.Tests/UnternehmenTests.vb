@@ -105,7 +105,7 @@ Public Class UnternehmenTests
         Personal.PersonalListeLadenAusDb()
         Dim zuLoeschen As New Organisationseinheit(u.Id)
         zuLoeschen.OrganisationseinheitenLaden(True)
-        zuLoeschen.LoeschenRekursiv()
+        Assert.True(zuLoeschen.LoeschenRekursiv().ToBoolean)
         Assert.DoesNotContain(Organisationseinheit.ListeLadenAusDB(), Function(o) o.Id = u.Id OrElse o.Id = abteilung.Id)
         Assert.DoesNotContain(Personal.ListeLadenAusDB(), Function(p) p.Id = person.Id AndAlso Not p.IstGeloescht)
     End Sub
