@@ -565,7 +565,7 @@ Public Class BeurteilungKopfzeile
                         If z.MassnahmeWie = False Then z.MassnahmeWie = RbnMassnahmeWieJa.Checked
                         If z.WirksamkeitWann Is Nothing Then z.WirksamkeitWann = DtpWirksamkeitWann.SelectedDate
                         If z.WirksamkeitWer Is Nothing Then z.WirksamkeitWer = CType(CboWirksamkeitWer.SelectedValue, Integer?)
-                        If z.WirksamkeitWie Is Nothing Then z.WirksamkeitWie = RbnWirksamkeitWieJa.Checked
+                        If z.WirksamkeitWie Is Nothing AndAlso Not RbnWirksamkeitWieGeplant.Checked Then z.WirksamkeitWie = RbnWirksamkeitWieJa.Checked
                         ' Each row is saved on its own. If an exception occurs, rows saved before
                         ' it keep the new values.
                         z.SpeichernInDB(False)
@@ -1074,6 +1074,8 @@ Public Class BeurteilungKopfzeile
                         If AktuelleBeurteilung.SpeichernInDB(False).ToBoolean() AndAlso AktuelleBeurteilung.LadenAusDB().ToBoolean() Then
                             BearbeitungsModus = Globales.Bearbeitungsmodus.Bearbeiten
                             Laden(Globales.Bearbeitungsmodus.Bearbeiten)
+                            ' Saved; a failure while inserting the rows below turns the result back to False.
+                            result.SetValues(True, "Die Beurteilung wurde gespeichert.")
                             ' Rows are copied from the catalog only in Redaktion mode, for an
                             ' assessment without rows, and only when a version other than
                             ' "(keine)" is chosen.
@@ -1107,6 +1109,7 @@ Public Class BeurteilungKopfzeile
                                             AuswahlDialog.SingleUse("Die Zeilen der gewählten Katalogversion konnten nicht eingefügt werden!", MsgBoxStyle.Exclamation, "Fehler")
                                         End If
                                         If Not AktuelleBeurteilung.SpeichernInDB(True) Then
+                                            result.SetValues(False, "Die Beurteilung konnte nicht angelegt werden!")
                                             AuswahlDialog.SingleUse("Die Beurteilung konnte nicht angelegt werden!", MsgBoxStyle.Exclamation, "Fehler")
                                         End If
                                     End If
@@ -1176,6 +1179,7 @@ Public Class BeurteilungKopfzeile
                         If result_.Success = False Then
                             AuswahlDialog.SingleUse("Fehler beim Speichern der Beurteilung!" & vbNewLine & result_.Message, MsgBoxStyle.Exclamation, "Fehler!")
                         Else
+                            result.SetValues(True, "Die Beurteilung wurde gespeichert.")
                             BearbeitungsModus = Globales.Bearbeitungsmodus.Bearbeiten
                             ' Reloading after a successful save also resets the changed state.
                             Laden(Globales.Bearbeitungsmodus.Bearbeiten)
@@ -1189,7 +1193,6 @@ Public Class BeurteilungKopfzeile
                     Log.Error("Bearbeitungsmodus '" & BearbeitungsModus.ToString & "' nicht gültig!")
 
             End Select
-            result.SetValues(True, "Die Beurteilung wurde gespeichert.")
 
         Catch ex As Exception
             Log.Error(ex)

@@ -152,6 +152,7 @@ Public Class BeurteilungenTests
     End Sub
 
     ' Die Kopfzeile lädt und speichert Standardwerte und erweiterte Beteiligte; "geplant" bleibt leer, ein Datum in der Zukunft ist dann erlaubt.
+    ' "Nur für nicht ausgefüllte" lässt eine leere Wirksamkeit bei "geplant" leer; ein gescheitertes Speichern meldet keinen Erfolg.
     <Fact>
     Public Sub KopfzeileStandardwerteSpeichern()
         Dim unternehmen = UnternehmenAnlegen()
@@ -162,6 +163,7 @@ Public Class BeurteilungenTests
                                                     .StandardMassnahmeWer = person.Id, .StandardMassnahmeWie = True,
                                                     .StandardWirksamkeitWer = person.Id, .StandardWirksamkeitWann = Today.AddDays(7)}
         Assert.True(gb.SpeichernInDB(True).ToBoolean)
+        Assert.True(New GefaehrdungsZeile With {.GefaehrdungsbeurteilungId = gb.Id, .Gefaehrdung = "Lärm"}.SpeichernInDB().ToBoolean)
         Globales.AktuelleBeurteilung = New GefaehrdungsBeurteilung(gb.Id)
         Using f As New Windows.Forms.Form
             Dim kopf As New BeurteilungKopfzeile
@@ -170,7 +172,12 @@ Public Class BeurteilungenTests
             kopf.Laden(Globales.Bearbeitungsmodus.Bearbeiten)
             Dim rv = kopf.Speichern()
             Assert.True(rv.ToBoolean, rv.Message)
+            Testdatenbank.Bedienen(Of AuswahlDialog)(Sub() kopf.StandardwerteAufZeilenÜbertragen(), Sub(d) Testdatenbank.Klicken(d, "Nur für nicht ausgefüllte"))
+            Globales.AktuelleBeurteilung.OrgId = 0
+            Testdatenbank.Bedienen(Of AuswahlDialog)(Sub() rv = kopf.Speichern(), Sub(d) Testdatenbank.Klicken(d, "OK"))
+            Assert.False(rv.ToBoolean)
         End Using
+        Assert.Null(Assert.Single(New GefaehrdungsBeurteilung(gb.Id).GefaehrdungsZeilen).WirksamkeitWie)
 
         Dim geladen As New GefaehrdungsBeurteilung(gb.Id)
         Assert.Equal(person.Id, geladen.ErstelltDurchPersonalId)
