@@ -620,6 +620,7 @@ Public Class BereichUnternehmenMusterListe
         MiUebersicht_Import_Musterdatei.Enabled = AnzeigeAdmin
 
         MiUebersicht_Export_AlleAktiven.Enabled = AnzeigeSuperuser
+        MiUebersicht_Export_AlleAngezeigten.Enabled = AnzeigeSuperuser
         MiUebersicht_Export_Auswahl.Enabled = AnzeigeSuperuser
         MiUebersicht_Export_Pruefen.Enabled = True
         MiUebersicht_Export_KommentareAusgeben.Enabled = True

@@ -226,4 +226,28 @@ Public Class ExtrasTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub MusterExportNurMitChefredakteurRolle()
+        Assert.True(Testdatenbank.ProgrammStarten().ToBoolean)
+        ' In der Musterliste sperrt die Rechteprüfung ohne Chefredakteur-Rolle jeden Muster-Export, auch den aller angezeigten.
+        Dim berechtigung = Globales.AktuellerBenutzer.Berechtigung
+        Try
+            Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.Schreiben
+            Using f As New Windows.Forms.Form
+                Dim liste As New BereichUnternehmenMusterListe
+                f.Controls.Add(liste)
+                liste.Initialisieren()
+                Dim menue = CType(liste.Controls.Find("MsMenueKataloge", True)(0), Windows.Forms.MenuStrip)
+                Dim export = CType(CType(menue.Items("MiUebersicht"), Windows.Forms.ToolStripMenuItem).DropDownItems("MiUebersicht_Export"), Windows.Forms.ToolStripMenuItem).DropDownItems
+                Assert.False(export("MiUebersicht_Export_AlleAktiven").Enabled)
+                Assert.False(export("MiUebersicht_Export_AlleAngezeigten").Enabled)
+                Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.SuperUser
+                liste.AnzeigeUmschalten()
+                Assert.True(export("MiUebersicht_Export_AlleAngezeigten").Enabled)
+            End Using
+        Finally
+            Globales.AktuellerBenutzer.Berechtigung = berechtigung
+        End Try
+    End Sub
+
 End Class
