@@ -1075,7 +1075,7 @@ Public Class BeurteilungKopfzeile
                             BearbeitungsModus = Globales.Bearbeitungsmodus.Bearbeiten
                             Laden(Globales.Bearbeitungsmodus.Bearbeiten)
                             ' Saved; a failure while inserting the rows below turns the result back to False.
-                            result.SetValues(True, "Die Beurteilung wurde gespeichert.")
+                            result.Success = True
                             ' Rows are copied from the catalog only in Redaktion mode, for an
                             ' assessment without rows, and only when a version other than
                             ' "(keine)" is chosen.
@@ -1179,7 +1179,7 @@ Public Class BeurteilungKopfzeile
                         If result_.Success = False Then
                             AuswahlDialog.SingleUse("Fehler beim Speichern der Beurteilung!" & vbNewLine & result_.Message, MsgBoxStyle.Exclamation, "Fehler!")
                         Else
-                            result.SetValues(True, "Die Beurteilung wurde gespeichert.")
+                            result.Success = True
                             BearbeitungsModus = Globales.Bearbeitungsmodus.Bearbeiten
                             ' Reloading after a successful save also resets the changed state.
                             Laden(Globales.Bearbeitungsmodus.Bearbeiten)
@@ -1193,6 +1193,7 @@ Public Class BeurteilungKopfzeile
                     Log.Error("Bearbeitungsmodus '" & BearbeitungsModus.ToString & "' nicht gültig!")
 
             End Select
+            If result.Success Then result.SetValues(True, "Die Beurteilung wurde gespeichert.")
 
         Catch ex As Exception
             Log.Error(ex)

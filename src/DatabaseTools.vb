@@ -243,8 +243,8 @@ Public Class DatabaseTools
 
 
     ''' <summary>
-    ''' Wraps CheckConnectionIsAvailable and adds a prefix to its failure message; the shared
-    ''' connection is released afterwards.
+    ''' Wraps CheckConnectionIsAvailable and adds a prefix to its failure message; a shared
+    ''' connection built for the check is released afterwards.
     ''' </summary>
     Public Shared Function CheckDatabaseConnection() As ReturnValue
 
