@@ -161,7 +161,9 @@ Public Class Chatfenster_RadGrid
                     If Not API_CHAT_Request_UseStreamingResponse Then
                         For Each Reference In .References
                             Dim uuid As String = Reference
-                            Dim gefundenerKatalog = (From k As Katalog In Katalog.Kataloge Where k.Uuid.ToString("D") = uuid.ToUpper).FirstOrDefault
+                            ' Guid.ToString("D") is lowercase; a reference naming a catalogue is shown by its name, in italics.
+                            Dim gefundenerKatalog = (From k As Katalog In Katalog.Kataloge Where k.Uuid.ToString("D") = uuid.ToLower).FirstOrDefault
+                            If gefundenerKatalog IsNot Nothing Then HTML_message += $"<br><span style=""color:#000000""><i>{gefundenerKatalog.Bezeichnung}</i></span>"
                         Next
                     Else
                         ' When streaming, only the first reference is shown, in italics.

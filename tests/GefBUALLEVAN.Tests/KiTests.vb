@@ -54,6 +54,22 @@ Public Class KiTests
     End Sub
 
     <Fact>
+    Public Sub KiChatFensterZeigtQuellenAuchOhneStreaming()
+        Assert.True(KiDatenbankStarten().ToBoolean)
+        KiApi.API_CHAT_Request_UseStreamingResponse = False
+        Try
+            Using fenster As New Chatfenster_RadGrid()
+                fenster.GetType().GetMethod("AnfrageSchicken", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fenster, {"Was hilft gegen Stolpern über Kabel?"})
+                ' Die Antwort nennt die Quellen als Katalog-UUIDs; das Fenster zeigt darunter den Namen des Katalogs.
+                Dim log = CType(fenster.Controls.Find("dgvLog", True).Single(), Telerik.WinControls.UI.RadGridView)
+                Assert.Contains($"<i>{Katalog.Kataloge.Single().Bezeichnung}</i>", CStr(log.Rows.Last().Cells("colMessageText").Value))
+            End Using
+        Finally
+            KiApi.API_CHAT_Request_UseStreamingResponse = True
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub KiChatVerlaufSendetNurDieNeuestenPaare()
         Dim chat As New KiApi.KI_CHAT
         For i = 1 To 5
