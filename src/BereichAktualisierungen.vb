@@ -203,9 +203,9 @@ Public Class BereichAktualisierungen
         BtnUpdateDownload.Visible = False
         If updateSuchErgebnis.Success Then
             ' Download is offered only after a successful check, and then only in the Einzelplatz
-            ' edition or to a SuperUser. Keep this rule the same as in UpdatesStarten.
+            ' edition or to a logged-in SuperUser. Keep this rule the same as in UpdatesStarten.
             If ProgrammVerwaltung.ProduktFassung = Globales.ProduktFassung.Einzelplatz OrElse
-               Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.SuperUser Then
+               Globales.AktuellerBenutzer?.Berechtigung = Globales.BenutzerBerechtigung.SuperUser Then
                 BtnUpdateDownload.Visible = True
             End If
         End If
@@ -223,7 +223,7 @@ Public Class BereichAktualisierungen
         NLogger.Log.Trace("")
 
         If ProgrammVerwaltung.ProduktFassung = Globales.ProduktFassung.Einzelplatz OrElse
-           Globales.AktuellerBenutzer.Berechtigung = Globales.BenutzerBerechtigung.SuperUser Then
+           Globales.AktuellerBenutzer?.Berechtigung = Globales.BenutzerBerechtigung.SuperUser Then
             Dim Dialog As New AuswahlDialog("Möchten Sie den Update-Vorgang wirklich starten? GEDOKU wird dazu automatisch beendet.",
                                             New List(Of String) From {"Ja", "Nein"}, "Ja", "Nein", "Update verfügbar") With {
                 .TopMost = True,

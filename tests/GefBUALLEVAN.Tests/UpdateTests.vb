@@ -38,6 +38,14 @@ Public Class UpdateTests
         Assert.True(ProgrammVerwaltung.LadenAusDb().ToBoolean)
         Assert.Equal(Date.Today, ProgrammVerwaltung.UpdateGesuchtAm.Date)
         Assert.Equal(Globales.UpdateIntervall.Woechentlich, ProgrammVerwaltung.UpdateIntervall)
+        ' Ohne angemeldeten Benutzer bietet die Netzwerkfassung keinen Download an und startet keinen.
+        Dim benutzer = Globales.AktuellerBenutzer
+        Globales.AktuellerBenutzer = Nothing
+        Using bereich As New BereichAktualisierungen()
+            bereich.UpdatesSucheStatusSetzen(New ReturnValue(True, ""))
+            Testdatenbank.Bedienen(Of AuswahlDialog)(AddressOf bereich.UpdatesStarten, Sub(d) Testdatenbank.Klicken(d, "OK"))
+        End Using
+        Globales.AktuellerBenutzer = benutzer
     End Sub
 
     <Fact>
