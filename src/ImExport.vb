@@ -1422,7 +1422,9 @@ Public Class ImExport
                                         Dim piDat As New PathInfo(ImportPfad)
 
                                         ' Logo and pictures are restored only when ImportPfad
-                                        ' exists. They go to a folder named
+                                        ' exists. They are read from the container's
+                                        ' _ExterneDateien folder, where the export puts them
+                                        ' flat, and go to a folder named
                                         ' "<UUID>_ExterneDateien" under GemeinsameDateienPfad,
                                         ' which is created up front and removed at the end if it
                                         ' stays empty.
@@ -1448,7 +1450,7 @@ Public Class ImExport
                                                 Using Archiv As IO.Compression.ZipArchive = IO.Compression.ZipFile.Open(ContainerFileInfo.FullName, IO.Compression.ZipArchiveMode.Read, System.Text.Encoding.GetEncoding(850))
                                                     If _Organisationseinheit.Logo.Trim <> "" Then
                                                         Dim piDat_Logo As New PathInfo(_Organisationseinheit.Logo.Trim)
-                                                        Dim Datei As IO.Compression.ZipArchiveEntry = Archiv.Entries.Where(Function(e) e.FullName = ContainerPath1 & "/" & piDat_Logo.FileName).FirstOrDefault()
+                                                        Dim Datei As IO.Compression.ZipArchiveEntry = Archiv.Entries.Where(Function(e) e.FullName = BilderDokumenteOrdnerEndung & "/" & piDat_Logo.FileName).FirstOrDefault()
                                                         If Datei IsNot Nothing Then
                                                             Dim LogoZiel As String = piEDatKat.Append(Datei.Name).FullPath
                                                             ' Extracted only when the target stays inside the
@@ -1466,7 +1468,7 @@ Public Class ImExport
                                                     For Each bu As GefaehrdungsBeurteilung In _Organisationseinheit.Gefaehrdungsbeurteilungen
                                                         For Each zei As GefaehrdungsZeile In bu.GefaehrdungsZeilen
                                                             For Each bi As GefaehrdungsBild In zei.GefaehrdungsBilder
-                                                                Dim Datei As IO.Compression.ZipArchiveEntry = Archiv.Entries.Where(Function(e) e.FullName = ContainerPath1 & "/" & bi.Hash).FirstOrDefault()
+                                                                Dim Datei As IO.Compression.ZipArchiveEntry = Archiv.Entries.Where(Function(e) e.FullName = BilderDokumenteOrdnerEndung & "/" & bi.Hash).FirstOrDefault()
                                                                 If Datei IsNot Nothing Then
                                                                     Try
                                                                         ' The picture's stored folder part and file name are

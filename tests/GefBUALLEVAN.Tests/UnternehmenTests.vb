@@ -191,8 +191,10 @@ Public Class UnternehmenTests
     <Fact>
     Public Sub MusterExportierenUndImportieren()
         Starten()
+        Dim logo As String = IO.Path.Combine(IO.Path.GetTempPath(), "Logo_" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".png")
+        IO.File.WriteAllBytes(logo, {1, 2, 3})
         Dim muster As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Unternehmen, .Bezeichnung1 = "Muster Bäckerei",
-                                                   .IstMuster = True, .AktivStatusCode = Globales.AktivStatus.Aktuell}
+                                                   .IstMuster = True, .AktivStatusCode = Globales.AktivStatus.Aktuell, .Stand = "1", .Logo = logo}
         Assert.True(muster.SpeichernInDB(True).ToBoolean)
         Dim entwurf As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Unternehmen, .Bezeichnung1 = "Entwurf", .IstMuster = True}
         Assert.True(entwurf.SpeichernInDB(True).ToBoolean)
@@ -202,7 +204,7 @@ Public Class UnternehmenTests
         ' Wie MusterExportieren, aber mit vorhandenem Zielordner statt der Ordnerauswahl.
         Dim ziel As String = IO.Path.Combine(IO.Path.GetTempPath(), "MusterTest_" & Guid.NewGuid().ToString("N").Substring(0, 6))
         IO.Directory.CreateDirectory(ziel)
-        Dim rv = ImExport.Exportieren(ImExport.ImExportObjektTyp.Muster, auswahl, ziel, New ImExportOptionen())
+        Dim rv = ImExport.Exportieren(ImExport.ImExportObjektTyp.Muster, auswahl, ziel, New ImExportOptionen With {.BilderDateien = True})
         Assert.True(rv.ToBoolean, rv.Message)
         Dim datei As String = IO.Directory.GetFiles(ziel, "*.muster.vbgx").Single()
 
@@ -215,6 +217,8 @@ Public Class UnternehmenTests
             Assert.Single(import)
             Dim rvImport = ImExport.MusterImportieren(import)
             Assert.True(rvImport.ToBoolean, rvImport.Message)
+            ' Das mitexportierte Logo liegt danach im Ordner "<UUID>_ExterneDateien".
+            Assert.True(IO.File.Exists(IO.Path.Combine(ProgrammVerwaltung.GemeinsameDateienPfad, muster.Uuid.ToString.ToUpper & ImExport.BilderDokumenteOrdnerEndung, IO.Path.GetFileName(logo))))
         Finally
             ImExport.ImportPfad = alterPfad
         End Try
