@@ -1313,6 +1313,7 @@ Public Class ImExport
                             End If
                         Catch ex As Exception
                             RV_ImportResult.SetValues(False, "Fehler beim Importieren des Katalogs '" & def.Bezeichnung & "' {" & def.Uuid & "}: " & vbCrLf & ex.Message & vbCrLf & "Der weitere Import wird abgebrochen.")
+                            ImportFehler.Add(New ReturnValue(False, RV_ImportResult.Message))
                         End Try
 
                     Case ImExportObjektTyp.Muster
@@ -1523,7 +1524,8 @@ Public Class ImExport
                                 ProgrammVerwaltung.SpeichernInDB()
                             End If
                         Catch ex As Exception
-                            RV_ImportResult.Message = "Fehler beim Importieren des Musters '" & def.Bezeichnung & "': " & vbCrLf & ex.Message & vbCrLf & "Der weitere Import wird abgebrochen."
+                            RV_ImportResult.SetValues(False, "Fehler beim Importieren des Musters '" & def.Bezeichnung & "': " & vbCrLf & ex.Message & vbCrLf & "Der weitere Import wird abgebrochen.")
+                            ImportFehler.Add(New ReturnValue(False, RV_ImportResult.Message))
                         End Try
                 End Select
 
