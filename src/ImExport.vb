@@ -1537,15 +1537,12 @@ Public Class ImExport
                 Katalog.DatenLaden(True)
             End If
 
-            If RV_ImportResult = True Then
-                ' The text about errors appears only when every selected entry produced an error.
-                ' Otherwise the success text is appended.
-                If auswahl.Count > 0 AndAlso auswahl.Count = ImportFehler.Count Then
-                    RV_ImportResult.Message &= vbCrLf & "Der Import wurde mit " & ImportFehler.Count.ToString() & " " & If(ImportFehler.Count = 1, "Fehler", "Fehlern") & " (bei " & auswahl.Count.ToString() & " " & If(auswahl.Count = 1, "Datensatz", "Datensätzen") & " abgeschlossen."
-                Else
-                    RV_ImportResult.Message &= vbCrLf & "Der Import wurde erfolgreich abgeschlossen."
-
-                End If
+            ' An error in any entry fails the whole import and lists the errors of all entries.
+            ' Otherwise the success text is appended.
+            If ImportFehler.Count > 0 Then
+                RV_ImportResult.SetValues(False, String.Join(vbCrLf, ImportFehler.Select(Function(f) f.Message)) & vbCrLf & "Der Import wurde mit " & ImportFehler.Count.ToString() & " " & If(ImportFehler.Count = 1, "Fehler", "Fehlern") & " (bei " & auswahl.Count.ToString() & " " & If(auswahl.Count = 1, "Datensatz", "Datensätzen") & ") abgeschlossen.")
+            ElseIf RV_ImportResult = True Then
+                RV_ImportResult.Message &= vbCrLf & "Der Import wurde erfolgreich abgeschlossen."
             End If
 
             ' Lists are refreshed only after a successful run, and the company list only in

@@ -219,6 +219,15 @@ Public Class UnternehmenTests
             Assert.True(rvImport.ToBoolean, rvImport.Message)
             ' Das mitexportierte Logo liegt danach im Ordner "<UUID>_ExterneDateien".
             Assert.True(IO.File.Exists(IO.Path.Combine(ProgrammVerwaltung.GemeinsameDateienPfad, muster.Uuid.ToString.ToUpper & ImExport.BilderDokumenteOrdnerEndung, IO.Path.GetFileName(logo))))
+
+            ' Ein fehlerhafter Eintrag (Stand nicht numerisch) wird gemeldet, auch wenn der letzte gelingt.
+            Dim gut = ImExport.MusterZumImportVerfuegbar(True).Single()
+            ImExport.InhaltLesen(New List(Of ImExportDateiDefinition) From {gut})
+            Dim fehlerhaft As New ImExportDateiDefinition With {.ObjektTyp = gut.ObjektTyp, .Bezeichnung = gut.Bezeichnung, .Merkmal = gut.Merkmal, .VersionVorhanden = "1",
+                .DateiInhalt = Text.RegularExpressions.Regex.Replace(gut.DateiInhalt, "<STAND>\s*1\s*</STAND>", "<STAND>Mai 2026</STAND>")}
+            Dim rvBeide = ImExport.MusterImportieren(New List(Of ImExportDateiDefinition) From {fehlerhaft, gut})
+            Assert.False(rvBeide.ToBoolean)
+            Assert.Contains("Fehler beim Importieren des Musters", rvBeide.Message)
         Finally
             ImExport.ImportPfad = alterPfad
         End Try
