@@ -870,10 +870,15 @@ Public Class ImExport
                                 If Not piMusterverzeichnis.IsExistingDirectory Then piMusterverzeichnis.Create()
                                 Dim piDatei As PathInfo = piMusterverzeichnis.Append(KatalogStand)
                                 'ALLEVAN Datei zum exportieren
-                                IO.File.WriteAllText(PathInfo.GetSafeFullPath(piDatei.FullPath), _Katalog.ExportAlsString.Message, System.Text.Encoding.UTF8)
-                                ' Dictionary.Add throws on a duplicate file name, and the Catch
-                                ' below records it as an error for that entry.
-                                _Dateien.Add(KatalogStand, piDatei.FullPath)
+                                Dim CurrentRV As ReturnValue = _Katalog.ExportAlsString
+                                If CurrentRV = True Then
+                                    IO.File.WriteAllText(PathInfo.GetSafeFullPath(piDatei.FullPath), CurrentRV.Message, System.Text.Encoding.UTF8)
+                                    ' Dictionary.Add throws on a duplicate file name, and the Catch
+                                    ' below records it as an error for that entry.
+                                    _Dateien.Add(KatalogStand, piDatei.FullPath)
+                                Else
+                                    _Fehlermeldungen.Add(New ReturnValue(False, "Fehler beim Export von Katalog {" & def.Uuid.ToUpper() & "}: " & CurrentRV.Message))
+                                End If
                             Else
                                 _Fehlermeldungen.Add(New ReturnValue(False, "Der Katalog '" & def.Bezeichnung & "' {" & def.Uuid.ToUpper() & "} konnte nicht für den Export geladen werden"))
                             End If
