@@ -1461,10 +1461,13 @@ Public Class ImExport
                                                             Dim LogoZiel As String = piEDatKat.Append(Datei.Name).FullPath
                                                             ' Extracted only when the target stays inside the
                                                             ' per-UUID folder. ExtractToFile with True
-                                                            ' overwrites an existing file.
+                                                            ' overwrites an existing file. The unit's logo
+                                                            ' path is then set to it, as for the pictures.
                                                             If PfadLiegtInOrdner(piEDatKat.FullPath, LogoZiel) Then
                                                                 'Existierende Datei wird überschrieben
                                                                 IO.Compression.ZipFileExtensions.ExtractToFile(Datei, LogoZiel, True)
+                                                                _Organisationseinheit.Logo = LogoZiel
+                                                                _Organisationseinheit.SpeichernInDB(False)
                                                             Else
                                                                 NLogger.Log.Warn("Ungültiger Zielpfad für Logo '" & Datei.Name & "'")
                                                             End If

@@ -217,8 +217,10 @@ Public Class UnternehmenTests
             Assert.Single(import)
             Dim rvImport = ImExport.MusterImportieren(import)
             Assert.True(rvImport.ToBoolean, rvImport.Message)
-            ' Das mitexportierte Logo liegt danach im Ordner "<UUID>_ExterneDateien".
-            Assert.True(IO.File.Exists(IO.Path.Combine(ProgrammVerwaltung.GemeinsameDateienPfad, muster.Uuid.ToString.ToUpper & ImExport.BilderDokumenteOrdnerEndung, IO.Path.GetFileName(logo))))
+            ' Das mitexportierte Logo liegt danach im Ordner "<UUID>_ExterneDateien", und das Muster verweist darauf.
+            Dim logoNeu As String = IO.Path.Combine(ProgrammVerwaltung.GemeinsameDateienPfad, muster.Uuid.ToString.ToUpper & ImExport.BilderDokumenteOrdnerEndung, IO.Path.GetFileName(logo))
+            Assert.True(IO.File.Exists(logoNeu))
+            Assert.Equal(IO.Path.GetFullPath(logoNeu), IO.Path.GetFullPath(New Organisationseinheit(muster.Uuid).Logo))
 
             ' Ein fehlerhafter Eintrag (Stand nicht numerisch) wird gemeldet, auch wenn der letzte gelingt.
             Dim gut = ImExport.MusterZumImportVerfuegbar(True).Single()
