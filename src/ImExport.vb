@@ -870,10 +870,15 @@ Public Class ImExport
                                 If Not piMusterverzeichnis.IsExistingDirectory Then piMusterverzeichnis.Create()
                                 Dim piDatei As PathInfo = piMusterverzeichnis.Append(KatalogStand)
                                 'ALLEVAN Datei zum exportieren
-                                IO.File.WriteAllText(PathInfo.GetSafeFullPath(piDatei.FullPath), _Katalog.ExportAlsString.Message, System.Text.Encoding.UTF8)
-                                ' Dictionary.Add throws on a duplicate file name, and the Catch
-                                ' below records it as an error for that entry.
-                                _Dateien.Add(KatalogStand, piDatei.FullPath)
+                                Dim CurrentRV As ReturnValue = _Katalog.ExportAlsString
+                                If CurrentRV = True Then
+                                    IO.File.WriteAllText(PathInfo.GetSafeFullPath(piDatei.FullPath), CurrentRV.Message, System.Text.Encoding.UTF8)
+                                    ' Dictionary.Add throws on a duplicate file name, and the Catch
+                                    ' below records it as an error for that entry.
+                                    _Dateien.Add(KatalogStand, piDatei.FullPath)
+                                Else
+                                    _Fehlermeldungen.Add(New ReturnValue(False, "Fehler beim Export von Katalog {" & def.Uuid.ToUpper() & "}: " & CurrentRV.Message))
+                                End If
                             Else
                                 _Fehlermeldungen.Add(New ReturnValue(False, "Der Katalog '" & def.Bezeichnung & "' {" & def.Uuid.ToUpper() & "} konnte nicht für den Export geladen werden"))
                             End If
@@ -1313,6 +1318,7 @@ Public Class ImExport
                             End If
                         Catch ex As Exception
                             RV_ImportResult.SetValues(False, "Fehler beim Importieren des Katalogs '" & def.Bezeichnung & "' {" & def.Uuid & "}: " & vbCrLf & ex.Message & vbCrLf & "Der weitere Import wird abgebrochen.")
+                            ImportFehler.Add(New ReturnValue(False, RV_ImportResult.Message))
                         End Try
 
                     Case ImExportObjektTyp.Muster
@@ -1422,7 +1428,9 @@ Public Class ImExport
                                         Dim piDat As New PathInfo(ImportPfad)
 
                                         ' Logo and pictures are restored only when ImportPfad
-                                        ' exists. They go to a folder named
+                                        ' exists. They are read from the container's
+                                        ' _ExterneDateien folder, where the export puts them
+                                        ' flat, and go to a folder named
                                         ' "<UUID>_ExterneDateien" under GemeinsameDateienPfad,
                                         ' which is created up front and removed at the end if it
                                         ' stays empty.
@@ -1448,15 +1456,18 @@ Public Class ImExport
                                                 Using Archiv As IO.Compression.ZipArchive = IO.Compression.ZipFile.Open(ContainerFileInfo.FullName, IO.Compression.ZipArchiveMode.Read, System.Text.Encoding.GetEncoding(850))
                                                     If _Organisationseinheit.Logo.Trim <> "" Then
                                                         Dim piDat_Logo As New PathInfo(_Organisationseinheit.Logo.Trim)
-                                                        Dim Datei As IO.Compression.ZipArchiveEntry = Archiv.Entries.Where(Function(e) e.FullName = ContainerPath1 & "/" & piDat_Logo.FileName).FirstOrDefault()
+                                                        Dim Datei As IO.Compression.ZipArchiveEntry = Archiv.Entries.Where(Function(e) e.FullName = BilderDokumenteOrdnerEndung & "/" & piDat_Logo.FileName).FirstOrDefault()
                                                         If Datei IsNot Nothing Then
                                                             Dim LogoZiel As String = piEDatKat.Append(Datei.Name).FullPath
                                                             ' Extracted only when the target stays inside the
                                                             ' per-UUID folder. ExtractToFile with True
-                                                            ' overwrites an existing file.
+                                                            ' overwrites an existing file. The unit's logo
+                                                            ' path is then set to it, as for the pictures.
                                                             If PfadLiegtInOrdner(piEDatKat.FullPath, LogoZiel) Then
                                                                 'Existierende Datei wird überschrieben
                                                                 IO.Compression.ZipFileExtensions.ExtractToFile(Datei, LogoZiel, True)
+                                                                _Organisationseinheit.Logo = LogoZiel
+                                                                _Organisationseinheit.SpeichernInDB(False)
                                                             Else
                                                                 NLogger.Log.Warn("Ungültiger Zielpfad für Logo '" & Datei.Name & "'")
                                                             End If
@@ -1466,7 +1477,7 @@ Public Class ImExport
                                                     For Each bu As GefaehrdungsBeurteilung In _Organisationseinheit.Gefaehrdungsbeurteilungen
                                                         For Each zei As GefaehrdungsZeile In bu.GefaehrdungsZeilen
                                                             For Each bi As GefaehrdungsBild In zei.GefaehrdungsBilder
-                                                                Dim Datei As IO.Compression.ZipArchiveEntry = Archiv.Entries.Where(Function(e) e.FullName = ContainerPath1 & "/" & bi.Hash).FirstOrDefault()
+                                                                Dim Datei As IO.Compression.ZipArchiveEntry = Archiv.Entries.Where(Function(e) e.FullName = BilderDokumenteOrdnerEndung & "/" & bi.Hash).FirstOrDefault()
                                                                 If Datei IsNot Nothing Then
                                                                     Try
                                                                         ' The picture's stored folder part and file name are
@@ -1521,7 +1532,8 @@ Public Class ImExport
                                 ProgrammVerwaltung.SpeichernInDB()
                             End If
                         Catch ex As Exception
-                            RV_ImportResult.Message = "Fehler beim Importieren des Musters '" & def.Bezeichnung & "': " & vbCrLf & ex.Message & vbCrLf & "Der weitere Import wird abgebrochen."
+                            RV_ImportResult.SetValues(False, "Fehler beim Importieren des Musters '" & def.Bezeichnung & "': " & vbCrLf & ex.Message & vbCrLf & "Der weitere Import wird abgebrochen.")
+                            ImportFehler.Add(New ReturnValue(False, RV_ImportResult.Message))
                         End Try
                 End Select
 
@@ -1533,15 +1545,12 @@ Public Class ImExport
                 Katalog.DatenLaden(True)
             End If
 
-            If RV_ImportResult = True Then
-                ' The text about errors appears only when every selected entry produced an error.
-                ' Otherwise the success text is appended.
-                If auswahl.Count > 0 AndAlso auswahl.Count = ImportFehler.Count Then
-                    RV_ImportResult.Message &= vbCrLf & "Der Import wurde mit " & ImportFehler.Count.ToString() & " " & If(ImportFehler.Count = 1, "Fehler", "Fehlern") & " (bei " & auswahl.Count.ToString() & " " & If(auswahl.Count = 1, "Datensatz", "Datensätzen") & " abgeschlossen."
-                Else
-                    RV_ImportResult.Message &= vbCrLf & "Der Import wurde erfolgreich abgeschlossen."
-
-                End If
+            ' An error in any entry fails the whole import and lists the errors of all entries.
+            ' Otherwise the success text is appended.
+            If ImportFehler.Count > 0 Then
+                RV_ImportResult.SetValues(False, String.Join(vbCrLf, ImportFehler.Select(Function(f) f.Message)) & vbCrLf & "Der Import wurde mit " & ImportFehler.Count.ToString() & " " & If(ImportFehler.Count = 1, "Fehler", "Fehlern") & " (bei " & auswahl.Count.ToString() & " " & If(auswahl.Count = 1, "Datensatz", "Datensätzen") & ") abgeschlossen.")
+            ElseIf RV_ImportResult = True Then
+                RV_ImportResult.Message &= vbCrLf & "Der Import wurde erfolgreich abgeschlossen."
             End If
 
             ' Lists are refreshed only after a successful run, and the company list only in

@@ -191,8 +191,10 @@ Public Class UnternehmenTests
     <Fact>
     Public Sub MusterExportierenUndImportieren()
         Starten()
+        Dim logo As String = IO.Path.Combine(IO.Path.GetTempPath(), "Logo_" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".png")
+        IO.File.WriteAllBytes(logo, {1, 2, 3})
         Dim muster As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Unternehmen, .Bezeichnung1 = "Muster Bäckerei",
-                                                   .IstMuster = True, .AktivStatusCode = Globales.AktivStatus.Aktuell}
+                                                   .IstMuster = True, .AktivStatusCode = Globales.AktivStatus.Aktuell, .Stand = "1", .Logo = logo}
         Assert.True(muster.SpeichernInDB(True).ToBoolean)
         Dim entwurf As New Organisationseinheit With {.OrganisationsTyp = Globales.Organisationstyp.Unternehmen, .Bezeichnung1 = "Entwurf", .IstMuster = True}
         Assert.True(entwurf.SpeichernInDB(True).ToBoolean)
@@ -202,7 +204,7 @@ Public Class UnternehmenTests
         ' Wie MusterExportieren, aber mit vorhandenem Zielordner statt der Ordnerauswahl.
         Dim ziel As String = IO.Path.Combine(IO.Path.GetTempPath(), "MusterTest_" & Guid.NewGuid().ToString("N").Substring(0, 6))
         IO.Directory.CreateDirectory(ziel)
-        Dim rv = ImExport.Exportieren(ImExport.ImExportObjektTyp.Muster, auswahl, ziel, New ImExportOptionen())
+        Dim rv = ImExport.Exportieren(ImExport.ImExportObjektTyp.Muster, auswahl, ziel, New ImExportOptionen With {.BilderDateien = True})
         Assert.True(rv.ToBoolean, rv.Message)
         Dim datei As String = IO.Directory.GetFiles(ziel, "*.muster.vbgx").Single()
 
@@ -215,6 +217,19 @@ Public Class UnternehmenTests
             Assert.Single(import)
             Dim rvImport = ImExport.MusterImportieren(import)
             Assert.True(rvImport.ToBoolean, rvImport.Message)
+            ' Das mitexportierte Logo liegt danach im Ordner "<UUID>_ExterneDateien", und das Muster verweist darauf.
+            Dim logoNeu As String = IO.Path.Combine(ProgrammVerwaltung.GemeinsameDateienPfad, muster.Uuid.ToString.ToUpper & ImExport.BilderDokumenteOrdnerEndung, IO.Path.GetFileName(logo))
+            Assert.True(IO.File.Exists(logoNeu))
+            Assert.Equal(IO.Path.GetFullPath(logoNeu), IO.Path.GetFullPath(New Organisationseinheit(muster.Uuid).Logo))
+
+            ' Ein fehlerhafter Eintrag (Stand nicht numerisch) wird gemeldet, auch wenn der letzte gelingt.
+            Dim gut = ImExport.MusterZumImportVerfuegbar(True).Single()
+            ImExport.InhaltLesen(New List(Of ImExportDateiDefinition) From {gut})
+            Dim fehlerhaft As New ImExportDateiDefinition With {.ObjektTyp = gut.ObjektTyp, .Bezeichnung = gut.Bezeichnung, .Merkmal = gut.Merkmal, .VersionVorhanden = "1",
+                .DateiInhalt = Text.RegularExpressions.Regex.Replace(gut.DateiInhalt, "<STAND>\s*1\s*</STAND>", "<STAND>Mai 2026</STAND>")}
+            Dim rvBeide = ImExport.MusterImportieren(New List(Of ImExportDateiDefinition) From {fehlerhaft, gut})
+            Assert.False(rvBeide.ToBoolean)
+            Assert.Contains("Fehler beim Importieren des Musters", rvBeide.Message)
         Finally
             ImExport.ImportPfad = alterPfad
         End Try
